@@ -1,0 +1,76 @@
+Imports System.IO
+Imports System.Threading
+
+Public Class YahooRead
+    Dim readerStdOut As StreamReader
+    Dim output As String
+    Dim a(25) As String
+    Dim messtr As String
+
+    ''' <summary>
+    ''' Starts java with s as its arguments and redirects the process's standard input and output.
+    ''' The process id is stored in GetYahooIdsOut(0).
+    ''' </summary>
+    Public Sub New(ByVal s As String)
+
+        Ping_runStartInfo.FileName = "java "
+        Ping_runStartInfo.UseShellExecute = False
+        Ping_runStartInfo.CreateNoWindow = True
+        Ping_runStartInfo.Arguments = s
+        Ping_runStartInfo.RedirectStandardOutput = True
+        Ping_runStartInfo.RedirectStandardInput = True
+
+        Ping_runProcess.EnableRaisingEvents = True
+        Ping_runProcess.StartInfo = Ping_runStartInfo
+        Ping_runProcess.Start()
+
+        GetYahooIdsOut(0) = Ping_runProcess.Id
+
+        Thread.Sleep(100)
+
+    End Sub
+
+    ''' <summary>
+    ''' Runs until YahooConnectIn is cleared. ReadLine blocks until the client writes a line.
+    ''' </summary>
+    Public Sub ReadMessage()
+        Do While YahooConnectIn
+            Try
+                readerStdOut = Ping_runProcess.StandardOutput
+                Application.DoEvents()
+                output = readerStdOut.ReadLine
+                ' At end of stream ReadLine returns Nothing, which VB compares as equal to "", so
+                ' it is skipped like a blank line.
+                If output <> "" Then
+                    If output.Contains("Connected") = True Then
+                        YahooIn = True
+                    ElseIf output.Contains("message") = True Then
+                        ' The third space-separated token is taken as the sender. Every occurrence
+                        ' of it is removed from the text after the first nine characters, and the
+                        ' rest is queued as "sender||text".
+                        a = output.Split(CChar(" "))
+                        messtr = output
+                        messtr = messtr.Substring(9)
+                        messtr = Trim(messtr.Replace(a(2), ""))
+                        ArrayListRequestQueueIn.Add(a(2) & "||" & messtr)
+                    ElseIf output.Contains("Logout") = True Then
+                        ' Clearing the flag ends the loop once the pause below finishes.
+                        Ping_runProcess = Nothing
+                        Ping_runStartInfo = Nothing
+                        YahooConnectIn = False
+                    ElseIf output.Contains("Login Failed") Or output.Contains("not-authorized") Or output.Contains("Invalid username") Then
+                        MainForm.lblStatusYahooIn.Text = "Loggin Failed"
+                        YahooLog = YahooLog.Insert(0, "Error In Loggin Incoming Yahoo : " & output & vbNewLine)
+                    End If
+
+
+                End If
+                Thread.Sleep(200)
+            Catch ex As Exception
+                ' Errors are added to the front of YahooLog, and reading continues.
+                YahooLog = YahooLog.Insert(0, "Error In Incoming Yahoo Read " & ex.Message.ToString & vbNewLine)
+            End Try
+        Loop
+    End Sub
+
+End Class

@@ -1,0 +1,195 @@
+Imports System.Data.OleDb
+
+Partial Public Class frmUpdateTran
+    Inherits System.Windows.Forms.Form
+
+#Region "Variable Declaration"
+#End Region
+    ''' <summary>
+    ''' Walks today's rows for one channel in the FTime to MinTime range through sliding windows of
+    ''' five, settles three time-outs between two successes, and always returns True.
+    ''' </summary>
+    Function AutoCorrect3(ByVal chnll As String) As Object
+        Dim TotalCnt, i As Integer
+        Dim ua As String
+        Dim UpbRleft As String
+        chnl = "Channel" & chnll
+        Dim j As Integer = 0
+        Dim k As Integer
+        com = New OleDbCommand("select count(*) as cnt from rechargetable where channel='" & Me.chnl & "' and Format (curtime, 'Short Date') ='" & Now.Date & "' and CurTime between #" & FTime & "# and #" & MinTime & "#", con)
+        ' This reader is closed before the window query opens its own reader on the same
+        ' connection.
+        dr = com.ExecuteReader
+        If dr.Read Then
+            TotalCnt = CInt(dr.Item("cnt"))
+        End If
+        dr.Close()
+        Dim N As Integer = 4
+        ' VB upper bounds, so each array holds five slots, 0 to 4.
+        Dim Autono(N), Code(N), BankCode(N), SubsNo(N), CTime(N), Timeout(N), amt(N) As String
+        Dim f, q As Integer
+        f = 0
+        q = 0
+        Dim RingAmt As Integer = 0
+        For j = 0 To TotalCnt - 1
+            If TotalCnt > 2 Then
+
+                If j = 0 Then
+                    ' The inner query keeps the oldest TotalCnt rows by autono and the outer takes
+                    ' the five newest of them, descending. With 10 rows the first window is rows 6
+                    ' to 10, with index 0 the newest.
+                    com1 = New OleDbCommand("select top 5 * from [Select top " & TotalCnt & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & chnl & "' and CurTime between #" & FTime & "# and #" & MinTime & "# order by autono ; ]. as t1 where Channel='" & chnl & "' order by autono desc", con)
+                Else
+                    com1 = New OleDbCommand("select top 5 * from [Select top " & TotalCnt - 1 & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & chnl & "' and CurTime between #" & FTime & "# and #" & MinTime & "# order by autono ; ]. as t1 where Channel='" & chnl & "' order by autono desc", con)
+                End If
+                dr1 = com1.ExecuteReader
+                Dim b As Integer = 0
+                While dr1.Read
+                    ' Columns are read by position, so the table's column order must stay as it
+                    ' is.
+                    Autono(b) = CStr(dr1.GetValue(20))
+                    SubsNo(b) = CStr(dr1.GetValue(4))
+                    Code(b) = CStr(dr1.GetValue(0))
+                    BankCode(b) = CStr(dr1.GetValue(21))
+                    amt(b) = CStr(dr1.GetValue(6))
+                    Timeout(b) = CStr(dr1.GetValue(8))
+                    CTime(b) = CStr(dr1.GetValue(10))
+                    b = b + 1
+                End While
+                dr1.Close()
+                ' Only a success, three time-outs and a success, from newest to oldest, is
+                ' settled.
+                If Timeout(0) = "Success" And Timeout(4) = "Success" And (Timeout(1) = "Timeout" And Timeout(2) = "Timeout" And Timeout(3) = "Timeout") Then
+                    Dim t1Val, ImsiVal As Integer
+                    ' Drop in column 10 from the oldest row to the newest. With 1000 and 850 and
+                    ' amounts 50, 30, 40, 30, both sides are 150, so all three time-outs
+                    ' succeeded.
+                    t1Val = CDbl(CTime(4) - CTime(0))
+                    ImsiVal = CInt((Val(amt(0)) + Val(amt(1)) + Val(amt(2)) + Val(amt(3))))
+                    ' Counts every window that matched the pattern, whether or not it is settled.
+                    RingAmt = RingAmt + 1
+                    If t1Val = ImsiVal Then
+                        Dim SuccessVals(N - 2) As String
+                        ' Rebuilds each time-out's value from the oldest one down. 1000 - 30 = 970
+                        ' for row 3, then 930 for row 2 and 900 for row 1.
+                        For k = SuccessVals.Length - 1 To 0 Step -1
+                            If k = SuccessVals.Length - 1 Then
+                                SuccessVals(k) = CDbl(CTime(CTime.Length - 1) - amt(k + 1))
+                            Else
+                                SuccessVals(k) = CDbl(SuccessVals(k + 1) - amt(k + 1))
+                            End If
+                        Next
+
+                        UpbRleft = "Really want to Change this Records TimeOut to Success?" & vbNewLine & vbNewLine
+                        For i = 0 To SuccessVals.Length - 1
+                            UpbRleft = UpbRleft & Code(i + 1) & " * " & BankCode(i + 1) & " * " & amt(i + 1) & " * " & Timeout(i + 1) & " * " & CTime(i + 1) & vbNewLine & vbNewLine
+                        Next
+                        q = q + 1
+                        For k = SuccessVals.Length - 1 To 0 Step -1
+                            UpdToSuccess(SuccessVals(k), Code(k + 1))
+                        Next
+
+                    ElseIf CTime(4) = Val(CTime(0)) + Val(amt(0)) Then
+                        ' Reached when the drop equals the newest amount alone, e.g. 1000 = 950 +
+                        ' 50, so every time-out keeps the oldest value.
+                        Dim FailedVals(N - 2) As String
+                        For k = FailedVals.Length - 1 To 0 Step -1
+                            If k = FailedVals.Length - 1 Then
+                                FailedVals(k) = CTime(CTime.Length - 1)
+                            Else
+                                FailedVals(k) = FailedVals(k + 1)
+                            End If
+                        Next
+                        UpbRleft = "Really want to Change this Records TimeOut to Failed?" & vbNewLine & vbNewLine
+                        For i = 0 To FailedVals.Length - 1
+                            UpbRleft = UpbRleft & Code(i + 1) & " * " & BankCode(i + 1) & " * " & amt(i + 1) & " * " & Timeout(i + 1) & " * " & CTime(i + 1) & vbNewLine & vbNewLine
+                        Next
+                        q = q + 1
+                        For k = FailedVals.Length - 1 To 0 Step -1
+                            ' Each failed row is refunded before it is marked failed.
+                            ObjFunction.CreditDebitWithBalance("Dr", Autono(k + 1), "Refund", "", amt(k + 1), BankCode(k + 1) & "*" & SubsNo(k + 1) & "*" & amt(k + 1), Code(k + 1))
+                            UpdToFailed(FailedVals(k), Code(k + 1), amt(k + 1), Me.chnl)
+
+                        Next
+
+                    Else
+                        ' The part of the drop left for the time-outs. With 1000 - (880 + 50) =
+                        ' 70, some subset of the three amounts must sum to 70.
+                        sum = CInt((Val(CTime(4)) - (Val(CTime(0)) + Val(amt(0)))))
+                        Dim Obj As New TestClass
+                        ' The code reads the result as one "S" or "F" per time-out, or "False"
+                        ' first when no subset fits.
+                        GetAns = CType(Obj.MatchValue(amt, amt.Length - 2, sum), String())
+                        Dim VasVals(GetAns.Length - 1) As String
+                        If GetAns(0) <> "False" Then
+                            q = q + 1
+                            For k = GetAns.Length - 1 To 0 Step -1
+                                If GetAns(k).Equals("S") Then
+
+                                    If k = GetAns.Length - 1 Then
+                                        VasVals(k) = CDbl(CTime(CTime.Length - 1) - amt(k + 1))
+                                    Else
+                                        VasVals(k) = CDbl(VasVals(k + 1) - amt(k + 1))
+                                    End If
+                                End If
+                                If GetAns(k).Equals("F") Then
+                                    If k = GetAns.Length - 1 Then
+                                        ' The oldest failed row keeps the value of index 4.
+                                        VasVals(k) = CTime(k + 2)
+                                    Else
+                                        VasVals(k) = VasVals(k + 1)
+                                    End If
+                                End If
+
+                            Next
+
+                            If GetAns.Length - (1).Equals("F") <> 0 Then
+                                UpbRleft = "Really want to Change this Records Timeout To Failed?" & vbNewLine & vbNewLine
+                                For i = 0 To GetAns.Length - 1
+                                    If GetAns(i).Equals("F") Then
+                                        UpbRleft = UpbRleft & Code(i + 1) & " * " & BankCode(i + 1) & " * " & amt(i + 1) & " * " & Timeout(i + 1) & " * " & CTime(i + 1) & vbNewLine & vbNewLine
+                                    End If
+                                Next
+                            End If
+
+                            If GetAns.Length - (1).Equals("S") <> 0 Then
+                                UpbRleft = UpbRleft & "Really want to Change this Records Timeout To Success?" & vbNewLine & vbNewLine
+                                For i = 0 To GetAns.Length - 1
+                                    If GetAns(i).Equals("S") Then
+                                        UpbRleft = UpbRleft & Code(i + 1) & " * " & BankCode(i + 1) & " * " & amt(i + 1) & " * " & Timeout(i + 1) & " * " & CTime(i + 1) & vbNewLine & vbNewLine
+                                    End If
+                                Next
+                            End If
+                            For k = GetAns.Length - 1 To 0 Step -1
+                                If GetAns(k).Equals("F") Then
+                                    ObjFunction.CreditDebitWithBalance("Dr", Autono(k + 1), "Refund", "", amt(k + 1), BankCode(k + 1) & "*" & SubsNo(k + 1) & "*" & amt(k + 1), Code(k + 1))
+                                    UpdToFailed(VasVals(k), Code(k + 1), amt(k + 1), chnl)
+
+                                Else
+                                    UpdToSuccess(VasVals(k), Code(k + 1))
+                                End If
+                            Next
+                        Else
+                            ' Counts windows where no combination of amounts explains the drop.
+                            f = f + 1
+                        End If
+                    End If
+                End If
+                ' Moves the window one row older on the next pass.
+                TotalCnt = TotalCnt - 1
+            End If
+        Next j
+        UpbRleft = "Auto Correction done for " & RingAmt & " Slots" & vbNewLine & vbNewLine
+        UpbRleft = UpbRleft & "Decision Taken on " & q & " out of " & RingAmt & vbNewLine & vbNewLine
+        UpbRleft = UpbRleft & "Decision Not Taken on " & f & " out of " & RingAmt & ""
+        ' Inserted at the start so the newest summary shows first.
+        txtlog(chnll) = txtlog(chnll).Insert(0, UpbRleft & vbNewLine)
+        UpbRleft = ""
+        Return True
+
+    End Function
+
+    Private Sub btnAuto4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAuto4.Click
+        DynamicDisplay(recharge_info_channel_no, 3)
+    End Sub
+End Class

@@ -1,0 +1,236 @@
+Imports System.Data.OleDb
+Imports Recharge.TestClass
+Partial Public Class frmUpdateTran
+    Inherits System.Windows.Forms.Form
+
+    Function AutoCorrect2(ByVal chnll As String)
+
+        Dim total As Integer
+        Dim t, i, j As Integer
+        Dim doubt As Integer = 3
+        Dim str As String
+        Dim tn As String
+        Dim samet As String
+        Dim e As String
+        Dim x As Integer = 0
+        Dim k, m As Integer
+        Dim l As Integer
+        Dim z As Integer
+        Dim v As Integer
+        Dim txns As String()
+        Dim RecoveryToken As String()
+        Dim AutoNo As String()
+        Dim Tid As String()
+        Dim Rq As String()
+        Dim Remark As String()
+        Dim Balance As String()
+        Dim Tamount As Integer = 0
+        m = 0
+        k = 0
+        v = 0
+        z = 0
+        l = 0
+        j = 0
+        ' Each array holds doubt + 1 = 4 entries, since VB array bounds are upper indexes, one per
+        ' row of the window.
+        AutoNo = New String(doubt) {}
+        Tid = New String(doubt) {}
+        Rq = New String(doubt) {}
+        Remark = New String(doubt) {}
+        Balance = New String(doubt) {}
+        RecoveryToken = New String(doubt) {}
+        txns = New String(doubt) {}
+        chnl = "Channel" & chnll
+        ' Only today's rows for this channel inside the FTime to MinTime range are counted; total
+        ' sets both the pass count and where the first window ends.
+        com = New OleDbCommand("select count(*) as cnt from rechargetable where channel=? and Format (curtime, 'Short Date') ='" & Now.Date & "' and CurTime between #" & FTime & "# and #" & MinTime & "#", con)
+        com.Parameters.AddWithValue("@channel", chnl)
+        dr = com.ExecuteReader()
+        If dr.Read() Then
+            total = dr("cnt")
+        End If
+        dr.Close()
+        ' The For bound is evaluated once, so decrementing total below moves the window end but
+        ' does not change the number of passes.
+        For i = 0 To total - 1
+            If total > 2 Then
+                If i = 0 Then
+                    ' The inner query takes the first total rows by autono; the outer one keeps
+                    ' the last four of them, highest autono first, so index 0 is the newest row
+                    ' and index 3 the oldest.
+                    com1 = New OleDbCommand("select top " & doubt + 1 & " * from [Select top " & total & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel=? and CurTime between #" & FTime & "# and #" & MinTime & "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
+                Else
+                    com1 = New OleDbCommand("select top " & doubt + 1 & " * from [Select top " & total - 1 & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel=? and CurTime between #" & FTime & "# and #" & MinTime & "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
+                End If
+                ' OLE DB parameters are positional: the first value fills the inner Channel=? and
+                ' the second the outer one, so this order must match the SQL.
+                com1.Parameters.AddWithValue("@channel", chnl)
+                com1.Parameters.AddWithValue("@outerchannel", chnl)
+
+
+                dr1 = com1.ExecuteReader()
+                t = 0
+
+                While dr1.Read()
+                    ' These ordinals follow the table's column order under select *; reordering
+                    ' the table's columns changes what each read returns.
+                    RecoveryToken(t) = dr1.GetValue(20)
+                    txns(t) = dr1.GetValue(4)
+                    AutoNo(t) = dr1.GetValue(0)
+                    Tid(t) = dr1.GetValue(21)
+                    Rq(t) = dr1.GetValue(6)
+                    Remark(t) = dr1.GetValue(8)
+                    Balance(t) = dr1.GetValue(10)
+                    t = t + 1
+                End While
+                dr1.Close()
+                samet = CheckStatus(Remark)
+                If samet = True Then
+                    Dim res As Integer
+                    Dim mut As Integer
+                    ' Rows 0 and 3 anchor the window; only the two rows between them are decided.
+                    res = Balance(doubt) - Balance(0)
+                    mut = CInt(GetAmnt(Rq))
+                    Tamount = Tamount + 1
+                    If res = mut Then
+                        ' A holds each middle row's balance if both succeeded, worked back from
+                        ' Balance(3): Balance(3)=1000, Rq(2)=50, Rq(1)=20 gives A(1)=950,
+                        ' A(0)=930.
+                        Dim A(doubt - 2) As String
+                        For j = A.Length - 1 To 0 Step -1
+                            If j = A.Length - 1 Then
+                                A(j) = Balance(Balance.Length - 1) - Rq(j + 1)
+                            Else
+                                A(j) = A(j + 1) - Rq(j + 1)
+                            End If
+                        Next
+                        e = "Really want to Change this Records TimeOut to Success?" & vbCrLf & vbCrLf
+                        For j = 0 To A.Length - 1
+                            e = e & AutoNo(j + 1) & " * " & Tid(j + 1) & " * " & Rq(j + 1) & " * " & Remark(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
+                        Next
+                        k = k + 1
+                        For j = A.Length - 1 To 0 Step -1
+                            ' Updates run from j = 1 down to 0, lowest autono first, the same
+                            ' order the balances were derived in.
+                            UpdToSuccess(A(j), AutoNo(j + 1))
+                        Next
+                    ElseIf Balance(3) = Val(Balance(0)) + Val(Rq(0)) Then
+                        Dim B(doubt - 2) As String
+                        For j = B.Length - 1 To 0 Step -1
+                            If j = B.Length - 1 Then
+                                B(j) = Balance(Balance.Length - 1)
+                            Else
+                                B(j) = B(j + 1)
+                            End If
+                        Next
+                        e = "Really want to Change this Records TimeOut to Failed?" & vbCrLf & vbCrLf
+                        For j = 0 To B.Length - 1
+                            e = e & AutoNo(j + 1) & " * " & Tid(j + 1) & " * " & Rq(j + 1) & " * " & Remark(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
+                        Next
+                        k = k + 1
+                        For j = B.Length - 1 To 0 Step -1
+                            ' The refund is posted before the row is marked failed.
+                            ObjFunction.CreditDebitWithBalance("Dr", RecoveryToken(j + 1), "Refund", "", Rq(j + 1), Tid(j + 1) & "*" & txns(j + 1) & "*" & Rq(j + 1), AutoNo(j + 1))
+                            UpdToFailed(B(j), AutoNo(j + 1), Rq(j + 1), chnl)
+                        Next
+
+                    Else
+                        ' sum is the amount the middle rows account for, e.g. 1000 - (900 + 30) =
+                        ' 70.
+                        sum = Val(Balance(3)) - (Val(Balance(0)) + Val(Rq(0)))
+                        Dim objTest As New TestClass
+                        GetAns = objTest.MatchValue(Rq, Rq.Length - 2, sum)
+                        Dim GetAns1(GetAns.Length - 1) As String
+                        ' A first element of "False" means no S/F split came back; the slot is
+                        ' counted as undecided in m.
+                        If GetAns(0) <> "False" Then
+                            k = k + 1
+                            For j = GetAns.Length - 1 To 0 Step -1
+                                ' S rows subtract their request from the running balance; F rows
+                                ' carry the later balance forward unchanged.
+                                If GetAns(j).Equals("S") Then
+                                    If j = GetAns.Length - 1 Then
+                                        GetAns1(j) = Balance(Balance.Length - 1) - Rq(j + 1)
+                                    Else
+                                        GetAns1(j) = GetAns1(j + 1) - Rq(j + 1)
+                                    End If
+                                End If
+                                If GetAns(j).Equals("F") Then
+                                    If j = GetAns.Length - 1 Then
+                                        GetAns1(j) = Balance(j + 2)
+                                    Else
+                                        GetAns1(j) = GetAns1(j + 1)
+
+                                    End If
+                                End If
+                            Next
+
+                            If GetAns.Length - (1).Equals("F") Then
+
+                                e = "Really want to Change this Records Timeout To Failed?" & vbCrLf & vbCrLf
+
+
+                                For j = 0 To GetAns.Length - 1
+                                    If GetAns(j).Equals("F") Then
+
+                                        e = e & AutoNo(j + 1) & " * " & Tid(j + 1) & " * " & Rq(j + 1) & " * " & Remark(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
+
+
+                                    End If
+                                Next
+                            End If
+
+                            If GetAns.Length - (1).Equals("S") Then
+
+
+                                e = e & "Really want to Change this Records Timeout To Success?" & vbCrLf & vbCrLf
+
+                                For j = 0 To GetAns.Length - 1
+                                    If GetAns(j).Equals("S") Then
+
+                                        e = e & AutoNo(j + 1) & " * " & Tid(j + 1) & " * " & Rq(j + 1) & " * " & Remark(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
+
+
+                                    End If
+                                Next
+                            End If
+
+                            For j = GetAns.Length - 1 To 0 Step -1
+                                If GetAns(j).Equals("F") Then
+                                    ObjFunction.CreditDebitWithBalance("Dr", RecoveryToken(j + 1), "Refund", "", Rq(j + 1), Tid(j + 1) & "*" & txns(j + 1) & "*" & Rq(j + 1), AutoNo(j + 1))
+                                    UpdToFailed(GetAns1(j), AutoNo(j + 1), Rq(j + 1), chnl)
+                                Else
+                                    UpdToSuccess(GetAns1(j), AutoNo(j + 1))
+                                End If
+
+
+                            Next
+                        Else
+                            m = m + 1
+
+                        End If
+
+                    End If
+
+
+                End If
+                ' Later passes build their window from total - 1 rows, using this decremented
+                ' value.
+                total = total - 1
+            End If
+        Next
+        ' Every slot counted in Tamount increments exactly one of k or m.
+        e = "Auto Correction done for " & Tamount & " Slots" & vbCrLf & vbCrLf
+        e = e & "Decision Taken on " & k & " out of " & Tamount & vbCrLf & vbCrLf
+        e = e & "Decision Not Taken on " & m & " out of " & Tamount & ""
+        ' Inserting at 0 keeps the latest summary at the top of the channel's log; the key is the
+        ' raw chnll, not the prefixed chnl.
+        txtlog(chnll) = txtlog(chnll).Insert(0, e & vbCrLf)
+        e = ""
+        ' Always returns True, whatever was decided.
+        Return True
+
+    End Function
+
+
+End Class
