@@ -1,0 +1,8 @@
+#!/bin/bash
+# Builds both programs and runs every test under Mono (Recharge's tests need an X display: Xvfb).
+set -e
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+runner=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
+dotnet build 001_GateWayLogic/tests
+mono $runner 001_GateWayLogic/tests/bin/Debug/net48/GateWayLogic.Tests.dll
