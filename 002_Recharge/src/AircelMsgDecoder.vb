@@ -1,10 +1,10 @@
-Class AircelMsgDecoder : Inherits MessageDecoder
+Class AircelMsgDecoder : Implements MessageDecoder
 
     ''' <summary>
     ''' Returns the keyword followed by words picked by position. If a position is missing, the
     ''' exception is swallowed and only the text built so far is returned.
     ''' </summary>
-    Public Function Status(ByVal msg As String)
+    Public Function Status(ByVal msg As String) As Object Implements MessageDecoder.Status
         Dim val As Object = ""
         Try
             If msg.Contains("is successful") Then

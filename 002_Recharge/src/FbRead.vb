@@ -15,7 +15,7 @@ Public Class FbRead
     ''' </summary>
     Public Sub New(ByVal s As String)
         
-        Ping_runStartInfoFb.FileName = "java "
+        Ping_runStartInfoFb.FileName = "java"
         Ping_runStartInfoFb.UseShellExecute = False
         Ping_runStartInfoFb.CreateNoWindow = True
         Ping_runStartInfoFb.Arguments = s

@@ -21,7 +21,7 @@ Public Class FbReadOut
         i = Index
         Dim param As String = FbJarPath & " " & UserName & " " & Password
 
-        ObjRunStarInFoFb(i).FileName = "java "
+        ObjRunStarInFoFb(i).FileName = "java"
         ObjRunStarInFoFb(i).UseShellExecute = False
         ObjRunStarInFoFb(i).CreateNoWindow = True
         ObjRunStarInFoFb(i).Arguments = param

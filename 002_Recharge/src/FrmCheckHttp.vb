@@ -90,7 +90,7 @@ Public Class FrmCheckHttp
             dt = DateTime.Now
 
             txtlog1.Text = result & "-->" & dt
-            txtLog.Text = readstream.ReadToEnd & "-->" & dt
+            txtLog.Text = result & "-->" & dt
             receiveStream.Close()
             readstream.Close()
             response.Close()

@@ -259,7 +259,7 @@ Module MainModule
     Public ObjInboxRecharge As frmInboxRecharge
     Public ObjSimSet As frmSimSetting
     Public ObjSMSSet As frmSMSSetting
-    Public ObjRecharge As frmRecharge
+    Public ObjRecharge As frmUpdateTran
     Public ObjNotify As frmNotify
     Public ObjPendingRechInfo As frmPendingRechInfo
     Public ObjOperator As frmService

@@ -13,7 +13,7 @@ Public Class YahooRead
     ''' </summary>
     Public Sub New(ByVal s As String)
 
-        Ping_runStartInfo.FileName = "java "
+        Ping_runStartInfo.FileName = "java"
         Ping_runStartInfo.UseShellExecute = False
         Ping_runStartInfo.CreateNoWindow = True
         Ping_runStartInfo.Arguments = s

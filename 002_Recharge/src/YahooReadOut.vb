@@ -17,7 +17,7 @@ Public Class YahooReadOut
     Public Sub New(ByVal UserName As String, ByVal Password As String, ByVal Index As Integer)
         i = Index
         Dim cmdstr As String = jarpath & " " & QuoteArg(UserName) & " " & QuoteArg(Password)
-        ObjRunStarInFo(i).FileName = "java "
+        ObjRunStarInFo(i).FileName = "java"
         ObjRunStarInFo(i).UseShellExecute = False
         ObjRunStarInFo(i).CreateNoWindow = True
         ObjRunStarInFo(i).Arguments = cmdstr

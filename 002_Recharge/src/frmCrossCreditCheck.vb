@@ -329,7 +329,7 @@ Public Class frmCrossCreditCheck
     Sub checkrecords()
         dtFromText = txtdtfrom.Text
         ' The "to" date is moved one day on, so a "to" of 18/06/2011 is bound as 19/06/2011.
-        dtToDate = DateAdd(DateInterval.Day, 1, txtdtto.Text)
+        dtToDate = DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))
         dtFromDate = CDate(txtdtfrom.Text)
         ' Both queries keep only successful recharges with no DebitDetail row whose rechargeid
         ' equals their autono among rows created on or after the from date.

@@ -44,6 +44,20 @@ Partial Public Class frmUpdateTran
     Dim dr, dr1 As OleDbDataReader
 
     ''' <summary>
+    ''' Colours the rows whose channel balance and SIM balance disagree, as frmDailyStatement does
+    ''' for its closing balances. Empty cells are left alone.
+    ''' </summary>
+    Private Sub Highlight()
+        For Each row As ListViewItem In lsvinbox.Items
+            ChannelBal = row.SubItems(8).Text
+            SimBal = row.SubItems(9).Text
+            If IsNumeric(ChannelBal) AndAlso IsNumeric(SimBal) AndAlso CDbl(ChannelBal) <> CDbl(SimBal) Then
+                row.BackColor = Color.Firebrick
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
     ''' InitializeComponent has to run before anything else touches a control, because every
     ''' WithEvents field below stays Nothing until it assigns them.
     ''' </summary>

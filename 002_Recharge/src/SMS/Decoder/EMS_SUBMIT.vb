@@ -1,0 +1,12 @@
+Namespace SMS.Decoder
+''' <summary>
+''' SMS-SUBMIT with a user-data header (TP_UDHL, IE), such as one piece of a long message.
+''' </summary>
+Public Class EMS_SUBMIT
+    Inherits SMS_SUBMIT
+
+    Public Sub New(ByVal pdu As String)
+        MyBase.New(pdu)
+    End Sub
+End Class
+End Namespace
