@@ -6,3 +6,5 @@ export MONO_IOMAP=all
 runner=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 dotnet build 001_GateWayLogic/tests
 mono $runner 001_GateWayLogic/tests/bin/Debug/net48/GateWayLogic.Tests.dll
+dotnet build 002_Recharge/tests
+xvfb-run -a mono 002_Recharge/tests/bin/Debug/xunit.console.exe 002_Recharge/tests/bin/Debug/Recharge.Tests.dll -noappdomain

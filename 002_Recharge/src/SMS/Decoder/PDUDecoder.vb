@@ -46,11 +46,11 @@ Public Class PDUDecoder
                     End If
                     result.ReceivedDate = PDU.TP_SCTS
                     ' Only the first information element is read. Characters 5-6 of its data give
-                    ' the total piece count and characters 7-8 the current piece; Mid is 1-based.
+                    ' the total piece count and characters 7-8 the current piece, in hex; Mid is 1-based.
                     If PDU.IE IsNot Nothing Then
                         ie = PDU.IE(0).Data
-                        result.EMSTotolPiece = Mid(ie, 5, 2)
-                        result.EMSCurrentPiece = Mid(ie, 7, 2)
+                        result.EMSTotolPiece = CInt("&H" & Mid(ie, 5, 2))
+                        result.EMSCurrentPiece = CInt("&H" & Mid(ie, 7, 2))
                     End If
                 Case SMSBase.SMSType.SMS_RECEIVED
                     PDU = New SMS_RECEIVED(PDUCode)
@@ -73,8 +73,8 @@ Public Class PDUDecoder
                     If PDU.IE IsNot Nothing Then
                         Dim ie As String
                         ie = PDU.IE(0).Data
-                        result.EMSTotolPiece = Mid(ie, 5, 2)
-                        result.EMSCurrentPiece = Mid(ie, 7, 2)
+                        result.EMSTotolPiece = CInt("&H" & Mid(ie, 5, 2))
+                        result.EMSCurrentPiece = CInt("&H" & Mid(ie, 7, 2))
                     End If
 
                 Case SMSBase.SMSType.SMS_SUBMIT

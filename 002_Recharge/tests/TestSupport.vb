@@ -1,0 +1,74 @@
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts the program's main window once, on a new database, as the program itself starts, and
+''' answers the message boxes the screens show.
+''' </summary>
+Module TestSupport
+    ''' <summary>The text of every message box shown since the last Answered call.</summary>
+    Public Shown As New List(Of String)
+    Private WithEvents Closer As Timer
+
+    Public Function Main() As frmMain
+        If MainForm Is Nothing Then
+            IO.File.Delete(Application.StartupPath & "/data/RechargeData.accdb")
+            Closer = New Timer With {.Interval = 100, .Enabled = True}
+            Dim f As New frmMain
+            f.Show()
+            Application.DoEvents()
+        End If
+        Return MainForm
+    End Function
+
+    Private Sub Closer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Closer.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If f.GetType().Name = "MessageBoxForm" Then
+                Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Shown.Add(If(text Is Nothing, f.Text, CStr(text.GetValue(f))))
+                f.Close()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Returns and forgets the message boxes shown so far.</summary>
+    Public Function Answered() As String
+        Dim s = String.Join(" | ", Shown)
+        Shown.Clear()
+        Return s
+    End Function
+
+    ''' <summary>
+    ''' A command of the program's own OleDb on its connection (reached late-bound: the framework's
+    ''' OleDb types of the same names are visible here too).
+    ''' </summary>
+    Private Function Command(ByVal sql As String, ByVal values() As Object) As Object
+        Dim cmd As Object = Activator.CreateInstance(con.GetType().Assembly.GetType("System.Data.OleDb.OleDbCommand"), sql, con)
+        For Each v In values
+            cmd.Parameters.AddWithValue("?", v)
+        Next
+        Return cmd
+    End Function
+
+    ''' <summary>Runs SQL with ? values on the program's connection.</summary>
+    Public Sub Exec(ByVal sql As String, ByVal ParamArray values() As Object)
+        Command(sql, values).ExecuteNonQuery()
+    End Sub
+
+    Public Function Scalar(ByVal sql As String, ByVal ParamArray values() As Object) As Object
+        Return Command(sql, values).ExecuteScalar()
+    End Function
+
+    ''' <summary>Calls a form's private member, such as an event handler, by name.</summary>
+    Public Function Invoke(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Dim m = target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
+        Return m.Invoke(target, args)
+    End Function
+
+    ''' <summary>Clicks a handler-style member (sender, EventArgs) by name.</summary>
+    Public Sub Click(ByVal target As Object, ByVal name As String)
+        Invoke(target, name, Nothing, EventArgs.Empty)
+        Application.DoEvents()
+    End Sub
+End Module
