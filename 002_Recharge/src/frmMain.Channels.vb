@@ -225,7 +225,7 @@ Partial Public Class frmMain
         ComPort(i).DiscardInBuffer()
         ComPort(i).Write(cmd & vbCr)
         Dim till As Date = Now.AddSeconds(10)
-        Do Until Text.RegularExpressions.Regex.IsMatch(reply, "(^|\n)(OK|ERROR|\+CM[SE] ERROR.*)\r\n$") Or Now > till
+        Do Until System.Text.RegularExpressions.Regex.IsMatch(reply, "(^|\n)(OK|ERROR|\+CM[SE] ERROR.*)\r\n$") Or Now > till
             Thread.Sleep(100)
             reply &= ComPort(i).ReadExisting()
         Loop

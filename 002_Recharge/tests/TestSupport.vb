@@ -57,7 +57,9 @@ Module TestSupport
     End Sub
 
     Public Function Scalar(ByVal sql As String, ByVal ParamArray values() As Object) As Object
-        Return Command(sql, values).ExecuteScalar()
+        Dim dr = Command(sql, values).ExecuteReader()
+        Scalar = If(dr.Read(), dr(0), Nothing)
+        dr.Close()
     End Function
 
     ''' <summary>Calls a form's private member, such as an event handler, by name.</summary>

@@ -53,16 +53,18 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Public Sub Close()
-            If db IsNot Nothing Then db.Close()
-            db = Nothing
+            SyncLock Me
+                If db IsNot Nothing Then db.Close()
+                db = Nothing
+            End SyncLock
         End Sub
 
         ' Runs one statement at a time on this connection. A query's rows are all read at once, so its
         ' reader may stay open while other commands run, as Access allowed.
         Friend Function Run(sql As String, parameters As List(Of OleDbParameter), isQuery As Boolean) As Object
-            If db Is Nothing Then Throw New InvalidOperationException("The connection's current state is closed.")
             Dim jet As New JetSql(sql, tables, dateColumns)
             SyncLock Me
+                If db Is Nothing Then Throw New InvalidOperationException("The connection's current state is closed.")
                 Using cmd As New SqliteCommand(jet.Text, db)
                     For Each v In jet.Bind(parameters)
                         cmd.Parameters.Add(New SqliteParameter() With {.Value = v})

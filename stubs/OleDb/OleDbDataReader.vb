@@ -6,11 +6,13 @@ Namespace Global.System.Data.OleDb
 
     Public Class OleDbDataReader
         Private ReadOnly names As String()
+        Private ReadOnly types As Type()
         Private ReadOnly rows As New List(Of Object())
         Private row As Integer = -1
 
         Friend Sub New(r As SqliteDataReader)
             names = Enumerable.Range(0, r.FieldCount).Select(Function(i) r.GetName(i)).ToArray()
+            types = Enumerable.Range(0, r.FieldCount).Select(Function(i) If(r.GetFieldType(i) Is GetType(Long), GetType(Integer), r.GetFieldType(i))).ToArray()
             While r.Read()
                 Dim values(names.Length - 1) As Object
                 For i = 0 To values.Length - 1
@@ -78,18 +80,18 @@ Namespace Global.System.Data.OleDb
             rows.Clear()
         End Sub
 
-        ' Adds the columns (when the table has none) and the rows to a DataTable. A column whose values
-        ' are not all of one type is an Object column.
+        ' Adds the columns (when the table has none) and the rows to a DataTable. A column takes the type
+        ' of its values, or the column's declared type when it has none, or Object when they differ.
         Friend Function Fill(table As DataTable) As Integer
             If table.Columns.Count = 0 Then
                 For i = 0 To names.Length - 1
                     Dim c = i
-                    Dim types = rows.Where(Function(v) Not TypeOf v(c) Is DBNull).Select(Function(v) v(c).GetType()).Distinct().ToList()
+                    Dim found = rows.Where(Function(v) Not TypeOf v(c) Is DBNull).Select(Function(v) v(c).GetType()).Distinct().ToList()
                     Dim name = names(i)
                     While table.Columns.Contains(name)
                         name &= "1"
                     End While
-                    table.Columns.Add(name, If(types.Count = 1, types(0), GetType(Object)))
+                    table.Columns.Add(name, If(found.Count = 1, found(0), If(found.Count = 0, types(i), GetType(Object))))
                 Next
             End If
             For Each values In rows
