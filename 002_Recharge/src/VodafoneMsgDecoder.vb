@@ -64,6 +64,7 @@ Class VodafoneMsgDecoder
                 Dim b() As String = msg.Split(New Char() {" "c})
                 b(5) = b(5).Replace(",", "")
                 b(5) = b(5).Substring(0, b(5).Length - 1)
+                rs += " " + b(5)
             Else
                 Dim obj As New frmFunction
                 rs += obj.ChckDictionary("vodafone", msg)
