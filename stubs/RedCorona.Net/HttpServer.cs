@@ -25,8 +25,7 @@ namespace RedCorona.Net
 
         public void Start()
         {
-            // A restart on the same port must not wait for the old connections' TIME_WAIT.
-            listener.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, true);
+            // No ReuseAddress: on Mono it adds SO_REUSEPORT, so a second listener could share the port.
             listener.Start();
             new Thread(Listen) { IsBackground = true, Name = "HttpServer" }.Start();
         }
