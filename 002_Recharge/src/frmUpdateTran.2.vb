@@ -69,6 +69,7 @@ Partial Public Class frmUpdateTran
         FillStatus()
 
         ObjFunction = New frmFunction
+        TimerRechargeInfo.Start()
     End Sub
 
     Private Sub CreateColumn(ByVal s As String, ByVal w As Integer)

@@ -79,8 +79,8 @@ Partial Public Class frmUpdateTran
         ' The filters are reset only when the panel opens. A click while it is already shown keeps
         ' the current entries.
         If Panel1.Visible = False Then
-            dtpfrom.Text = Now
-            dtpto.Text = Now
+            dtpfrom.Value = Now
+            dtpto.Value = Now
             txtdtfrom.Clear()
             txtdtto.Clear()
             cmbsertype.Text = ""
@@ -179,10 +179,12 @@ Partial Public Class frmUpdateTran
             End If
             query = query & " sertype = '" & SqlText(cmbsertype.Text) & "' "
             expquery = expquery & " sertype = '" & SqlText(cmbsertype.Text) & "' "
+            flag = True
         End If
-        ' Every search is limited to the current channel and sorted newest first.
-        query = query & " and channel = '" & recharge_info_channel_no & "' order by autono  desc"
-        expquery = expquery & " and channel = '" & recharge_info_channel_no & "'  order by autono  desc"
+        ' Every search is limited to the current channel and sorted newest first; the channel is the
+        ' only condition when no filter applies (one date alone, or only "---All---").
+        query = query & If(flag, " and", "") & " channel = '" & recharge_info_channel_no & "' order by autono  desc"
+        expquery = expquery & If(flag, " and", "") & " channel = '" & recharge_info_channel_no & "'  order by autono  desc"
         ReadFolder()
         Panel1.Hide()
     End Sub
@@ -202,8 +204,8 @@ Partial Public Class frmUpdateTran
     End Sub
 
     Private Sub cmdreset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdreset.Click
-        dtpfrom.Text = Now
-        dtpto.Text = Now
+        dtpfrom.Value = Now
+        dtpto.Value = Now
         txtdtfrom.Clear()
         txtdtto.Clear()
         cmbsertype.Text = ""
@@ -211,14 +213,14 @@ Partial Public Class frmUpdateTran
         txtdtfrom.Focus()
     End Sub
 
-    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp
-        ' The text box is filled only when the picker's drop-down closes. Text typed directly is
-        ' passed to CDate as it stands when searching.
-        txtdtfrom.Text = dtpfrom.Text
+    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp, dtpfrom.ValueChanged
+        ' The text box is filled when a date is picked (Mono's picker raises ValueChanged but never
+        ' CloseUp). Text typed directly is passed to CDate as it stands when searching.
+        txtdtfrom.Text = dtpfrom.Value.ToShortDateString
     End Sub
 
-    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp
-        txtdtto.Text = dtpto.Text
+    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp, dtpto.ValueChanged
+        txtdtto.Text = dtpto.Value.ToShortDateString
     End Sub
 
     Private Sub btnPending_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPending.Click

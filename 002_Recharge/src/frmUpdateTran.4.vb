@@ -40,7 +40,7 @@ Partial Public Class frmUpdateTran
                     ' to 10, with index 0 the newest.
                     com1 = New OleDbCommand("select top 5 * from [Select top " & TotalCnt & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & chnl & "' and CurTime between #" & FTime & "# and #" & MinTime & "# order by autono ; ]. as t1 where Channel='" & chnl & "' order by autono desc", con)
                 Else
-                    com1 = New OleDbCommand("select top 5 * from [Select top " & TotalCnt - 1 & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & chnl & "' and CurTime between #" & FTime & "# and #" & MinTime & "# order by autono ; ]. as t1 where Channel='" & chnl & "' order by autono desc", con)
+                    com1 = New OleDbCommand("select top 5 * from [Select top " & TotalCnt & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & chnl & "' and CurTime between #" & FTime & "# and #" & MinTime & "# order by autono ; ]. as t1 where Channel='" & chnl & "' order by autono desc", con)
                 End If
                 dr1 = com1.ExecuteReader
                 Dim b As Integer = 0
@@ -191,5 +191,26 @@ Partial Public Class frmUpdateTran
 
     Private Sub btnAuto4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAuto4.Click
         DynamicDisplay(recharge_info_channel_no, 3)
+    End Sub
+
+    Private Sub btnAuto5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAuto5.Click
+        DynamicDisplay(recharge_info_channel_no, 4)
+    End Sub
+
+    ''' <summary>
+    ''' Every AutoCorrectBalTimer ticks, runs the unattended scans for this form's channel number over
+    ''' the rows since their previous run (FTime to MinTime), and reloads the list when a row changed.
+    ''' </summary>
+    Private Sub TimerRechargeInfo_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerRechargeInfo.Tick
+        GetAutoCorrectBalTimer += 1
+        If GetAutoCorrectBalTimer < AutoCorrectBalTimer Then Exit Sub
+        GetAutoCorrectBalTimer = 0
+        MinTime = Now
+        Corrected = False
+        AutoCorrect2(Mid(recharge_info_channel_no, 8))
+        AutoCorrect3(Mid(recharge_info_channel_no, 8))
+        AutoCorrect4(Mid(recharge_info_channel_no, 8))
+        FTime = MinTime
+        If Corrected Then ReadFolder()
     End Sub
 End Class

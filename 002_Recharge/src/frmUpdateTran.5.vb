@@ -50,7 +50,7 @@ Partial Public Class frmUpdateTran
                     ' and index 3 the oldest.
                     com1 = New OleDbCommand("select top " & (limit + 1) & " * from [Select top " & (cnt) & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & sqlChnl & "' order by autono ; ]. as t1 where Channel='" & sqlChnl & "' order by autono desc", con)
                 Else
-                    com1 = New OleDbCommand("select top " & (limit + 1) & " * from [Select top " & (cnt - 1) & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & sqlChnl & "' order by autono ; ]. as t1 where Channel='" & sqlChnl & "' order by autono desc", con)
+                    com1 = New OleDbCommand("select top " & (limit + 1) & " * from [Select top " & (cnt) & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & sqlChnl & "' order by autono ; ]. as t1 where Channel='" & sqlChnl & "' order by autono desc", con)
                 End If
                 dr1 = com1.ExecuteReader
                 Dim p As Integer = 0
@@ -210,4 +210,7 @@ Partial Public Class frmUpdateTran
 
     End Function
 
+    Private Sub btnSyn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSyn.Click
+        Display4(recharge_info_channel_no)
+    End Sub
 End Class

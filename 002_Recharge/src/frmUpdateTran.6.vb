@@ -42,7 +42,7 @@ Partial Public Class frmUpdateTran
                     ' and index 5 the oldest.
                     com1 = New OleDbCommand("select top 6 * from [Select top " & cnt & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & Replace(chnl, "'", "''") & "' order by autono ; ]. as t1 where Channel='" & Replace(chnl, "'", "''") & "' order by autono desc", con)
                 Else
-                    com1 = New OleDbCommand("select top 6 * from [Select top " & cnt - 1 & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "'  and  Channel='" & Replace(chnl, "'", "''") & "' order by autono ; ]. as t1 where Channel='" & Replace(chnl, "'", "''") & "' order by autono desc", con)
+                    com1 = New OleDbCommand("select top 6 * from [Select top " & cnt & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "'  and  Channel='" & Replace(chnl, "'", "''") & "' order by autono ; ]. as t1 where Channel='" & Replace(chnl, "'", "''") & "' order by autono desc", con)
                 End If
 
                 dr1 = com1.ExecuteReader

@@ -48,7 +48,7 @@ Partial Public Class frmUpdateTran
                     ' oldest.
                     com1 = New OleDbCommand("select top 6 * from [Select top " & abcd & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now().Date & "' and  Channel=? and CurTime between #" + FTime + "# and #" + MinTime + "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
                 Else
-                    com1 = New OleDbCommand("select top 6 * from [Select top " & abcd - 1 & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now().Date & "'  and  Channel=? and CurTime between #" + FTime + "# and #" + MinTime + "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
+                    com1 = New OleDbCommand("select top 6 * from [Select top " & abcd & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now().Date & "'  and  Channel=? and CurTime between #" + FTime + "# and #" + MinTime + "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
                 End If
                 ' The inner and outer query each have one ? placeholder, and both are bound to the
                 ' channel in this order.
@@ -225,6 +225,7 @@ Partial Public Class frmUpdateTran
         ' An exception skips the remaining statements and its stack trace is prepended to
         ' ErrorLogTab. True is still returned, so callers cannot tell success from failure.
         Try
+            Corrected = True
             com = New OleDbCommand("update rechargetable set Status='Success',SimBalance=? where AutoNo=?", con)
             com.Parameters.AddWithValue("@SimBalance", UpdSimbalance)
             com.Parameters.AddWithValue("@AutoNo", AutoNo)
@@ -240,6 +241,7 @@ Partial Public Class frmUpdateTran
     End Function
     Public Function UpdToFailed(ByVal UpdSimbalance As String, ByVal AutoNo As String, ByVal Amnt As String, ByVal chnl As String) As Object
         Try
+            Corrected = True
             com = New OleDbCommand("update rechargetable set Status='Failed',SimBalance=? where AutoNo=?", con)
             com.Parameters.AddWithValue("@SimBalance", UpdSimbalance)
             com.Parameters.AddWithValue("@AutoNo", AutoNo)

@@ -45,7 +45,7 @@ Partial Public Class frmUpdateTran
                     ' newest row and index my the oldest.
                     com1 = New OleDbCommand("select top " & my + 1 & " * from [Select top " & no & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & sqlChnl & "' order by autono ; ]. as t1 where Channel='" & sqlChnl & "' order by autono desc", con)
                 Else
-                    com1 = New OleDbCommand("select top " & my + 1 & " * from [Select top " & no - 1 & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & sqlChnl & "' order by autono ; ]. as t1 where Channel='" & sqlChnl & "' order by autono desc", con)
+                    com1 = New OleDbCommand("select top " & my + 1 & " * from [Select top " & no & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & sqlChnl & "' order by autono ; ]. as t1 where Channel='" & sqlChnl & "' order by autono desc", con)
                 End If
 
                 dr1 = com1.ExecuteReader
@@ -109,7 +109,7 @@ Partial Public Class frmUpdateTran
                             Bal += 1
                         End If
 
-                    ElseIf (dbCBalance(3) = Val(dbCBalance(0)) + Val(bals(0))) Then
+                    ElseIf (dbCBalance(my) = Val(dbCBalance(0)) + Val(bals(0))) Then
                         ReDim slots(my - 2)
                         For j = slots.Length - 1 To 0 Step -1
                             If j = slots.Length - 1 Then
@@ -144,8 +144,8 @@ Partial Public Class frmUpdateTran
                         End If
 
                     Else
-                        '---- Calculated Difference between 4th Balance - First Balance +First Amount
-                        sum = Val(dbCBalance(3)) - (Val(dbCBalance(0)) + Val(bals(0)))
+                        '---- Calculated Difference between last Balance - First Balance +First Amount
+                        sum = Val(dbCBalance(my)) - (Val(dbCBalance(0)) + Val(bals(0)))
 
                         '---- Used To find sequence of failed and success transactions
                         Dim pbj As New TestClass

@@ -91,7 +91,7 @@ Partial Public Class frmUpdateTran
     Private Sub TimeOutToFailWidOutNotification(ByVal autoo As Integer, ByVal chnnl As String, ByVal amount As Integer, ByVal user As String, ByVal mob As String, ByVal service As String)
         Try
             ' "Dr" is passed on the refund paths and "Cr" on the charge path.
-            ObjFunction.CreditDebitWithBalance("Dr", user, "Refund", "", amount, mob & "*" & amount & "" & service, autoo)
+            ObjFunction.CreditDebitWithBalance("Dr", user, "Refund", "", amount, mob & "*" & amount & "*" & service, autoo)
             com = CreateParamCommand("update ChannelBalance set Balance = Balance + " & amount & " where ChannelId = ?", chnnl)
             com.ExecuteNonQuery()
             ' The status change is limited to the row that matches both the channel and the

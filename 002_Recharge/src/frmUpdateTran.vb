@@ -40,6 +40,8 @@ Partial Public Class frmUpdateTran
     Dim ans As String
     Dim GetAns() As String
     Dim RepDelete As Boolean
+    ''' <summary>Set when UpdToSuccess or UpdToFailed changed a row.</summary>
+    Dim Corrected As Boolean
     Dim com, com1 As OleDbCommand
     Dim dr, dr1 As OleDbDataReader
 

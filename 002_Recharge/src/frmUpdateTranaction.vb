@@ -60,7 +60,7 @@ Partial Public Class frmUpdateTran
                     ' and index 3 the oldest.
                     com1 = New OleDbCommand("select top " & doubt + 1 & " * from [Select top " & total & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel=? and CurTime between #" & FTime & "# and #" & MinTime & "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
                 Else
-                    com1 = New OleDbCommand("select top " & doubt + 1 & " * from [Select top " & total - 1 & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel=? and CurTime between #" & FTime & "# and #" & MinTime & "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
+                    com1 = New OleDbCommand("select top " & doubt + 1 & " * from [Select top " & total & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel=? and CurTime between #" & FTime & "# and #" & MinTime & "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
                 End If
                 ' OLE DB parameters are positional: the first value fills the inner Channel=? and
                 ' the second the outer one, so this order must match the SQL.
@@ -214,8 +214,7 @@ Partial Public Class frmUpdateTran
 
 
                 End If
-                ' Later passes build their window from total - 1 rows, using this decremented
-                ' value.
+                ' Later passes build their window from this decremented total, one row older.
                 total = total - 1
             End If
         Next

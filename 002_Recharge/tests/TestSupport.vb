@@ -10,6 +10,8 @@ Module TestSupport
     ''' <summary>The text of every message box shown since the last Answered call.</summary>
     Public Shown As New List(Of String)
     Private WithEvents Closer As Timer
+    ''' <summary>While True, a message box with a Yes button is answered Yes, as the operator does.</summary>
+    Public AnswerYes As Boolean
 
     Public Function Main() As frmMain
         If MainForm Is Nothing Then
@@ -24,10 +26,10 @@ Module TestSupport
 
     Private Sub Closer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Closer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If f.GetType().Name = "MessageBoxForm" Then
+            If f.GetType().Name = "MessageBoxForm" AndAlso f.DialogResult = DialogResult.None Then
                 Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 Shown.Add(If(text Is Nothing, f.Text, CStr(text.GetValue(f))))
-                f.Close()
+                If AnswerYes AndAlso f.Controls.OfType(Of Button)().Any(Function(b) b.Text.Contains("Yes")) Then f.DialogResult = DialogResult.Yes Else f.Close()
             End If
         Next
     End Sub
