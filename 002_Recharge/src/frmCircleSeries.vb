@@ -38,6 +38,7 @@ Public Class frmCircleSeries
             da.Fill(dt)
             lblcount.Text = dt.Rows.Count & " Records"
             dgsim.DataSource = dt
+            dgsim.Enabled = dt.Rows.Count > 0 ' Mono's read-only grid throws when an empty grid takes focus
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try

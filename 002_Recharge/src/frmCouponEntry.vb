@@ -69,6 +69,7 @@ Public Class frmCouponEntry
             da.Fill(dt)
             lblcount.Text = dt.Rows.Count & " Records"
             dgsim.DataSource = dt
+            dgsim.Enabled = dt.Rows.Count > 0 ' Mono's read-only grid throws when an empty grid takes focus
             da = New OleDb.OleDbDataAdapter("select Service from GlobalService", con)
             da.Fill(dt1)
             cmbsimapp.DataSource = dt1
@@ -229,6 +230,7 @@ Public Class frmCouponEntry
     End Sub
     Private Sub cmbImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbImport.Click
         Panel1.Show()
+        Panel1.BringToFront() ' Mono would leave a panel first shown late under later controls
     End Sub
 
     Private Sub cmdbrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdbrowse.Click
@@ -286,8 +288,8 @@ Public Class frmCouponEntry
             Try
                 Dim xlApp As New Excel.ApplicationClass    '' create a new applicaton instance
                 Dim xlBook As Excel.Workbook = xlApp.Workbooks.Open(str)    ''open a selected  filepath e.a 'C:\Temp\Meter.xlsx'
-                ' The workbook must have a sheet named Sheet1.
-                Dim xlSheet1 As Excel.Worksheet = xlBook.Worksheets("Sheet1") ''submit a sheet name
+                ' A workbook must have a sheet named Sheet1; a text file's only sheet is named after the file.
+                Dim xlSheet1 As Excel.Worksheet = If(stype = "Text", xlBook.ActiveSheet, xlBook.Worksheets("Sheet1")) ''submit a sheet name
                 Dim valueRange As Excel.Range = xlSheet1.UsedRange
                 If valueRange.Columns.Count > 0 Then
                     If valueRange.Rows.Count > 0 Then
@@ -343,5 +345,6 @@ Public Class frmCouponEntry
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Panel2.Visible = True
+        Panel2.BringToFront() ' Mono would leave a panel first shown late under later controls
     End Sub
 End Class

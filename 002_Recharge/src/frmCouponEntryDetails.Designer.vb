@@ -283,7 +283,7 @@ Partial Class frmCouponEntryDetails
         'cmbsertype
         '
         Me.cmbsertype.FormattingEnabled = True
-        Me.cmbsertype.Items.AddRange(New Object() {"Rr", "Stv", "Post Paid", "Bill Pay"})
+        Me.cmbsertype.Items.AddRange(New Object() {"Rr", "Stv", "PP", "Bp"})
         Me.cmbsertype.Location = New System.Drawing.Point(161, 73)
         Me.cmbsertype.Name = "cmbsertype"
         Me.cmbsertype.Size = New System.Drawing.Size(159, 21)

@@ -224,8 +224,8 @@ Public Class frmCouponEntryDetails
 
     Private Sub serachtool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles serachtool.Click
         If Panel1.Visible = False Then
-            dtpfrom.Text = Now
-            dtpto.Text = Now
+            dtpfrom.Value = Now
+            dtpto.Value = Now
             txtdtfrom.Clear()
             txtdtto.Clear()
             txtVno.Clear()
@@ -234,6 +234,7 @@ Public Class frmCouponEntryDetails
             cmbStatus.Text = ""
             txtdtfrom.Focus()
             Panel1.Show()
+            Panel1.BringToFront() ' Mono would leave a panel first shown late under later controls
         End If
     End Sub
 
@@ -291,6 +292,8 @@ Public Class frmCouponEntryDetails
             query = query & " type = '" & Replace(cmbsertype.Text, "'", "''") & "' "
             expquery = expquery & " type = '" & Replace(cmbsertype.Text, "'", "''") & "' "
         End If
+        ' "---All---" alone adds no condition, so every coupon is listed.
+        If query.EndsWith("where") Then query = "select * from CouponEntry "
         query = query & "order by autono  desc"
         expquery = expquery & "order by autono  desc"
 
@@ -299,8 +302,8 @@ Public Class frmCouponEntryDetails
     End Sub
 
     Private Sub cmdreset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdreset.Click
-        dtpfrom.Text = Now
-        dtpto.Text = Now
+        dtpfrom.Value = Now
+        dtpto.Value = Now
         txtdtfrom.Clear()
         txtdtto.Clear()
         txtVno.Clear()
@@ -415,12 +418,12 @@ Public Class frmCouponEntryDetails
         End Try
 
     End Sub
-    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp
-        txtdtfrom.Text = dtpfrom.Text
+    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp, dtpfrom.ValueChanged
+        txtdtfrom.Text = dtpfrom.Value.ToShortDateString
     End Sub
 
-    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp
-        txtdtto.Text = dtpto.Text
+    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp, dtpto.ValueChanged
+        txtdtto.Text = dtpto.Value.ToShortDateString
     End Sub
 
     Private Sub chkall_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkall.CheckedChanged

@@ -24,11 +24,12 @@ Public Class frmCrossCreditCheck
 
 
     ''' <summary>
-    ''' Only the pickers are set here. The text boxes the query reads are not.
+    ''' The pickers are set to today here, and through their handlers so are the text boxes the
+    ''' query reads.
     ''' </summary>
     Private Sub frmCrossCreditCheck_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        DateTimePicker1.Text = Now
-        DateTimePicker2.Text = Now
+        DateTimePicker1.Value = Now
+        DateTimePicker2.Value = Now
     End Sub
     Private Sub CreateColumn(ByVal s As String, ByVal w As Integer)
         col = New ColumnHeader
@@ -306,15 +307,15 @@ Public Class frmCrossCreditCheck
     End Sub
 
     ''' <summary>
-    ''' DateTimePicker1 feeds the "to" box and DateTimePicker2 the "from" box. The boxes are filled
-    ''' only on CloseUp, so they stay empty until a date is picked.
+    ''' DateTimePicker1 feeds the "to" box and DateTimePicker2 the "from" box, whenever a picker's
+    ''' date changes (Mono's picker raises ValueChanged but never CloseUp).
     ''' </summary>
-    Private Sub DateTimePicker1_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles DateTimePicker1.CloseUp
-        txtdtto.Text = DateTimePicker1.Text
+    Private Sub DateTimePicker1_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles DateTimePicker1.CloseUp, DateTimePicker1.ValueChanged
+        txtdtto.Text = DateTimePicker1.Value.ToShortDateString
     End Sub
 
-    Private Sub DateTimePicker2_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles DateTimePicker2.CloseUp
-        txtdtfrom.Text = DateTimePicker2.Text
+    Private Sub DateTimePicker2_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles DateTimePicker2.CloseUp, DateTimePicker2.ValueChanged
+        txtdtfrom.Text = DateTimePicker2.Value.ToShortDateString
     End Sub
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Panel3.Visible = False
@@ -323,8 +324,8 @@ Public Class frmCrossCreditCheck
 
     Private Sub serachtool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles serachtool.Click
         Panel3.Visible = True
-        DateTimePicker1.Text = Now
-        DateTimePicker2.Text = Now
+        DateTimePicker1.Value = Now
+        DateTimePicker2.Value = Now
     End Sub
     Sub checkrecords()
         dtFromText = txtdtfrom.Text

@@ -19,10 +19,10 @@ Public Class frmCrossDebitCheck
 
     Private Sub frmCrossDebitCheck_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' Only the pickers get today's date. The text boxes that the queries read stay empty until
-        ' a date is picked.
-        dtpfrom.Text = Now
-        dtpto.Text = Now
+        ' The pickers get today's date, and through their handlers so do the text boxes that the
+        ' queries read.
+        dtpfrom.Value = Now
+        dtpto.Value = Now
 
     End Sub
 
@@ -248,12 +248,12 @@ Public Class frmCrossDebitCheck
         Panel1.Visible = False
     End Sub
 
-    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp
-        txtdtfrom.Text = dtpfrom.Text
+    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp, dtpfrom.ValueChanged
+        txtdtfrom.Text = dtpfrom.Value.ToShortDateString
     End Sub
 
-    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp
-        txtdtto.Text = dtpto.Text
+    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp, dtpto.ValueChanged
+        txtdtto.Text = dtpto.Value.ToShortDateString
     End Sub
 
     Private Sub counttool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles counttool.Click
@@ -327,8 +327,8 @@ Public Class frmCrossDebitCheck
         ' label.
         com1 = New OleDb.OleDbCommand("select sum([Amount]) as amnt from (select * from rechargetable where status='Failed' and Format (CurTime, 'Short Date') between ? and ? and autono not in (select RechargeId from CreditDetail) and autono in (select rechargeid from debitdetail) order by autono desc)", con)
         ' OLE DB parameters bind by position, so the from date must be added before the to date.
-        ' Both text boxes must hold text CDate can parse, and they are filled only when a picker's
-        ' calendar closes.
+        ' Both text boxes must hold text CDate can parse; a picker fills its box when its date
+        ' changes.
         com1.Parameters.AddWithValue("?", CDate(txtdtfrom.Text))
         ' The upper bound is one day past the chosen end date. For example, a to date of 20/06
         ' passes 21/06.
@@ -342,7 +342,7 @@ Public Class frmCrossDebitCheck
     End Sub
     Private Sub serachtool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles serachtool.Click
         Panel1.Visible = True
-        dtpfrom.Text = Now
-        dtpto.Text = Now
+        dtpfrom.Value = Now
+        dtpto.Value = Now
     End Sub
 End Class

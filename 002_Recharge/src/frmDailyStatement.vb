@@ -138,20 +138,21 @@ Public Class frmDailyStatement
 
     Private Sub serachtool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles serachtool.Click
         If Panel1.Visible = False Then
-            dtpfrom.Text = Now
-            dtpto.Text = Now
+            dtpfrom.Value = Now
+            dtpto.Value = Now
             txtdtfrom.Clear()
             txtdtto.Clear()
             txtuname.Clear()
             txtmobile.Clear()
             txtdtfrom.Focus()
             Panel1.Show()
+            Panel1.BringToFront() ' Mono would leave a panel first shown late under later controls
         End If
     End Sub
 
 
     Private Sub cmdsearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdsearch.Click
-        If txtdtfrom.Text = "" And txtdtto.Text = "" Then
+        If txtdtfrom.Text = "" Or txtdtto.Text = "" Then
             MsgBox("Enter Date to Search.", MsgBoxStyle.OkOnly, "Enter Details")
         Else
             flag = False
@@ -165,12 +166,12 @@ Public Class frmDailyStatement
         End If
     End Sub
 
-    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp
-        txtdtfrom.Text = dtpfrom.Text
+    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp, dtpfrom.ValueChanged
+        txtdtfrom.Text = dtpfrom.Value.ToShortDateString
     End Sub
 
-    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp
-        txtdtto.Text = dtpto.Text
+    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp, dtpto.ValueChanged
+        txtdtto.Text = dtpto.Value.ToShortDateString
     End Sub
 
     Private Sub txtmobile_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtmobile.Leave
@@ -186,8 +187,8 @@ Public Class frmDailyStatement
         SrchClear()
     End Sub
     Public Sub SrchClear()
-        dtpfrom.Text = Now
-        dtpto.Text = Now
+        dtpfrom.Value = Now
+        dtpto.Value = Now
         txtdtfrom.Clear()
         txtdtto.Clear()
         txtmobile.Clear()
@@ -233,7 +234,7 @@ Public Class frmDailyStatement
 
     Private Sub WriteText()
         Dim sw As New IO.StreamWriter(filename)
-        sw.WriteLine("Date/Time,Remark,PaymentBy,Debit,Credit,Balance,Type,Against,RechargeId")
+        sw.WriteLine("Date,Opening Balance,ReCharge(-),PaymentIn(+),PaymentOut(-),RevertIn(+),RevertOut(-),RefundIn(+),RefundOut(-),Closing Balance,Actual Closing Balance")
         com = New OleDb.OleDbCommand(query, con)
         dr = com.ExecuteReader()
         Do While dr.Read()

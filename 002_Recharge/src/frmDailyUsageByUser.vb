@@ -138,19 +138,20 @@ Public Class frmDailyUsageByUser
     End Sub
     Private Sub serachtool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles serachtool.Click
         If Panel1.Visible = False Then
-            dtpfrom.Text = Now
-            dtpto.Text = Now
+            dtpfrom.Value = Now
+            dtpto.Value = Now
             txtdtfrom.Clear()
             txtdtto.Clear()
             txtuname.Clear()
             txtdtfrom.Focus()
             Panel1.Show()
+            Panel1.BringToFront() ' Mono would leave a panel first shown late under later controls
         End If
     End Sub
 
     Private Sub cmdsearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdsearch.Click
-        ' A search is refused only when both date boxes are empty.
-        If txtdtfrom.Text = "" And txtdtto.Text = "" Then
+        ' A search is refused unless both date boxes are filled.
+        If txtdtfrom.Text = "" Or txtdtto.Text = "" Then
             MsgBox("Enter Date to Search.", , "Enter Details")
             Exit Sub
         Else
@@ -182,8 +183,8 @@ Public Class frmDailyUsageByUser
     End Sub
 
     Sub SrchClear()
-        dtpfrom.Text = Now
-        dtpto.Text = Now
+        dtpfrom.Value = Now
+        dtpto.Value = Now
         txtdtfrom.Clear()
         txtdtto.Clear()
         txtuname.Clear()
@@ -198,14 +199,14 @@ Public Class frmDailyUsageByUser
         Panel1.Visible = False
     End Sub
 
-    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp
+    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp, dtpfrom.ValueChanged
         ' The picker is only wide enough for its drop-down button. The text box holds the value
         ' that the search actually reads.
-        txtdtfrom.Text = dtpfrom.Text
+        txtdtfrom.Text = dtpfrom.Value.ToShortDateString
     End Sub
 
-    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp
-        txtdtto.Text = dtpto.Text
+    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp, dtpto.ValueChanged
+        txtdtto.Text = dtpto.Value.ToShortDateString
     End Sub
 
     Private Sub canceltool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles canceltool.Click

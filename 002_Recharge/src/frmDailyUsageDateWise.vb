@@ -160,19 +160,20 @@ Public Class frmDailyUsageDateWise
 
     Private Sub serachtool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles serachtool.Click
         If Panel1.Visible = False Then
-            dtpfrom.Text = Now
-            dtpto.Text = Now
+            dtpfrom.Value = Now
+            dtpto.Value = Now
             txtdtfrom.Clear()
             txtdtto.Clear()
             txtuname.Clear()
             txtdtfrom.Focus()
             Panel1.Show()
+            Panel1.BringToFront() ' Mono would leave a panel first shown late under later controls
         End If
     End Sub
 
     Private Sub cmdsearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdsearch.Click
         ' Only the text boxes are checked and used. The pickers reach the search only through
-        ' their CloseUp handlers.
+        ' their CloseUp/ValueChanged handlers.
         If Not IsDate(txtdtfrom.Text) Or Not IsDate(txtdtto.Text) Then
             MsgBox("Enter Date to Search.", , "Enter Details")
             Exit Sub
@@ -205,8 +206,8 @@ Public Class frmDailyUsageDateWise
 
 
     Sub SrchClear()
-        dtpfrom.Text = Now
-        dtpto.Text = Now
+        dtpfrom.Value = Now
+        dtpto.Value = Now
         txtdtfrom.Clear()
         txtdtto.Clear()
         txtuname.Clear()
@@ -345,13 +346,13 @@ Public Class frmDailyUsageDateWise
         ReadFolder()
     End Sub
 
-    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp
+    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp, dtpfrom.ValueChanged
         ' Copies the picked date into the box that the search validates and reads.
-        txtdtfrom.Text = dtpfrom.Text
+        txtdtfrom.Text = dtpfrom.Value.ToShortDateString
     End Sub
 
-    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp
-        txtdtto.Text = dtpto.Text
+    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp, dtpto.ValueChanged
+        txtdtto.Text = dtpto.Value.ToShortDateString
     End Sub
 
     Private Sub cmdclose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdclose.Click

@@ -15,10 +15,10 @@ Public Class frmDeleteData
     Dim NotiCnt As Integer
     Dim flag As Boolean
     Dim ChkDate As Boolean
-    Private Sub dp1_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dp1.CloseUp
-        ' A date is only taken when the calendar closes. Until then txtdate stays empty and
-        ' date-wise deletes ask for a date.
-        txtdate.Text = dp1.Text
+    Private Sub dp1_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dp1.CloseUp, dp1.ValueChanged
+        ' A date is only taken when one is picked (Mono's picker raises ValueChanged but never
+        ' CloseUp). Until then txtdate stays empty and date-wise deletes ask for a date.
+        txtdate.Text = dp1.Value.ToShortDateString
     End Sub
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         Dim iReturn As String
@@ -254,9 +254,9 @@ Public Class frmDeleteData
     Private Sub frmDeleteData_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         flag = False
         ChkDate = False
-        txtdate.Text = ""
         ' This only positions the picker. txtdate is left empty, so a date still has to be picked.
-        dp1.Text = Now()
+        dp1.Value = Now()
+        txtdate.Text = ""
         RchCnt = 0
         InbCnt = 0
         CrCnt = 0

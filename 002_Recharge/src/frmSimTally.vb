@@ -99,12 +99,13 @@ Public Class frmSimTally
 
     Private Sub serachtool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles serachtool.Click
         If Not Panel1.Visible Then
-            dtpfrom.Text = Now()
-            dtpto.Text = Now()
+            dtpfrom.Value = Now()
+            dtpto.Value = Now()
             txtdtfrom.Clear()
             txtdtto.Clear()
             txtdtfrom.Focus()
             Panel1.Show()
+            Panel1.BringToFront() ' Mono would leave a panel first shown late under later controls
         End If
 
     End Sub
@@ -132,8 +133,8 @@ Public Class frmSimTally
         End If
     End Sub
     Public Sub SrchClear()
-        dtpfrom.Text = Now()
-        dtpto.Text = Now()
+        dtpfrom.Value = Now()
+        dtpto.Value = Now()
         txtdtfrom.Clear()
         txtdtto.Clear()
         txtdtfrom.Focus()
@@ -294,12 +295,12 @@ Public Class frmSimTally
     ''' <summary>
     ''' Picking a date copies it into the text box. Typed dates are checked with IsDate on search.
     ''' </summary>
-    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp
-        txtdtfrom.Text = dtpfrom.Text
+    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp, dtpfrom.ValueChanged
+        txtdtfrom.Text = dtpfrom.Value.ToShortDateString
     End Sub
 
-    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp
-        txtdtto.Text = dtpto.Text
+    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp, dtpto.ValueChanged
+        txtdtto.Text = dtpto.Value.ToShortDateString
     End Sub
 
     Private Sub cmdclose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdclose.Click

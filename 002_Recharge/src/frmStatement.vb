@@ -148,25 +148,26 @@ Public Class frmStatement
 
     Private Sub serachtool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles serachtool.Click
         If Panel1.Visible = False Then
-            dtpfrom.Text = Now
-            dtpto.Text = Now
+            dtpfrom.Value = Now
+            dtpto.Value = Now
             txtdtfrom.Clear()
             txtdtto.Clear()
             txtuname.Clear()
             txtmobile.Clear()
             txtdtfrom.Focus()
             Panel1.Show()
+            Panel1.BringToFront() ' Mono would leave a panel first shown late under later controls
         End If
     End Sub
 
-    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp
+    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp, dtpfrom.ValueChanged
         ' The text box, not the picker, is what the search reads, so typed dates work too, parsed
         ' by CDate in the current culture.
-        txtdtfrom.Text = dtpfrom.Text
+        txtdtfrom.Text = dtpfrom.Value.ToShortDateString
     End Sub
 
-    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp
-        txtdtto.Text = dtpto.Text
+    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp, dtpto.ValueChanged
+        txtdtto.Text = dtpto.Value.ToShortDateString
     End Sub
 
     Private Sub txtmobile_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtmobile.Leave
@@ -182,8 +183,8 @@ Public Class frmStatement
         SrchClear()
     End Sub
     Public Sub SrchClear()
-        dtpfrom.Text = Now
-        dtpto.Text = Now
+        dtpfrom.Value = Now
+        dtpto.Value = Now
         txtdtfrom.Clear()
         txtdtto.Clear()
         txtmobile.Clear()
