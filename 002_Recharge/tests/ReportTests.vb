@@ -135,6 +135,7 @@ Public Class ReportTests
         Assert.Equal(2, rows.Count)
         Assert.Equal({"9811*Airtel*100", "", "100", "900", "Recharge", "", "11"}, {rows(0)(1), rows(0)(2), rows(0)(3), rows(0)(5), rows(0)(6), rows(0)(7), rows(0)(8)})
         Assert.Equal({"9811*40*Airtel", "-", "40", "940", "Refund", "11"}, {rows(1)(1), rows(1)(3), rows(1)(4), rows(1)(5), rows(1)(6), rows(1)(8)})
+        Assert.Equal("-", rows(0)(4))
         Assert.Equal("100", s.lblDr1.Text)
         Assert.Equal("40", s.lblCr.Text)
         Assert.Equal("", s.txtdtfrom.Text & s.txtuname.Text)

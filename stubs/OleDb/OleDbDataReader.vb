@@ -22,6 +22,14 @@ Namespace Global.System.Data.OleDb
                         ' Text in a Date/Time column that is not a stored date comes back as it is.
                         values(i) = r.GetString(i)
                     End Try
+                    ' Text in a column that takes a number type from the first half of a UNION reads as 0
+                    ' (e.g. '-' beside amounts): it stays text, as Access gives it.
+                    If (TypeOf values(i) Is Long OrElse TypeOf values(i) Is Double) AndAlso CDbl(values(i)) = 0 Then
+                        Try
+                            values(i) = r.GetString(i)
+                        Catch ex As InvalidCastException
+                        End Try
+                    End If
                     ' Access numbers are Long (Int32); SQLite gives Int64.
                     If TypeOf values(i) Is Long AndAlso CLng(values(i)) >= Integer.MinValue AndAlso CLng(values(i)) <= Integer.MaxValue Then values(i) = CInt(values(i))
                 Next
