@@ -132,7 +132,6 @@ Partial Class frmCircleSeries
         Me.dgsim.Name = "dgsim"
         Me.dgsim.PreferredColumnWidth = 98
         Me.dgsim.ReadOnly = True
-        Me.dgsim.TabStop = False
         Me.dgsim.RowHeaderWidth = 20
         Me.dgsim.Size = New System.Drawing.Size(535, 219)
         Me.dgsim.TabIndex = 139

@@ -143,7 +143,6 @@ Partial Class frmCouponEntry
         Me.dgsim.Name = "dgsim"
         Me.dgsim.PreferredColumnWidth = 98
         Me.dgsim.ReadOnly = True
-        Me.dgsim.TabStop = False
         Me.dgsim.RowHeaderWidth = 20
         Me.dgsim.Size = New System.Drawing.Size(841, 219)
         Me.dgsim.TabIndex = 169

@@ -341,8 +341,8 @@ Public Class frmInbox
         ' The fields are reset only when the panel opens, so clicking Search while it is already
         ' showing keeps the typed criteria.
         If Panel1.Visible = False Then
-            dtpfrom.Text = Now
-            dtpto.Text = Now
+            dtpfrom.Value = Now
+            dtpto.Value = Now
             txtdtfrom.Clear()
             txtdtto.Clear()
             txtmobile.Clear()
@@ -368,7 +368,7 @@ Public Class frmInbox
     Private Sub cmdsearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdsearch.Click
         ' At least one criterion is required. The date range counts only when both dates are
         ' filled.
-        If txtdtfrom.Text = "" And txtdtto.Text = "" And txtmobile.Text = "" And txtmes.Text = "" Then
+        If (txtdtfrom.Text = "" Or txtdtto.Text = "") And txtmobile.Text = "" And txtmes.Text = "" Then
             MsgBox("Enter Details for Proper Search.", , "Enter Details")
         Else
             ' flag records whether a condition has already been appended, so " and " goes only
@@ -491,8 +491,8 @@ Public Class frmInbox
     End Sub
 
     Private Sub cmdreset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdreset.Click
-        dtpfrom.Text = Now
-        dtpto.Text = Now
+        dtpfrom.Value = Now
+        dtpto.Value = Now
         txtdtfrom.Clear()
         txtdtto.Clear()
         txtmobile.Clear()
@@ -503,11 +503,11 @@ Public Class frmInbox
     Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp
         ' Search reads only the text boxes. A date picked in the calendar is copied into the box
         ' when the calendar closes, and the box can also be typed into.
-        txtdtfrom.Text = dtpfrom.Text
+        txtdtfrom.Text = dtpfrom.Value.ToShortDateString
     End Sub
 
     Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp
-        txtdtto.Text = dtpto.Text
+        txtdtto.Text = dtpto.Value.ToShortDateString
     End Sub
 
     Private Sub btnUnread_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUnread.Click

@@ -187,7 +187,7 @@ Public Class frmInboxRecharge
         ' With chkall checked, every row in Received is updated, including rows the current filter
         ' hides.
         If chkall.Checked Then
-            com = New OleDbCommand("update received set [read]=True ", con)
+            com = New OleDbCommand("update received set ReadMsg=True ", con)
             com.ExecuteNonQuery()
         End If
         For Each li In checkeditems
@@ -195,7 +195,7 @@ Public Class frmInboxRecharge
             no = CInt(li.SubItems(1).Text)
             mobile = li.SubItems(2).Text
 
-            com = New OleDbCommand("update received set [read]=True where mobileno=? and autono=?", con)
+            com = New OleDbCommand("update received set ReadMsg=True where mobileno=? and autono=?", con)
             com.Parameters.AddWithValue("@mobileno", mobile)
             com.Parameters.AddWithValue("@autono", no)
             com.ExecuteNonQuery()
@@ -360,8 +360,8 @@ Public Class frmInboxRecharge
     Private Sub serachtool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles serachtool.Click
         If Me.Panel1.Visible = False Then
 
-            dtpfrom.Text = Now
-            dtpto.Text = Now
+            dtpfrom.Value = Now
+            dtpto.Value = Now
             Me.txtdtfrom.Clear()
             Me.txtdtto.Clear()
             Me.txtmobile.Clear()
@@ -381,7 +381,7 @@ Public Class frmInboxRecharge
 
 
     Private Sub cmdsearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdsearch.Click
-        If Me.txtdtfrom.Text = "" And Me.txtdtto.Text = "" And Me.txtmobile.Text = "" And Me.txtmes.Text = "" Then
+        If (Me.txtdtfrom.Text = "" Or Me.txtdtto.Text = "") And Me.txtmobile.Text = "" And Me.txtmes.Text = "" Then
 
             MsgBox("Enter Details for Proper Search.", , "Enter Details")
         Else
@@ -441,7 +441,7 @@ Public Class frmInboxRecharge
     Private Sub cmdcancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdcancel.Click
 
         query = "select top 1000 * from Received where Format (createddttime, 'Short Date') ='" & Now.Date & "' order by autono desc"
-        expquery = "select MobileNo,Message,CreateddtTime,Channel,[Read] from Received where Format (createddttime, 'Short Date') ='" & Now.Date & "' order by autono desc"
+        expquery = "select MobileNo,Message,CreateddtTime,Channel,ReadMsg from Received where Format (createddttime, 'Short Date') ='" & Now.Date & "' order by autono desc"
         Call ReadFolder()
         Me.Panel1.Hide()
     End Sub
@@ -499,8 +499,8 @@ Public Class frmInboxRecharge
     End Sub
 
     Private Sub cmdreset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdreset.Click
-        dtpfrom.Text = Now
-        dtpto.Text = Now
+        dtpfrom.Value = Now
+        dtpto.Value = Now
         Me.txtdtfrom.Clear()
         Me.txtdtto.Clear()
         Me.txtmobile.Clear()
@@ -511,10 +511,10 @@ Public Class frmInboxRecharge
     Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp
         ' The search reads the text boxes, not the pickers, so a date can also be typed in
         ' directly.
-        Me.txtdtfrom.Text = Me.dtpfrom.Text
+        Me.txtdtfrom.Text = Me.dtpfrom.Value.ToShortDateString
     End Sub
 
     Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp
-        Me.txtdtto.Text = Me.dtpto.Text
+        Me.txtdtto.Text = Me.dtpto.Value.ToShortDateString
     End Sub
 End Class

@@ -31,7 +31,7 @@ Public Class frmNotification
                 End If
             End While
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
    
@@ -50,7 +50,7 @@ Public Class frmNotification
             ObjFunction = New frmFunction
             ObjFunction.ChckGlobalSettings()
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
 

@@ -341,7 +341,6 @@ Public Class frmPendingRechInfo
     End Sub
     Private Sub WriteText()
         Dim sw As New StreamWriter(filename)
-        sw.WriteLine("SimOrSMS,SendSMS,SMSTo,Service,SerType,Amount,Channel,Status,RequestDuration,ResponseDuration,SimTransID,TransID,SMSText,SMSFrom,CurTime")
         com = New OleDbCommand(expquery, con)
         dr = com.ExecuteReader()
         ' a starts with six slots and grows to the reader's field count. The export queries return
@@ -349,6 +348,10 @@ Public Class frmPendingRechInfo
         If a.Length < dr.FieldCount Then
             ReDim a(dr.FieldCount - 1)
         End If
+        For i = 0 To dr.FieldCount - 1
+            a(i) = dr.GetName(i)
+        Next
+        sw.WriteLine(String.Join(",", a, 0, dr.FieldCount))
         Do While (dr.Read())
             For i = 0 To dr.FieldCount - 1
                 If dr(i).ToString <> Nothing Then

@@ -111,7 +111,6 @@ Partial Class frmPersonalizeNotification
         Me.dguserNdealer.Name = "dguserNdealer"
         Me.dguserNdealer.PreferredColumnWidth = 98
         Me.dguserNdealer.ReadOnly = True
-        Me.dguserNdealer.TabStop = False
         Me.dguserNdealer.RowHeaderWidth = 20
         Me.dguserNdealer.Size = New System.Drawing.Size(835, 236)
         Me.dguserNdealer.TabIndex = 19

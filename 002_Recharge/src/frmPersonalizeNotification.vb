@@ -23,7 +23,7 @@ Public Class frmPersonalizeNotification
             EnableButton(True)
             flag = False
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -36,6 +36,7 @@ Public Class frmPersonalizeNotification
             dt = New DataTable
 
             da.Fill(dt)
+            dt.DefaultView.AllowNew = False ' Mono's read-only DataGrid fails on entering an empty table that allows new rows
             Me.dguserNdealer.DataSource = dt
         Catch ex As Exception
             MsgBox(ex.ToString)

@@ -62,7 +62,6 @@ Partial Class frmReProcess
         Me.dgReProcess.Name = "dgReProcess"
         Me.dgReProcess.PreferredColumnWidth = 98
         Me.dgReProcess.ReadOnly = True
-        Me.dgReProcess.TabStop = False
         Me.dgReProcess.RowHeaderWidth = 20
         Me.dgReProcess.Size = New System.Drawing.Size(779, 281)
         Me.dgReProcess.TabIndex = 10

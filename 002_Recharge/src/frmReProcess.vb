@@ -71,6 +71,7 @@ Public Class frmReProcess
             Dim dt As New DataTable
             da = New OleDbDataAdapter("select * from ReProcess order by ChannelId", con)
             da.Fill(dt)
+            dt.DefaultView.AllowNew = False ' Mono's read-only DataGrid fails on entering an empty table that allows new rows
             ' The count reflects the rows just loaded, before the grid is bound.
             lblcount.Text = dt.Rows.Count & " Records"
             dgReProcess.DataSource = dt

@@ -42,7 +42,6 @@ Partial Class frmSmsTemplate
         Me.dgTemplate.Location = New System.Drawing.Point(3, 216)
         Me.dgTemplate.Name = "dgTemplate"
         Me.dgTemplate.ReadOnly = True
-        Me.dgTemplate.TabStop = False
         Me.dgTemplate.RowHeaderWidth = 20
         Me.dgTemplate.Size = New System.Drawing.Size(650, 197)
         Me.dgTemplate.TabIndex = 19

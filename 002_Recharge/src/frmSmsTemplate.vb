@@ -24,6 +24,7 @@ Public Class frmSmsTemplate
             ' A new table on each call stops a refill from adding rows after the old ones.
             Dim dt As New DataTable
             da.Fill(dt)
+            dt.DefaultView.AllowNew = False ' Mono's read-only DataGrid fails on entering an empty table that allows new rows
             dgTemplate.DataSource = dt
         Catch ex As Exception
             MsgBox(ex.ToString)
@@ -53,7 +54,10 @@ Public Class frmSmsTemplate
     End Sub
 
     Private Sub cmdadd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdadd.Click
-
+        context = "Add"
+        EnableText(True)
+        EnableButton(False)
+        ClearText()
     End Sub
     Sub EnableText(ByVal enable As Boolean)
         txtTempName.Enabled = enable
@@ -114,6 +118,7 @@ Public Class frmSmsTemplate
     End Sub
 
     Public Sub checkAlready()
+        flag = False
         Dim cmd As OleDbCommand
         cmd = New OleDbCommand("select * from SmsTemplate where TemplateName=? ", con)
         cmd.Parameters.AddWithValue("@TemplateName", txtTempName.Text)

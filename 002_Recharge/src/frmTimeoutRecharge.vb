@@ -356,10 +356,13 @@ Public Class frmTimeoutRecharge
     End Sub
     Private Sub WriteText()
         Dim sw As New System.IO.StreamWriter(filename)
-        sw.WriteLine("SimOrSMS,SendSMS,SMSTo,Service,SerType,Amount,Channel,Status,RequestDuration,ResponseDuration,SimTransID,TransID,SMSText,SMSFrom,CurTime")
         com = New OleDbCommand(expquery, con)
         dr = com.ExecuteReader()
         ReDim a(dr.FieldCount - 1)
+        For i = 0 To dr.FieldCount - 1
+            a(i) = dr.GetName(i)
+        Next
+        sw.WriteLine(String.Join(",", a, 0, dr.FieldCount))
         While dr.Read()
             For i = 0 To dr.FieldCount - 1
                 If dr(i).ToString() <> Nothing Then

@@ -77,7 +77,7 @@ Public Class BackupTests
                          For Each k In kinds
                              k.Checked = True
                          Next
-                         WithYes(Sub() Click(d, "btnDelete_Click"))
+                         Yes(Sub() Click(d, "btnDelete_Click"))
                      End Sub
 
         delete({d.chkCredit})

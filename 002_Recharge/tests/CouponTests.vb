@@ -171,7 +171,7 @@ Public Class CouponTests
 
         Dim mark = Sub(id As String, button As String)
                        d.lsvinbox.Items.Cast(Of ListViewItem)().Single(Function(li) li.SubItems(1).Text = id).Checked = True
-                       WithYes(Sub() Click(d, button))
+                       Yes(Sub() Click(d, button))
                    End Sub
         mark("1", "btnUsed_Click")
         Assert.Equal({"Used"}, Fields("select Status from CouponEntry where Autono=1"))

@@ -2,20 +2,9 @@ Imports System.Reflection
 Imports NPOI.SS.UserModel
 
 ''' <summary>
-''' What the report, coupon, backup and delete tests share: Yes answers to the screens' Yes/No
-''' questions, the rows a list shows, and the rows of an exported file.
+''' What the report, coupon, backup and delete tests share: the rows a list shows, and the rows of an exported file.
 ''' </summary>
 Module ReportHelp
-    ''' <summary>Runs the action with the Yes/No boxes it shows answered Yes (TestSupport.AnswerYes).</summary>
-    Public Sub WithYes(ByVal action As Action)
-        AnswerYes = True
-        Try
-            action()
-        Finally
-            AnswerYes = False
-        End Try
-    End Sub
-
     ''' <summary>A control of a form by its name (for the few that a designer keeps private).</summary>
     Public Function Box(ByVal form As Form, ByVal name As String) As Control
         Return form.Controls.Find(name, True).Single()
@@ -286,7 +275,7 @@ Public Class ReportTests
         Click(s, "alltool_Click")
         Assert.Equal({"3", "2", "1"}, ListRows(s.lsvinbox).Select(Function(r) r(0)))
         s.lsvinbox.Items(1).Checked = True
-        WithYes(Sub() Click(s, "deletetool_Click"))
+        Yes(Sub() Click(s, "deletetool_Click"))
         Assert.Equal("Really  want to Delete Checked Records?", Answered())
         Assert.Equal({"1", "3"}, ListRows(s.lsvinbox).Select(Function(r) r(0)).OrderBy(Function(r) r))
         Click(s, "canceltool_Click")
@@ -311,7 +300,7 @@ Public Class ReportTests
         Assert.Equal("50", s.lblAmnt.Text)
 
         s.lsvinbox.Items(0).Checked = True
-        WithYes(Sub() Click(s, "counttool_Click"))
+        Yes(Sub() Click(s, "counttool_Click"))
         Assert.Equal("Do you really want to Credit checked Item(s) | Completed", Answered())
         Assert.Equal(0, s.lsvinbox.Items.Count)
         Assert.Equal("", s.lblAmnt.Text)
@@ -340,7 +329,7 @@ Public Class ReportTests
         Assert.Equal("40", s.lblAmnt.Text)
 
         s.lsvinbox.Items(0).Checked = True
-        WithYes(Sub() Click(s, "counttool_Click"))
+        Yes(Sub() Click(s, "counttool_Click"))
         Assert.Equal("Do you really want to Debit checked item | Complete", Answered())
         Assert.Equal(0, s.lsvinbox.Items.Count)
         Assert.Equal({"540"}, Fields("select Balance from UserInfo where UName='cf_user'"))

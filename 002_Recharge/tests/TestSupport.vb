@@ -34,6 +34,16 @@ Module TestSupport
         Next
     End Sub
 
+    ''' <summary>Runs the action with the Yes/No boxes it shows answered Yes, as the operator does.</summary>
+    Public Sub Yes(ByVal action As Action)
+        AnswerYes = True
+        Try
+            action()
+        Finally
+            AnswerYes = False
+        End Try
+    End Sub
+
     ''' <summary>Returns and forgets the message boxes shown so far.</summary>
     Public Function Answered() As String
         Dim s = String.Join(" | ", Shown)

@@ -18,6 +18,8 @@ Public Class UpdateTranTests
         Exec("delete from UserInfo where UName='utuser'")
         Exec("insert into UserInfo values ('utuser','7000000971',9701,'Retailer','',500)")
         Exec("update ChannelBalance set Balance=1000 where ChannelId='Channel7'")
+        ' The rows here are put in behind FindNextNo's back, so its cached numbers start afresh.
+        AutoNoDictionary.Clear()
         Answered()
     End Sub
 
@@ -67,12 +69,7 @@ Public Class UpdateTranTests
     ''' Clicks a button whose job asks Yes/No, answering Yes as the operator does.
     ''' </summary>
     Private Sub Confirmed(ByVal u As frmUpdateTran, ByVal handler As String)
-        AnswerYes = True
-        Try
-            Click(u, handler)
-        Finally
-            AnswerYes = False
-        End Try
+        Yes(Sub() Click(u, handler))
     End Sub
 
     <Fact>
