@@ -113,9 +113,9 @@ Public Class CouponTests
                 IO.File.WriteAllLines(path, rows)
             End If
             ' What the file dialog's handler sets, then Start Import.
-            SetPrivate(c, "str", path)
+            SetField(c, "str", path)
             c.txtfile.Text = path
-            SetPrivate(c, "stype", If(kv.Key.StartsWith("xls"), "Excel", "Text"))
+            SetField(c, "stype", If(kv.Key.StartsWith("xls"), "Excel", "Text"))
             Click(c, "cmdstart_Click")
             Assert.Equal({"CpServ", "Rr", "50", kv.Value, "S1", "UnUsed"}, Fields("select Service, Type, Amount, Vno, SrNo, Status from CouponEntry where Vno='" & kv.Value & "'"))
             Assert.Equal({"70", "S2"}, Fields("select Amount, SrNo from CouponEntry where Vno='" & kv.Value & "1'"))

@@ -4,29 +4,6 @@ Imports System.Reflection
 ''' Helpers of the inbox and notification tests.
 ''' </summary>
 Module InboxHelpers
-    Sub SetField(ByVal target As Object, ByVal name As String, ByVal value As Object)
-        target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(target, value)
-    End Sub
-
-    ''' <summary>The rows of a query on the program's connection, each as its values.</summary>
-    Function Rows(ByVal sql As String, ByVal ParamArray values() As Object) As List(Of Object())
-        Dim cmd As Object = Activator.CreateInstance(con.GetType().Assembly.GetType("System.Data.OleDb.OleDbCommand"), sql, con)
-        For Each v In values
-            cmd.Parameters.AddWithValue("?", v)
-        Next
-        Dim r As Object = cmd.ExecuteReader()
-        Dim list As New List(Of Object())
-        While r.Read()
-            Dim row(r.FieldCount - 1) As Object
-            For i = 0 To r.FieldCount - 1
-                row(i) = r(i)
-            Next
-            list.Add(row)
-        End While
-        r.Close()
-        Return list
-    End Function
-
     Function Texts(ByVal lv As ListView, ByVal column As Integer) As String
         Return String.Join(",", lv.Items.Cast(Of ListViewItem)().Select(Function(li) li.SubItems(column).Text))
     End Function

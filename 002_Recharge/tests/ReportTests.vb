@@ -12,21 +12,8 @@ Module ReportHelp
 
     ''' <summary>The first row of a query on the program's connection, each field as text.</summary>
     Public Function Fields(ByVal sql As String) As String()
-        Dim cmd As Object = Activator.CreateInstance(con.GetType().Assembly.GetType("System.Data.OleDb.OleDbCommand"), sql, con)
-        Dim dr As Object = cmd.ExecuteReader()
-        Dim row As New List(Of String)
-        If dr.Read() Then
-            For i = 0 To dr.FieldCount - 1
-                row.Add(dr(i).ToString())
-            Next
-        End If
-        dr.Close()
-        Return row.ToArray()
+        Return Rows(sql).Take(1).SelectMany(Function(r) r.Select(Function(v) v.ToString())).ToArray()
     End Function
-
-    Public Sub SetPrivate(ByVal target As Object, ByVal name As String, ByVal value As Object)
-        target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(target, value)
-    End Sub
 
     ''' <summary>The cells of each list row after the blank first column, as shown.</summary>
     Public Function ListRows(ByVal list As ListView) As List(Of String())
@@ -68,8 +55,8 @@ Module ReportHelp
         For Each ext In {"csv", "txt", "xls", "xlsx"}
             Dim path = IO.Path.Combine(IO.Path.GetTempPath(), form.GetType().Name & "Export." & ext)
             IO.File.Delete(path)
-            SetPrivate(form, "filename", path)
-            SetPrivate(form, "ext", ext)
+            SetField(form, "filename", path)
+            SetField(form, "ext", ext)
             Invoke(form, If(ext.StartsWith("xls"), "WriteExcel", "WriteText"))
             Assert.Equal(shown, FileRows(path).Select(Function(r) String.Join("|", r.Take(n))).ToList())
         Next

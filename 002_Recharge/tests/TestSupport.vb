@@ -69,10 +69,29 @@ Module TestSupport
     End Sub
 
     Public Function Scalar(ByVal sql As String, ByVal ParamArray values() As Object) As Object
-        Dim dr = Command(sql, values).ExecuteReader()
-        Scalar = If(dr.Read(), dr(0), Nothing)
-        dr.Close()
+        Dim r = Rows(sql, values)
+        Return If(r.Count > 0, r(0)(0), Nothing)
     End Function
+
+    ''' <summary>The rows of a query on the program's connection, each as its values.</summary>
+    Public Function Rows(ByVal sql As String, ByVal ParamArray values() As Object) As List(Of Object())
+        Dim r As Object = Command(sql, values).ExecuteReader()
+        Dim list As New List(Of Object())
+        While r.Read()
+            Dim row(r.FieldCount - 1) As Object
+            For i = 0 To r.FieldCount - 1
+                row(i) = r(i)
+            Next
+            list.Add(row)
+        End While
+        r.Close()
+        Return list
+    End Function
+
+    ''' <summary>Sets a form's private field by name.</summary>
+    Public Sub SetField(ByVal target As Object, ByVal name As String, ByVal value As Object)
+        target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(target, value)
+    End Sub
 
     ''' <summary>Calls a form's private member, such as an event handler, by name.</summary>
     Public Function Invoke(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
