@@ -137,6 +137,7 @@ Partial Public Class frmUpdateTran
                 Dim sr As New StreamReader(respStream)
                 respStreamReader = sr.ReadToEnd
                 respStreamReader = Trim(respStreamReader)
+                resp.Close()
             Catch ex As Exception
                 respStreamReader = ex.Message
             End Try

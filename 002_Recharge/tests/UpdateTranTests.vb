@@ -268,6 +268,12 @@ Public Class UpdateTranTests
         Check(u, 97072)
         Confirmed(u, "btnResendFail_Click")
         Assert.Contains("User is not Register", Answered())
+        ' A third request still arrives: each answer read is closed, so none holds a connection.
+        Exec("update rechargetable set UserName='utuser' where AutoNo=97072")
+        Click(u, "canceltool_Click")
+        Check(u, 97072)
+        Confirmed(u, "btnResendFail_Click")
+        Assert.Equal(2, Scalar("select count(*) from rechargetable where RechargeMobileNo='9797072' and Status='Pending'"))
         u.Close()
     End Sub
 
