@@ -98,7 +98,7 @@ Public Class frmMain
         SearchInbox()
     End Sub
 
-    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
+    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged, txtSrchMob.TextChanged, txtSrchAmnt.TextChanged
         If TabControl1.SelectedTab Is Srch AndAlso txtSrchMob.Text <> "" Then SearchInbox()
     End Sub
 

@@ -199,18 +199,19 @@ Partial Public Class frmUpdateTran
 
     ''' <summary>
     ''' Every AutoCorrectBalTimer ticks, runs the unattended scans for this form's channel number over
-    ''' the rows since their previous run (FTime to MinTime), and reloads the list when a row changed.
+    ''' today's rows (FTime to MinTime), so a row that turned Timeout after it arrived is still reached,
+    ''' and reloads the list when a row changed.
     ''' </summary>
     Private Sub TimerRechargeInfo_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerRechargeInfo.Tick
         GetAutoCorrectBalTimer += 1
         If GetAutoCorrectBalTimer < AutoCorrectBalTimer Then Exit Sub
         GetAutoCorrectBalTimer = 0
+        FTime = Today
         MinTime = Now
         Corrected = False
         AutoCorrect2(Mid(recharge_info_channel_no, 8))
         AutoCorrect3(Mid(recharge_info_channel_no, 8))
         AutoCorrect4(Mid(recharge_info_channel_no, 8))
-        FTime = MinTime
         If Corrected Then ReadFolder()
     End Sub
 End Class

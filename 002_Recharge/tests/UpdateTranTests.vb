@@ -13,6 +13,7 @@ Public Class UpdateTranTests
         Main()
         Exec("delete from rechargetable where Channel='Channel7' or AutoNo between 97000 and 97999 or UserName='utuser'")
         Exec("delete from notify where AutoNo between 97000 and 97999")
+        Exec("delete from Received where AutoNo between 97000 and 97999")
         Exec("delete from CreditDetail where UserName='utuser'")
         Exec("delete from DebitDetail where UserName='utuser'")
         Exec("delete from UserInfo where UName='utuser'")
@@ -281,6 +282,9 @@ Public Class UpdateTranTests
     Public Sub SearchInInboxFillsTheMainWindowsSrchTab()
         Row(97081, "Timeout", 30, 0)
         Row(97082, "Timeout", 40, 0)
+        For Each no In {97081, 97082}
+            Exec("insert into Received values (?,'dealer',?,?,'Channel7',0)", no, "RC 97" & no & " " & (no - 97078) * 10, Now)
+        Next
         Dim u = Open()
         Click(u, "SrchInbox_Click")
         Assert.Equal("Please Select atleast one record to Search In Inbox.", Answered())
@@ -289,6 +293,10 @@ Public Class UpdateTranTests
         Assert.Equal("9797082 40", Main().txtSrchMob.Text & " " & Main().txtSrchAmnt.Text)
         Assert.Same(Main().Srch, Main().TabControl1.SelectedTab)
         Assert.Equal(0, u.lsvinbox.CheckedItems.Count)
+        Assert.Equal("97082", String.Join(" ", From li As ListViewItem In Main().lsvSrch.Items Select li.Text))
+        Check(u, 97081)
+        Click(u, "SrchInbox_Click")
+        Assert.Equal("97081", String.Join(" ", From li As ListViewItem In Main().lsvSrch.Items Select li.Text))
         Main().TabControl1.SelectedIndex = 0
         u.Close()
     End Sub
@@ -322,28 +330,37 @@ Public Class UpdateTranTests
     End Sub
 
     ''' <summary>
-    ''' The timer the screen starts runs the unattended scans every AutoCorrectBalTimer ticks over the
-    ''' rows since their previous run: AutoCorrect2 (four rows) finds one run all failed and leaves one the
-    ''' drop explains two ways, AutoCorrect3 (five rows) finds all succeeded, AutoCorrect4 (six rows) one
-    ''' failed and three succeeded; rows older than the span stay; each logs into txtlog, the list reloads.
+    ''' The timer the screen starts runs the unattended scans every AutoCorrectBalTimer ticks over today's
+    ''' rows: AutoCorrect2 (four rows) finds one run all failed and leaves one the drop explains two ways,
+    ''' AutoCorrect3 (five rows) finds all succeeded, AutoCorrect4 (six rows) one failed and three
+    ''' succeeded; each logs into txtlog, the list reloads. Two rows that came in as the listener stores
+    ''' them (InProcess, no SimBalance) stop no scan and are settled by the run after they turn Timeout.
     ''' </summary>
     <Fact>
-    Public Sub TimerRunsTheUnattendedScansOverTheRowsSinceTheirLastRun()
+    Public Sub TimerRunsTheUnattendedScansOverTodaysRows()
         Dim at = Now.AddSeconds(-30)
         Rows(at, "97201 S 10 4000", "97202 T 25 0", "97203 T 15 0", "97204 S 10 3990", "97205 S 5 3985")
         Rows(at, "97211 S 10 2000", "97212 T 50 0", "97213 T 20 0", "97214 T 40 0", "97215 S 30 1860", "97216 S 5 1855")
         Rows(at, "97221 S 10 3000", "97222 T 10 0", "97223 T 20 0", "97224 T 30 0", "97225 T 40 0", "97226 S 50 2870", "97227 S 5 2865")
         Rows(at, "97241 S 10 4000", "97242 T 25 0", "97243 T 25 0", "97244 S 10 3965", "97245 S 5 3960")
-        Rows(Now.AddMinutes(-5), "97231 S 10 500", "97232 T 20 0", "97233 T 30 0", "97234 S 40 410")
-        Dim u = Open()
+        Rows(at, "97231 S 10 500", "97234 S 40 410")
+        For Each r In {"97232 20", "97233 30"}
+            Dim v = r.Split(" "c)
+            Exec("insert into rechargetable (AutoNo,Service,SerType,Amount,Channel,Status,CurTime,UserName,RechargeMobileNo) values (?,'UtAir','RC',?,'Channel7','InProcess',?,'utuser',?)", v(0), v(1), at, "97" & v(0))
+        Next
+        Dim u = Open(), firstRun = ""
         Assert.True(TimerStarted)
         txtlog(7) = ""
-        FTime = Now.AddMinutes(-1)
         GetAutoCorrectBalTimer = 0
         AutoCorrectBalTimer = 2
         Try
             Invoke(u, "TimerRechargeInfo_Tick", Nothing, EventArgs.Empty)
             Assert.Equal("Timeout 0", Status(97212))
+            Invoke(u, "TimerRechargeInfo_Tick", Nothing, EventArgs.Empty)
+            Assert.Equal("InProcess 0", Status(97232))
+            firstRun = txtlog(7)
+            Exec("update rechargetable set Status='Timeout' where AutoNo in (97232,97233)")
+            Invoke(u, "TimerRechargeInfo_Tick", Nothing, EventArgs.Empty)
             Invoke(u, "TimerRechargeInfo_Tick", Nothing, EventArgs.Empty)
         Finally
             AutoCorrectBalTimer = 0
@@ -351,13 +368,12 @@ Public Class UpdateTranTests
         Assert.Equal("Failed 4000 | Failed 4000 | Timeout 0 | Timeout 0", String.Join(" | ", {97202, 97203, 97242, 97243}.Select(AddressOf Status)))
         Assert.Equal("Success 1950 | Success 1930 | Success 1890", Status(97212) & " | " & Status(97213) & " | " & Status(97214))
         Assert.Equal("Success 2990 | Failed 2990 | Success 2960 | Success 2920", String.Join(" | ", {97222, 97223, 97224, 97225}.Select(AddressOf Status)))
-        Assert.Equal("Timeout 0 | Timeout 0", Status(97232) & " | " & Status(97233))
+        Assert.Equal("Success 480 | Success 450", Status(97232) & " | " & Status(97233))
         Assert.Equal("1060 560", Money())
-        Assert.StartsWith("Auto Correction done for 1 Slots" & vbCrLf & vbCrLf & "Decision Taken on 1 out of 1", txtlog(7))
-        Assert.Contains("Auto Correction done for 2 Slots" & vbCrLf & vbCrLf & "Decision Taken on 1 out of 2" & vbCrLf & vbCrLf & "Decision Not Taken on 1 out of 2", txtlog(7))
+        Assert.StartsWith("Auto Correction done for 1 Slots" & vbCrLf & vbCrLf & "Decision Taken on 1 out of 1", firstRun)
+        Assert.Contains("Auto Correction done for 2 Slots" & vbCrLf & vbCrLf & "Decision Taken on 1 out of 2" & vbCrLf & vbCrLf & "Decision Not Taken on 1 out of 2", firstRun)
         Assert.Equal("Success", u.lsvinbox.Items.Cast(Of ListViewItem)().Single(Function(li) li.SubItems(1).Text = "97212").SubItems(7).Text)
         Assert.Equal(0, GetAutoCorrectBalTimer)
-        Assert.True(FTime > Now.AddSeconds(-10))
         u.Close()
         Assert.Equal("", Answered())
     End Sub
