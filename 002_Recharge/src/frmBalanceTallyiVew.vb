@@ -125,4 +125,16 @@ Public Class frmBalanceTallyiVew
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         Me.Close()
     End Sub
+
+    Private Sub chkall_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkall.CheckedChanged
+        If chkall.Checked = True Then
+            For Each li In lsvinbox.Items
+                li.Checked = True
+            Next
+        Else
+            For Each li In lsvinbox.Items
+                li.Checked = False
+            Next
+        End If
+    End Sub
 End Class

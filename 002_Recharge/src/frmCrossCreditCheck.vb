@@ -329,8 +329,9 @@ Public Class frmCrossCreditCheck
     End Sub
     Sub checkrecords()
         dtFromText = txtdtfrom.Text
-        ' The "to" date is moved one day on, so a "to" of 18/06/2011 is bound as 19/06/2011.
-        dtToDate = DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))
+        ' The "to" date is bound as it is: the queries compare it, inclusively, with a date that has
+        ' no time part.
+        dtToDate = CDate(txtdtto.Text)
         dtFromDate = CDate(txtdtfrom.Text)
         ' Both queries keep only successful recharges with no DebitDetail row whose rechargeid
         ' equals their autono among rows created on or after the from date.

@@ -72,7 +72,7 @@ Public Class frmCrossDebitCheck
 
             com = New OleDb.OleDbCommand(query, con)
             com.Parameters.AddWithValue("?", CDate(txtdtfrom.Text))
-            com.Parameters.AddWithValue("?", DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text)))
+            com.Parameters.AddWithValue("?", CDate(txtdtto.Text))
             dr = com.ExecuteReader
             While dr.Read()
                 ' The item's own text stays empty and fills the blank checkbox column, so data
@@ -330,9 +330,9 @@ Public Class frmCrossDebitCheck
         ' Both text boxes must hold text CDate can parse; a picker fills its box when its date
         ' changes.
         com1.Parameters.AddWithValue("?", CDate(txtdtfrom.Text))
-        ' The upper bound is one day past the chosen end date. For example, a to date of 20/06
-        ' passes 21/06.
-        com1.Parameters.AddWithValue("?", DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text)))
+        ' The upper bound is the chosen end date itself, compared inclusively with a date that has
+        ' no time part.
+        com1.Parameters.AddWithValue("?", CDate(txtdtto.Text))
         dr1 = com1.ExecuteReader
         If dr1.Read() Then
             lblAmnt.Text = dr1("amnt").ToString

@@ -207,7 +207,17 @@ Partial Public Class frmMain
                     txtlog(i) = txtlog(i).Insert(0, "----------------------------------------------------------------------------------------" & vbCrLf)
                     txtlog(i) = txtlog(i).Insert(0, "Message From: " & no & " " & Now & vbCrLf)
                     txtlog(i) = txtlog(i).Insert(0, "Message: " & Rep(body) & vbCrLf)
-                    txtlog(i) = txtlog(i).Insert(0, "Reading: " & DecodeReply(app, body) & vbCrLf)
+                    ' An Sms or Ussd channel reads a reply with the service its settings give the sender, as
+                    ' frmInbox's parser training files the reply's pattern.
+                    Dim service As String = app
+                    If sim_sms(i) <> "Sim" Then
+                        Dim q As New OleDbCommand("select " & IIf(sim_sms(i) = "Sms", "SmsApplication from SmsSetting", "UssdApplication from " & sim_sms(i) & "Setting") & " where SmsFrom like ?", con)
+                        q.Parameters.AddWithValue("?", "%" & no & "%")
+                        Dim r As OleDbDataReader = q.ExecuteReader
+                        service = If(r.Read, r(0).ToString(), "")
+                        r.Close()
+                    End If
+                    txtlog(i) = txtlog(i).Insert(0, "Reading: " & DecodeReply(service, body) & vbCrLf)
                 Next
             Catch ex As Exception
                 txtlog(i) = txtlog(i).Insert(0, "Error in reading the SIM: " & ex.Message & vbCrLf)
@@ -233,7 +243,7 @@ Partial Public Class frmMain
     End Function
 
     ''' <summary>
-    ''' The reading of the operator reply decoder for the channel's SimApp (the dictionary's service
+    ''' The reading of the operator reply decoder for the reply's service (the dictionary's service
     ''' names); any other application goes to the trained dictionary through GenericMsgDecoder.
     ''' </summary>
     Private Shared Function DecodeReply(ByVal app As String, ByVal msg As String) As String

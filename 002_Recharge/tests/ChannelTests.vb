@@ -137,9 +137,9 @@ Public Class ChannelTests
     End Sub
 
     <Theory>
-    <InlineData(False, 7, "airtel", "RC SUCCESS Cust:9876543210 Amt:100 Talktime 85 Validity 28 Days Plan Topup CurrBal:1,234.50 Date 12-03-2024 10:30 TxID {0}", "success 9876543210 100 1234.50 {0}")>
-    <InlineData(True, 8, "vodafone", "Recharge of Rs 10 100.0 is successful for 9876543210, ref id {0} your new account balance is now Rs 250.75 thanks", "success 9876543210 100 250 {0}")>
-    Public Sub ModemChannelStoresDecodesAndDeletesSms(ByVal pdu As Boolean, ByVal i As Integer, ByVal app As String, ByVal sms As String, ByVal reading As String)
+    <InlineData(False, 7, "Sim", "airtel", "RC SUCCESS Cust:9876543210 Amt:100 Talktime 85 Validity 28 Days Plan Topup CurrBal:1,234.50 Date 12-03-2024 10:30 TxID {0}", "success 9876543210 100 1234.50 {0}")>
+    <InlineData(True, 8, "Sms", "vodafone", "Recharge of Rs 10 100.0 is successful for 9876543210, ref id {0} your new account balance is now Rs 250.75 thanks", "success 9876543210 100 250 {0}")>
+    Public Sub ModemChannelStoresDecodesAndDeletesSms(ByVal pdu As Boolean, ByVal i As Integer, ByVal simSms As String, ByVal app As String, ByVal sms As String, ByVal reading As String)
         Dim tag = Guid.NewGuid().ToString("N").Substring(0, 8)
         sms = String.Format(sms, tag)
         reading = String.Format(reading, tag)
@@ -148,7 +148,10 @@ Public Class ChannelTests
         Try
             Assert.True(Until(Function() File.Exists(link)))
             Dim f = Main()
-            AddChannel(i, "Sim", app, link, pdu, "")
+            ' A Sim channel's service is its SimApp; an Sms channel's is the one SmsSetting gives the sender.
+            Exec("delete from SmsSetting where SmsFrom='+919812300077'")
+            If simSms = "Sms" Then Exec("insert into SmsSetting (SmsApplication,SmsFrom) values (?,'+919812300077')", app)
+            AddChannel(i, simSms, If(simSms = "Sim", app, ""), link, pdu, "")
             Press(i, f.btnChnlStart)
             Assert.True(ComPort(i) IsNot Nothing AndAlso ComPort(i).IsOpen, txtlog(i))
             Drop(link & ".inbox", "+919812300077", sms)

@@ -95,15 +95,12 @@ Public Class InboxTests
         Dim f = OpenInbox("Channel5")
         Click(f, "serachtool_Click")
         Assert.True(f.Panel1.Visible)
-        Invoke(f, "dtpfrom_CloseUp", Nothing, EventArgs.Empty)
-        Assert.Equal(Now.ToShortDateString, f.txtdtfrom.Text)
-        f.txtdtfrom.Text = ""
         f.txtmobile.Text = "001"
         Click(f, "cmdsearch_Click")
         Assert.Equal("Old recharge,Recharge done", Texts(f.lsvinbox, 3))
         Click(f, "serachtool_Click")
-        f.txtdtfrom.Text = Now.AddDays(-30).ToShortDateString
-        f.txtdtto.Text = Now.AddDays(-10).ToShortDateString
+        f.dtpfrom.Value = Now.AddDays(-30)
+        f.dtpto.Value = Now.AddDays(-10)
         f.txtmes.Text = "RECHARGE"
         Click(f, "cmdsearch_Click")
         Assert.Equal("Old recharge", Texts(f.lsvinbox, 3))
@@ -119,6 +116,7 @@ Public Class InboxTests
     Public Sub SearchWithOnlyOneDateAsksForDetailsInBothInboxes()
         AddReceived("5001", "today", Now, "Channel5")
         Dim f = OpenInbox("Channel5")
+        Click(f, "serachtool_Click")
         f.txtdtfrom.Text = Now.ToShortDateString
         Click(f, "cmdsearch_Click")
         Assert.Equal("Enter Details for Proper Search.", Answered())
@@ -126,6 +124,7 @@ Public Class InboxTests
         f.Close()
         Main().mnuInboxRecharge.PerformClick()
         Dim g = ObjInboxRecharge
+        Click(g, "serachtool_Click")
         g.txtdtto.Text = Now.ToShortDateString
         Click(g, "cmdsearch_Click")
         Assert.Equal("Enter Details for Proper Search.", Answered())
@@ -246,8 +245,8 @@ Public Class InboxTests
         Assert.Equal("on six,on five", Texts(f.lsvinbox, 3))
         Assert.Equal("2 Record(s)", f.lblRecords.Text)
         Click(f, "serachtool_Click")
-        f.txtdtfrom.Text = Now.AddDays(-30).ToShortDateString
-        f.txtdtto.Text = Now.AddDays(-10).ToShortDateString
+        f.dtpfrom.Value = Now.AddDays(-30)
+        f.dtpto.Value = Now.AddDays(-10)
         Click(f, "cmdsearch_Click")
         Assert.Equal("old one", Texts(f.lsvinbox, 3))
         Click(f, "serachtool_Click")

@@ -261,6 +261,9 @@ Public Class ReportTests
         Assert.Equal({"2", "1"}, ListRows(s.lsvinbox).Select(Function(r) r(0)))
         Click(s, "alltool_Click")
         Assert.Equal({"3", "2", "1"}, ListRows(s.lsvinbox).Select(Function(r) r(0)))
+        s.chkall.Checked = True
+        Assert.Equal(3, s.lsvinbox.CheckedItems.Count)
+        s.chkall.Checked = False
         s.lsvinbox.Items(1).Checked = True
         Yes(Sub() Click(s, "deletetool_Click"))
         Assert.Equal("Really  want to Delete Checked Records?", Answered())
@@ -277,6 +280,7 @@ Public Class ReportTests
         Recharge(21, "Airtel", 100, "Channel1", "Success", 900, Today.AddHours(1), "cc_user")
         Recharge(22, "Airtel", 50, "Channel1", "Success", 850, Today.AddHours(2), "cc_user")
         Recharge(23, "Airtel", 70, "Channel1", "Failed", 850, Today.AddHours(3), "cc_user")
+        Recharge(24, "Airtel", 60, "Channel1", "Success", 790, Today.AddDays(1).AddHours(1), "cc_user")
         Exec("insert into DebitDetail values (?, 'x', '', 100, 900, 'Recharge', '', 21, 'cc_user')", Today.AddHours(1))
         Main().mnuCrossCreditCheck.PerformClick()
         Dim s = ObjCreditCrossCheck
@@ -304,7 +308,8 @@ Public Class ReportTests
         Recharge(31, "Idea", 40, "Channel2", "Failed", 900, Today.AddDays(-1), "cf_user")
         Recharge(32, "Idea", 30, "Channel2", "Failed", 900, Today.AddHours(1), "cf_user")
         Recharge(33, "Idea", 20, "Channel2", "Failed", 900, Today.AddHours(2), "cf_user")
-        For Each no In {31, 32}
+        Recharge(34, "Idea", 10, "Channel2", "Failed", 900, Today.AddDays(1).AddHours(1), "cf_user")
+        For Each no In {31, 32, 34}
             Exec("insert into DebitDetail values (?, 'x', '', 1, 0, 'Recharge', '', ?, 'cf_user')", Today, no)
         Next
         Exec("insert into CreditDetail values (?, 'x', '', 30, 0, 'Refund', '', 32, 'cf_user')", Today.AddHours(1))
