@@ -47,7 +47,7 @@ Partial Public Class MyHandler
     ''' ReSend sends it, and mob is the sending user's mobile number. A well-formed request from a
     ''' known user becomes a Pending rechargetable row and the answer names its AutoNo; otherwise the
     ''' answer says what is wrong and no row is written. The columns a channel fills in later stay
-    ''' blank: " " for text, empty for the numbers and ProcessTime.
+    ''' blank: " " for text, 0 for the numbers (their default) and empty for ProcessTime.
     ''' </summary>
     Private Function RechargeRequest(ByVal mob As String, ByVal message As String, ByVal clientId As String) As String
         Dim w() As String = Trim(message).Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
