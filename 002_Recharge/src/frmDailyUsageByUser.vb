@@ -199,13 +199,13 @@ Public Class frmDailyUsageByUser
         Panel1.Visible = False
     End Sub
 
-    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp, dtpfrom.ValueChanged
+    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp, dtpfrom.ValueChanged, dtpfrom.DropDown
         ' The picker is only wide enough for its drop-down button. The text box holds the value
         ' that the search actually reads.
         txtdtfrom.Text = dtpfrom.Value.ToShortDateString
     End Sub
 
-    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp, dtpto.ValueChanged
+    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp, dtpto.ValueChanged, dtpto.DropDown
         txtdtto.Text = dtpto.Value.ToShortDateString
     End Sub
 

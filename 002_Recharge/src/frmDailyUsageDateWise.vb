@@ -346,12 +346,12 @@ Public Class frmDailyUsageDateWise
         ReadFolder()
     End Sub
 
-    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp, dtpfrom.ValueChanged
+    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp, dtpfrom.ValueChanged, dtpfrom.DropDown
         ' Copies the picked date into the box that the search validates and reads.
         txtdtfrom.Text = dtpfrom.Value.ToShortDateString
     End Sub
 
-    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp, dtpto.ValueChanged
+    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp, dtpto.ValueChanged, dtpto.DropDown
         txtdtto.Text = dtpto.Value.ToShortDateString
     End Sub
 

@@ -15,9 +15,9 @@ Public Class frmDeleteData
     Dim NotiCnt As Integer
     Dim flag As Boolean
     Dim ChkDate As Boolean
-    Private Sub dp1_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dp1.CloseUp, dp1.ValueChanged
-        ' A date is only taken when one is picked (Mono's picker raises ValueChanged but never
-        ' CloseUp). Until then txtdate stays empty and date-wise deletes ask for a date.
+    Private Sub dp1_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dp1.CloseUp, dp1.ValueChanged, dp1.DropDown
+        ' A date is only taken once the calendar is opened (Mono raises DropDown but never CloseUp),
+        ' then the day picked in it. Until then txtdate stays empty and date-wise deletes ask for a date.
         txtdate.Text = dp1.Value.ToShortDateString
     End Sub
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click

@@ -500,13 +500,13 @@ Public Class frmInbox
         txtdtfrom.Focus()
     End Sub
 
-    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp, dtpfrom.ValueChanged
-        ' Search reads only the text boxes. A date picked in the calendar is copied into the box
-        ' as it is picked, and the box can also be typed into.
+    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp, dtpfrom.ValueChanged, dtpfrom.DropDown
+        ' Search reads only the text boxes. The box takes the picker's day as the calendar opens and
+        ' the day picked in it, and the box can also be typed into.
         txtdtfrom.Text = dtpfrom.Value.ToShortDateString
     End Sub
 
-    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp, dtpto.ValueChanged
+    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp, dtpto.ValueChanged, dtpto.DropDown
         txtdtto.Text = dtpto.Value.ToShortDateString
     End Sub
 

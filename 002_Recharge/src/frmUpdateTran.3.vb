@@ -213,13 +213,13 @@ Partial Public Class frmUpdateTran
         txtdtfrom.Focus()
     End Sub
 
-    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp, dtpfrom.ValueChanged
-        ' The text box is filled when a date is picked (Mono's picker raises ValueChanged but never
-        ' CloseUp). Text typed directly is passed to CDate as it stands when searching.
+    Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp, dtpfrom.ValueChanged, dtpfrom.DropDown
+        ' The text box takes the picker's day as its calendar opens (Mono raises DropDown but never
+        ' CloseUp) and the day picked in it. Text typed directly is passed to CDate as it stands when searching.
         txtdtfrom.Text = dtpfrom.Value.ToShortDateString
     End Sub
 
-    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp, dtpto.ValueChanged
+    Private Sub dtpto_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpto.CloseUp, dtpto.ValueChanged, dtpto.DropDown
         txtdtto.Text = dtpto.Value.ToShortDateString
     End Sub
 
