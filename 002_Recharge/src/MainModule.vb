@@ -367,6 +367,30 @@ Module MainModule
     End Function
 
     ''' <summary>
+    ''' A field for a CSV or text export: one holding a comma, a quote or a line break is put in
+    ''' quotes, its quotes doubled, so it stays one column.
+    ''' </summary>
+    Public Function CsvField(ByVal s As String) As String
+        If s.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) < 0 Then Return s
+        Return """" & s.Replace("""", """""") & """"
+    End Function
+
+    ''' <summary>A date as a #date# literal reads it: month first, whatever the machine's format.</summary>
+    Public Function JetDate(ByVal d As Date) As String
+        Return d.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>The ids of the Excel processes running now, taken before an export starts its own.</summary>
+    Public Function ExcelIds() As Integer()
+        Return Array.ConvertAll(Process.GetProcessesByName("EXCEL"), Function(p) p.Id)
+    End Function
+
+    ''' <summary>The Excel processes started since the ids were taken: the export's own, which it ends.</summary>
+    Public Function ExcelStartedSince(ByVal before As Integer()) As Process()
+        Return Array.FindAll(Process.GetProcessesByName("EXCEL"), Function(p) Array.IndexOf(before, p.Id) < 0)
+    End Function
+
+    ''' <summary>
     ''' FileInfo.Exists is False for a folder of the same name. An empty or malformed path throws
     ''' from the FileInfo constructor instead of returning False.
     ''' </summary>

@@ -76,7 +76,8 @@ Namespace Global.System.Data.OleDb
                 If s.Trim() <> "" Then derived = False
                 If s.Length > 1 AndAlso s.StartsWith("#") Then
                     Dim d As Date
-                    If Not ParseDate(s.Trim("#"c), d) Then Throw New InvalidOperationException("Syntax error in date in query expression '" & s & "'.")
+                    ' Jet reads a #date# month first where it can, whatever the machine's format.
+                    If Not (Date.TryParse(s.Trim("#"c), CultureInfo.GetCultureInfo("en-US"), DateTimeStyles.NoCurrentDateDefault, d) OrElse ParseDate(s.Trim("#"c), d)) Then Throw New InvalidOperationException("Syntax error in date in query expression '" & s & "'.")
                     s = "'" & Stored(d, False) & "'"
                 ElseIf Regex.IsMatch(s, "^\[\s*select\b", RegexOptions.IgnoreCase) Then
                     l.Add("(")
