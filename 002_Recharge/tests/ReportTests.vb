@@ -24,7 +24,11 @@ Module ReportHelp
     Public Function FileRows(ByVal path As String) As List(Of String())
         Dim all As New List(Of String())
         If path.EndsWith(".csv") Or path.EndsWith(".txt") Then
-            all = IO.File.ReadAllLines(path).Select(Function(l) l.Split(","c).Select(AddressOf Cell).ToArray()).ToList()
+            Using csv As New FileIO.TextFieldParser(path) With {.Delimiters = {","}, .HasFieldsEnclosedInQuotes = True}
+                While Not csv.EndOfData
+                    all.Add(csv.ReadFields().Select(AddressOf Cell).ToArray())
+                End While
+            End Using
         Else
             Using file = IO.File.OpenRead(path)
                 Dim sheet = WorkbookFactory.Create(file).GetSheetAt(0)
@@ -36,6 +40,13 @@ Module ReportHelp
             End Using
         End If
         Return all.Skip(1).ToList()
+    End Function
+
+    ''' <summary>Starts a process named EXCEL, as a spreadsheet the user has open elsewhere; the caller ends it.</summary>
+    Public Function OtherExcel() As Diagnostics.Process
+        Dim exe = IO.Path.Combine(IO.Path.GetTempPath(), "EXCEL")
+        If Not IO.File.Exists(exe) Then IO.File.Copy("/bin/sleep", exe)
+        Return Diagnostics.Process.Start(exe, "600")
     End Function
 
     ''' <summary>A cell to compare: dates in one form (a list shows 09:00, Excel 9:00), blanks as "".</summary>
