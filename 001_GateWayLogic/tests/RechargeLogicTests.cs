@@ -143,6 +143,37 @@ namespace GateWayLogic.Tests
             Check(Send(method, mobile, amount, password), status, idPattern, reason);
         }
 
+        // A failure reply of only an id and its status word (the stand-in always gives a reason, so a
+        // listener here answers in its place): the failure is read, with the whole reply as its reason.
+        [Fact]
+        public void SmsachariyaFailureWithoutReasonFails()
+        {
+            TcpListener provider = new TcpListener(IPAddress.Loopback, 0);
+            provider.Start();
+            IWebProxy standIn = WebRequest.DefaultWebProxy;
+            WebRequest.DefaultWebProxy = new WebProxy("127.0.0.1", ((IPEndPoint)provider.LocalEndpoint).Port);
+            ThreadPool.QueueUserWorkItem(_ =>
+            {
+                using (TcpClient client = provider.AcceptTcpClient())
+                using (NetworkStream stream = client.GetStream())
+                {
+                    StreamReader request = new StreamReader(stream);
+                    while (!string.IsNullOrEmpty(request.ReadLine())) { }
+                    byte[] reply = System.Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK\r\nContent-Length: 13\r\n\r\n100001,FAILED");
+                    stream.Write(reply, 0, reply.Length);
+                }
+            });
+            try
+            {
+                Check(Send("smsachariya"), 1, null, "100001,FAILED");
+            }
+            finally
+            {
+                WebRequest.DefaultWebProxy = standIn;
+                provider.Stop();
+            }
+        }
+
         [Fact]
         public void SmsachariyaLeavesRechargeType6Unparsed()
         {

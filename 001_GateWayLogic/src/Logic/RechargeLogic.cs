@@ -487,7 +487,7 @@ namespace GateWayLogic.Logic
                     Obj.Status = Convert.ToInt32(1);
 
                     string[] failed = Obj.ResponseText.Split(',');
-                    if (failed.Length >= 2)
+                    if (failed.Length > 2)
                     {
                         // The first two fields are dropped and the rest are joined with no
                         // separator. For example, "a,b, c, d" becomes "c d" after Trim.
