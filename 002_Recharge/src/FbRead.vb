@@ -31,14 +31,16 @@ Public Class FbRead
 
 
     Public Sub ReadMessage()
-        ' Runs until FbConnectIn is cleared, either by a logout line below or by FbWrite on exit.
+        ' Runs until FbConnectIn is cleared, either by a logout line or the end of the child's
+        ' output below, or by FbWrite on exit.
         While (FbConnectIn)
             Try
                 readerStdOut = Ping_runProcessFb.StandardOutput
                 Application.DoEvents()
-                ' Blocks until the child prints a line. At end of stream this returns Nothing,
-                ' which equals "" and is skipped.
+                ' Blocks until the child prints a line. At end of stream (the child has ended)
+                ' this returns Nothing, which ends the loop as a logout line does.
                 output = readerStdOut.ReadLine()
+                If output Is Nothing Then FbConnectIn = False
                 If Not (output = "") And Not (output = "message sent") Then
                     If output.Contains("login successfully") Then
                         FbIn = True

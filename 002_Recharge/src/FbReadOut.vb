@@ -36,15 +36,16 @@ Public Class FbReadOut
 
 
     Public Sub ReadMessage()
-        ' Runs until FbConnect(i) is cleared, either by a logout line below or by FbWriteOut on
-        ' exit.
+        ' Runs until FbConnect(i) is cleared, either by a logout line or the end of the child's
+        ' output below, or by FbWriteOut on exit.
         While (FbConnect(i))
             Try
                 readerStdOut = ObjRunProcessOutFb(i).StandardOutput
                 Application.DoEvents()
-                ' Blocks until the child prints a line. Nothing at end of stream equals "" and is
-                ' skipped.
+                ' Blocks until the child prints a line. Nothing at end of stream (the child has
+                ' ended) ends the loop as a logout line does.
                 output = readerStdOut.ReadLine()
+                If output Is Nothing Then FbConnect(i) = False
                 If Not (output = "") And Not (output = "message sent") Then
                     If output.Contains("login successfully") Then
                         ' Both flags are set only for this index; other accounts are untouched.

@@ -39,8 +39,9 @@ Public Class YahooRead
                 readerStdOut = Ping_runProcess.StandardOutput
                 Application.DoEvents()
                 output = readerStdOut.ReadLine
-                ' At end of stream ReadLine returns Nothing, which VB compares as equal to "", so
-                ' it is skipped like a blank line.
+                ' At end of stream (the client has ended) ReadLine returns Nothing, which ends the
+                ' loop as a Logout line does.
+                If output Is Nothing Then YahooConnectIn = False
                 If output <> "" Then
                     If output.Contains("Connected") = True Then
                         YahooIn = True

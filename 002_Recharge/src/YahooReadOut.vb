@@ -48,8 +48,10 @@ Public Class YahooReadOut
             Try
                 readerStdOut = ObjRunProcessOut(i).StandardOutput
                 Application.DoEvents()
-                ' Blocks until a line arrives. Nothing at end of stream equals "" and is skipped.
+                ' Blocks until a line arrives. Nothing at end of stream (the child has ended) ends
+                ' the loop as a Logout line does.
                 output = readerStdOut.ReadLine()
+                If output Is Nothing Then Recharge.YahooConnect(i) = False
                 If output <> "" Then
                     ' Tested first, so a line with both "Connected" and "message" counts as
                     ' connected.

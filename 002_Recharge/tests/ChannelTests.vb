@@ -90,6 +90,22 @@ Public Class ChannelTests
         Assert.StartsWith("Channel" & i & " stopped", txtlog(i))
     End Sub
 
+    ''' <summary>The channel's chat client ends without a logout line (here it is killed): the channel is no longer connected.</summary>
+    <Theory>
+    <InlineData("Yahoo", 5)>
+    <InlineData("Fb", 6)>
+    Public Sub ChatChannelEndsWhenItsClientEnds(ByVal kind As String, ByVal i As Integer)
+        Dim f = Main()
+        AddChannel(i, kind, "airtel", "", False, "supplier" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Press(i, f.btnChnlStart)
+        Dim java As Process = If(kind = "Yahoo", ObjRunProcessOut(i), ObjRunProcessOutFb(i))
+        Dim threads = If(kind = "Yahoo", {thr_YahooReadOut(i), thr_YahooWriteOut(i), thrProcessQOut(i)}, {thr_FbReadOut(i), thr_FbWriteOut(i), thrProcessQOutFb(i)})
+        java.Kill()
+        Assert.True(Until(Function() Not (YahooConnect(i) Or FbConnect(i))), txtlog(i))
+        Assert.True(threads.All(Function(t) t.Join(5000)))
+        Press(i, f.btnChnlStop)
+    End Sub
+
     <Fact>
     Public Sub ChatChannelFailedLoginShowsInList()
         Dim f = Main()
@@ -134,6 +150,26 @@ Public Class ChannelTests
             Assert.True(threads.All(Function(t) t.Join(5000)))
             Assert.False(If(yahoo, YahooConnectIn, FbConnectIn))
         Next
+    End Sub
+
+    ''' <summary>The program's own account's chat client ends without a logout line: the account is no longer connected.</summary>
+    <Theory>
+    <InlineData("Yahoo")>
+    <InlineData("Fb")>
+    Public Sub OwnAccountEndsWhenItsClientEnds(ByVal kind As String)
+        Dim f = Main()
+        Dim yahoo = kind = "Yahoo"
+        Dim id = If(yahoo, f.txtYahooId, f.txtFbId)
+        Dim pwd = If(yahoo, f.txtYahooPwd, f.txtFbPwd)
+        id.Text = "desk" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        pwd.Text = "pw"
+        Dim start = If(yahoo, f.btnYahooInStart, f.btnFbInStart)
+        start.PerformClick()
+        Dim java = If(yahoo, Ping_runProcess, Ping_runProcessFb)
+        Dim threads = If(yahoo, {thr_YahooRead, thr_YahooWrite}, {thr_FbRead, thr_FbWrite})
+        java.Kill()
+        Assert.True(Until(Function() Not If(yahoo, YahooConnectIn, FbConnectIn)))
+        Assert.True(threads.All(Function(t) t.Join(5000)))
     End Sub
 
     <Theory>
