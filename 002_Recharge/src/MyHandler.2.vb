@@ -1,4 +1,5 @@
 Imports System.Data.OleDb
+Imports System.Web
 Imports RedCorona.Net
 Partial Public Class MyHandler
     Inherits SubstitutingFileReader
@@ -18,21 +19,25 @@ Partial Public Class MyHandler
             If Type = "Admin" Then
                 ocmd = New OleDbCommand("select UName,MobileNo from UserInfo where TypeName='Distributor' and Parent=?", con)
                 ocmd.Parameters.AddWithValue("Parent", UName)
+                odr.Close()
                 odr = ocmd.ExecuteReader
             ElseIf Type = "Distributor" Then
                 ocmd = New OleDbCommand("select UName,MobileNo from UserInfo where TypeName='Dealer' and Parent=?", con)
                 ocmd.Parameters.AddWithValue("Parent", UName)
+                odr.Close()
                 odr = ocmd.ExecuteReader
             ElseIf Type = "Dealer" Then
                 ocmd = New OleDbCommand("select UName,MobileNo from UserInfo where TypeName='User' and Parent=?", con)
                 ocmd.Parameters.AddWithValue("Parent", UName)
+                odr.Close()
                 odr = ocmd.ExecuteReader
             End If
             ddl = ""
             While odr.Read
-                ddl += "<option value= " & odr.Item("MobileNo") & ">" & odr.Item("MobileNo") & "(" & odr.Item("UName") & ") </option>"
+                ddl += "<option value= """ & HttpUtility.HtmlEncode(odr.Item("MobileNo")) & """>" & HttpUtility.HtmlEncode(odr.Item("MobileNo")) & "(" & HttpUtility.HtmlEncode(odr.Item("UName")) & ") </option>"
             End While
         End If
+        odr.Close()
         Return ddl
     End Function
     Function GetSrchRecharge(ByVal query As String)
