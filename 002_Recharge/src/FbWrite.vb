@@ -12,29 +12,33 @@ Public Class FbWrite
     ''' </summary>
     Public Sub WriteMessage()
         While (FbConnectIn)
-            If SentFb = True Then
-                WriterStdIn = Ping_runProcessFb.StandardInput
-                If (WMessageFb = "Loggout") Then
-                    WriterStdIn.WriteLine("logout " & WIdFb & " " & WMessageFb)
-                Else
-                    ' "exit" sends EXIT, clears FbConnectIn so both this loop and the reader stop,
-                    ' and drops every shared reference.
-                    If (WMessageFb = "exit") Then
-                        FbConnectIn = False
-                        FbButtons = False
-                        WriterStdIn.WriteLine("EXIT")
-                        ObjFbRead = Nothing
-                        thr_FbRead = Nothing
-                        ObjFbWrite = Nothing
-                        thr_FbWrite = Nothing
-                        Ping_runProcessFb = Nothing
-                        Ping_runStartInfoFb = Nothing
+            Try
+                If SentFb = True Then
+                    WriterStdIn = Ping_runProcessFb.StandardInput
+                    If (WMessageFb = "Loggout") Then
+                        WriterStdIn.WriteLine("logout " & WIdFb & " " & WMessageFb)
                     Else
-                        WriterStdIn.WriteLine("send " & WIdFb & " " & WMessageFb)
+                        ' "exit" sends EXIT, clears FbConnectIn so both this loop and the reader stop,
+                        ' and drops every shared reference.
+                        If (WMessageFb = "exit") Then
+                            FbConnectIn = False
+                            FbButtons = False
+                            WriterStdIn.WriteLine("EXIT")
+                            ObjFbRead = Nothing
+                            thr_FbRead = Nothing
+                            ObjFbWrite = Nothing
+                            thr_FbWrite = Nothing
+                            Ping_runProcessFb = Nothing
+                            Ping_runStartInfoFb = Nothing
+                        Else
+                            WriterStdIn.WriteLine("send " & WIdFb & " " & WMessageFb)
+                        End If
                     End If
+                    SentFb = False
                 End If
-                SentFb = False
-            End If
+            Catch ex As Exception
+                FbLog = FbLog.Insert(0, "Error In Incoming fb Write " & ex.Message.ToString & vbCrLf)
+            End Try
             Thread.Sleep(500)
         End While
     End Sub

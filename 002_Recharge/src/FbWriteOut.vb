@@ -21,32 +21,36 @@ Public Class FbWriteOut
     ''' </summary>
     Public Sub WriteMessage()
         While (FbConnect(i))
-            If SentOutFb(i) = True Then
-                WriterStdIn = ObjRunProcessOutFb(i).StandardInput
-                If (WMessageOutFb(i) = "Loggout") Then
-                    WriterStdIn.WriteLine("logout " & WIdOutFb(i) & " " & WMessageOutFb(i))
-                    SentOutFb(i) = False
-                    WIdOutFb(i) = ""
-                    WMessageOutFb(i) = ""
-                Else
-                    ' Clearing FbConnect(i) ends this loop and, after its current pass,
-                    ' FbReadOut's loop for the same index.
-                    If (WMessageOutFb(i) = "exit") Then
-                        WriterStdIn.WriteLine("EXIT")
+            Try
+                If SentOutFb(i) = True Then
+                    WriterStdIn = ObjRunProcessOutFb(i).StandardInput
+                    If (WMessageOutFb(i) = "Loggout") Then
+                        WriterStdIn.WriteLine("logout " & WIdOutFb(i) & " " & WMessageOutFb(i))
                         SentOutFb(i) = False
                         WIdOutFb(i) = ""
                         WMessageOutFb(i) = ""
-                        ObjRunProcessOutFb(i) = Nothing
-                        ObjRunStarInFoFb(i) = Nothing
-                        FbConnect(i) = False
                     Else
-                        WriterStdIn.WriteLine("send " & WIdOutFb(i) & " " & WMessageOutFb(i))
-                        SentOutFb(i) = False
-                        WIdOutFb(i) = ""
-                        WMessageOutFb(i) = ""
+                        ' Clearing FbConnect(i) ends this loop and, after its current pass,
+                        ' FbReadOut's loop for the same index.
+                        If (WMessageOutFb(i) = "exit") Then
+                            WriterStdIn.WriteLine("EXIT")
+                            SentOutFb(i) = False
+                            WIdOutFb(i) = ""
+                            WMessageOutFb(i) = ""
+                            ObjRunProcessOutFb(i) = Nothing
+                            ObjRunStarInFoFb(i) = Nothing
+                            FbConnect(i) = False
+                        Else
+                            WriterStdIn.WriteLine("send " & WIdOutFb(i) & " " & WMessageOutFb(i))
+                            SentOutFb(i) = False
+                            WIdOutFb(i) = ""
+                            WMessageOutFb(i) = ""
+                        End If
                     End If
                 End If
-            End If
+            Catch ex As Exception
+                txtlog(i) = txtlog(i).Insert(0, "Error In OutGoing Fb WriteOut " & ex.Message.ToString & vbCrLf)
+            End Try
             Thread.Sleep(500)
         End While
     End Sub

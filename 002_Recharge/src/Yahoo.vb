@@ -10,31 +10,35 @@ Public Class YahooWrite
     Public Sub WriteMessage()
 
         Do Until Recharge.YahooConnectIn = False
-            If Recharge.Sent = True Then
-                WriterStdIn = Recharge.Ping_runProcess.StandardInput
-                ' "Loggout" sends a logout for WId, "exit" ends the client, and any other text is
-                ' sent to WId.
-                If Recharge.WMessage = "Loggout" Then
-                    WriterStdIn.WriteLine("logout " & Recharge.WId & " " & Recharge.WMessage)
-                ElseIf Recharge.WMessage = "exit" Then
-                    WriterStdIn.WriteLine("EXIT")
-                    Recharge.WMessage = ""
+            Try
+                If Recharge.Sent = True Then
+                    WriterStdIn = Recharge.Ping_runProcess.StandardInput
+                    ' "Loggout" sends a logout for WId, "exit" ends the client, and any other text is
+                    ' sent to WId.
+                    If Recharge.WMessage = "Loggout" Then
+                        WriterStdIn.WriteLine("logout " & Recharge.WId & " " & Recharge.WMessage)
+                    ElseIf Recharge.WMessage = "exit" Then
+                        WriterStdIn.WriteLine("EXIT")
+                        Recharge.WMessage = ""
+                        Recharge.Sent = False
+                        Recharge.YahooButtons = False
+                        Recharge.ObjYahooRead = Nothing
+                        Recharge.thr_YahooRead = Nothing
+                        Recharge.ObjYahooWrite = Nothing
+                        Recharge.thr_YahooWrite = Nothing
+                        Recharge.Ping_runProcess = Nothing
+                        Recharge.Ping_runStartInfo = Nothing
+                        ' Clearing this ends the loop after the current pass.
+                        Recharge.YahooConnectIn = False
+                    Else
+                        WriterStdIn.WriteLine("send " & Recharge.WId & " " & Recharge.WMessage)
+                    End If
+                    ' Cleared after writing so the next poll does not write the same command again.
                     Recharge.Sent = False
-                    Recharge.YahooButtons = False
-                    Recharge.ObjYahooRead = Nothing
-                    Recharge.thr_YahooRead = Nothing
-                    Recharge.ObjYahooWrite = Nothing
-                    Recharge.thr_YahooWrite = Nothing
-                    Recharge.Ping_runProcess = Nothing
-                    Recharge.Ping_runStartInfo = Nothing
-                    ' Clearing this ends the loop after the current pass.
-                    Recharge.YahooConnectIn = False
-                Else
-                    WriterStdIn.WriteLine("send " & Recharge.WId & " " & Recharge.WMessage)
                 End If
-                ' Cleared after writing so the next poll does not write the same command again.
-                Recharge.Sent = False
-            End If
+            Catch ex As Exception
+                Recharge.YahooLog = Recharge.YahooLog.Insert(0, "Error In Incoming Yahoo Write " & ex.Message.ToString & vbNewLine)
+            End Try
             Threading.Thread.Sleep(500)
         Loop
 
@@ -56,30 +60,34 @@ Public Class YahooWriteOut
     Public Sub WriteMessage()
 
         Do Until Recharge.YahooConnect(i) = False
-            If Recharge.SentOut(i) = True Then
-                WriterStdIn = Recharge.ObjRunProcessOut(i).StandardInput
-                If Recharge.WMessageOut(i) = "Loggout" Then
-                    WriterStdIn.WriteLine("logout " & Recharge.WIdOut(i) & " " & Recharge.WMessageOut(i))
-                    Recharge.SentOut(i) = False
-                    Recharge.WIdOut(i) = ""
-                    Recharge.WMessageOut(i) = ""
-                ElseIf Recharge.WMessageOut(i) = "exit" Then
-                    WriterStdIn.WriteLine("EXIT")
-                    Recharge.SentOut(i) = False
-                    Recharge.WIdOut(i) = ""
-                    Recharge.WMessageOut(i) = ""
-                    Recharge.ObjRunProcessOut(i) = Nothing
-                    Recharge.ObjRunStarInFo(i) = Nothing
-                    ' This also stops ReadMessage for the same index, because both loops test
-                    ' YahooConnect(i).
-                    Recharge.YahooConnect(i) = False
-                Else
-                    WriterStdIn.WriteLine("send " & Recharge.WIdOut(i) & " " & Recharge.WMessageOut(i))
-                    Recharge.SentOut(i) = False
-                    Recharge.WIdOut(i) = ""
-                    Recharge.WMessageOut(i) = ""
+            Try
+                If Recharge.SentOut(i) = True Then
+                    WriterStdIn = Recharge.ObjRunProcessOut(i).StandardInput
+                    If Recharge.WMessageOut(i) = "Loggout" Then
+                        WriterStdIn.WriteLine("logout " & Recharge.WIdOut(i) & " " & Recharge.WMessageOut(i))
+                        Recharge.SentOut(i) = False
+                        Recharge.WIdOut(i) = ""
+                        Recharge.WMessageOut(i) = ""
+                    ElseIf Recharge.WMessageOut(i) = "exit" Then
+                        WriterStdIn.WriteLine("EXIT")
+                        Recharge.SentOut(i) = False
+                        Recharge.WIdOut(i) = ""
+                        Recharge.WMessageOut(i) = ""
+                        Recharge.ObjRunProcessOut(i) = Nothing
+                        Recharge.ObjRunStarInFo(i) = Nothing
+                        ' This also stops ReadMessage for the same index, because both loops test
+                        ' YahooConnect(i).
+                        Recharge.YahooConnect(i) = False
+                    Else
+                        WriterStdIn.WriteLine("send " & Recharge.WIdOut(i) & " " & Recharge.WMessageOut(i))
+                        Recharge.SentOut(i) = False
+                        Recharge.WIdOut(i) = ""
+                        Recharge.WMessageOut(i) = ""
+                    End If
                 End If
-            End If
+            Catch ex As Exception
+                Recharge.txtlog(i) = Recharge.txtlog(i).Insert(0, "Error In OutGoing Yahoo WriteOut " & ex.Message.ToString & vbCrLf)
+            End Try
             Threading.Thread.Sleep(500)
         Loop
 
