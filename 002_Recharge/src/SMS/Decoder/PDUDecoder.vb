@@ -95,9 +95,8 @@ Public Class PDUDecoder
                     result.DestinationReceivedDate = PDU.TP_DP
                     result.StatusFromReport = CType(PDU.status, SMS_STATUS_REPORT.EnumStatus)
                 Case Else
-                    ' For any other type, PDU stays Nothing, so the tp_DCS access below throws and
-                    ' the catch sets the error text.
-                    Stop
+                    ' Any other type is not decoded: the catch sets the error text.
+                    Throw New NotSupportedException("PDU type " & SMSType.ToString())
             End Select
 
             ' A data coding scheme of 0 is the 7-bit default alphabet. Any other value is decoded
