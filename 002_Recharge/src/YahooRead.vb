@@ -46,13 +46,13 @@ Public Class YahooRead
                     If output.Contains("Connected") = True Then
                         YahooIn = True
                     ElseIf output.Contains("message") = True Then
-                        ' The third space-separated token is taken as the sender. Every occurrence
-                        ' of it is removed from the text after the first nine characters, and the
-                        ' rest is queued as "sender||text".
+                        ' The third space-separated token is taken as the sender. Its first
+                        ' occurrence is removed from the text after the first nine characters, and
+                        ' the rest is queued as "sender||text".
                         a = output.Split(CChar(" "))
                         messtr = output
                         messtr = messtr.Substring(9)
-                        messtr = Trim(messtr.Replace(a(2), ""))
+                        messtr = Trim(messtr.Remove(messtr.IndexOf(a(2)), a(2).Length))
                         ArrayListRequestQueueIn.Add(a(2) & "||" & messtr)
                     ElseIf output.Contains("Logout") = True Then
                         ' Clearing the flag ends the loop once the pause below finishes.

@@ -64,7 +64,7 @@ Public Class YahooReadOut
                         a = output.Split(" ")
                         messtr = output
                         messtr = messtr.Substring(9)
-                        messtr = Trim(messtr.Replace(a(2), ""))
+                        messtr = Trim(messtr.Remove(messtr.IndexOf(a(2)), a(2).Length))
                         Recharge.ArrayListRequestQueueOut(i).Add(a(2) & "||" & messtr)
                     ElseIf output.Contains("Logout") Then
                         Recharge.ObjRunProcessOut(i) = Nothing

@@ -74,6 +74,9 @@ Public Class ChannelTests
         Drop(ChatDir & "/" & LCase(kind) & "/" & id, "dealer7", text)
         Assert.True(Until(Function() Received(i, "dealer7", text) = 1), txtlog(i))
         Assert.Contains("Message: " & text, txtlog(i))
+        Dim text2 = "Balance of dealer7 is Rs 500 ref " & Guid.NewGuid().ToString("N")
+        Drop(ChatDir & "/" & LCase(kind) & "/" & id, "dealer7", text2)
+        Assert.True(Until(Function() Received(i, "dealer7", text2) = 1), txtlog(i))
 
         f.cmbChannel.SelectedItem = "Channel" & i
         f.mnuInbox.PerformClick()
@@ -143,6 +146,9 @@ Public Class ChannelTests
                 Dim text = "balance request " & Guid.NewGuid().ToString("N")
                 Drop(ChatDir & "/" & LCase(kind) & "/" & id.Text, "user9", text)
                 Assert.True(Until(Function() If(yahoo, ArrayListRequestQueueIn, ArrayListRequestQueueInFb).Cast(Of String)().Any(Function(s) s.Contains(text))))
+                Dim text2 = "user9 balance " & Guid.NewGuid().ToString("N")
+                Drop(ChatDir & "/" & LCase(kind) & "/" & id.Text, "user9", text2)
+                Assert.True(Until(Function() If(yahoo, ArrayListRequestQueueIn, ArrayListRequestQueueInFb).Cast(Of String)().Any(Function(s) s.Contains(text2))))
                 Assert.Equal("", status.Text)
             End If
             [stop].PerformClick()
