@@ -44,7 +44,7 @@ Public Class frmStatement
         If sqlWelmevia <> "" Then
             ' Quotes in the name are doubled to fit the SQL string literal, and dates go inside #
             ' delimiters. UNION drops rows that match in all nine columns.
-            query = "SELECT   CreatedDate as [Date] ,Remark,PaymentType as PaymentBY,'-' as Debit,Amount as Credit ,CurrentBalance as Balance ,CreditType as Type ,DebitFromUser as Against,RechargeId from CreditDetail where UserName='" & Replace(sqlWelmevia, "'", "''") & "' UNION SELECT   CreatedDate as [Date] ,Remark,PaymentType as PaymentBY,Amount as Debit ,'-' as Credit,CurrentBalance as Balance ,DebitType as Type ,CreditToUser as Against,RechargeId from DebitDetail where UserName='" & Replace(sqlWelmevia, "'", "''") & "' and CreatedDate between #" & Date.Now & "# and  #" & DateAdd(DateInterval.Day, -30, Date.Now) & "# "
+            query = "SELECT   CreatedDate as [Date] ,Remark,PaymentType as PaymentBY,'-' as Debit,Amount as Credit ,CurrentBalance as Balance ,CreditType as Type ,DebitFromUser as Against,RechargeId from CreditDetail where UserName='" & Replace(sqlWelmevia, "'", "''") & "' and CreatedDate between #" & JetDate(DateAdd(DateInterval.Day, 1, Date.Now)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, -30, Date.Now)) & "# UNION SELECT   CreatedDate as [Date] ,Remark,PaymentType as PaymentBY,Amount as Debit ,'-' as Credit,CurrentBalance as Balance ,DebitType as Type ,CreditToUser as Against,RechargeId from DebitDetail where UserName='" & Replace(sqlWelmevia, "'", "''") & "' and CreatedDate between #" & JetDate(DateAdd(DateInterval.Day, 1, Date.Now)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, -30, Date.Now)) & "# "
 
             ' The ordering applies to the whole union, not just the DebitDetail part.
             query = query & "" & " order by [Date] desc"
@@ -115,20 +115,22 @@ Public Class frmStatement
     Private Sub cmdsearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdsearch.Click
         If txtdtfrom.Text = "" Or txtdtto.Text = "" Then
             MsgBox("Enter Date to Search.", MsgBoxStyle.OkOnly, "Enter Details")
+        ElseIf Not IsDate(txtdtfrom.Text) Or Not IsDate(txtdtto.Text) Then
+            MsgBox("Enter a valid Date.", MsgBoxStyle.OkOnly, "Enter Details")
         Else
             flag = False
 
             ' The upper bound is the To date plus one day, so rows later on the To date are
             ' included, e.g. To 05/06 becomes #06/06#. BETWEEN is inclusive, so a row at exactly
             ' midnight of the next day also matches.
-            query = "SELECT   CreatedDate as [Date] ,Remark,PaymentType as PaymentBY,'-' as Debit,Amount as Credit ,CurrentBalance as Balance ,CreditType as Type ,DebitFromUser as Against,RechargeId from CreditDetail where UserName='" & Replace(txtuname.Text, "'", "''") & "' and  CreatedDate between #" & CDate(txtdtfrom.Text) & "# and  #" & DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text)) & "#    UNION SELECT   CreatedDate as [Date] ,Remark,PaymentType as PaymentBY,Amount as Debit ,'-' as Credit,CurrentBalance as Balance ,DebitType as Type ,CreditToUser as Against,RechargeId from DebitDetail where UserName='" & Replace(txtuname.Text, "'", "''") & "' and CreatedDate between #" & CDate(txtdtfrom.Text) & "# and  #" & DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text)) & "# "
+            query = "SELECT   CreatedDate as [Date] ,Remark,PaymentType as PaymentBY,'-' as Debit,Amount as Credit ,CurrentBalance as Balance ,CreditType as Type ,DebitFromUser as Against,RechargeId from CreditDetail where UserName='" & Replace(txtuname.Text, "'", "''") & "' and  CreatedDate between #" & JetDate(CDate(txtdtfrom.Text)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))) & "#    UNION SELECT   CreatedDate as [Date] ,Remark,PaymentType as PaymentBY,Amount as Debit ,'-' as Credit,CurrentBalance as Balance ,DebitType as Type ,CreditToUser as Against,RechargeId from DebitDetail where UserName='" & Replace(txtuname.Text, "'", "''") & "' and CreatedDate between #" & JetDate(CDate(txtdtfrom.Text)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))) & "# "
 
             query = query & "" & " order by [Date] desc"
 
             ' UNION ALL keeps two identical amounts, so both are counted in the totals. Each side
             ' fills the other column with '0'. With no matching rows the sums come back null and
             ' the labels show empty.
-            com1 = New OleDbCommand("select sum(Debit) as Debit, sum(Credit) as Credit from (SELECT   '0' as Debit,Amount as Credit from CreditDetail where UserName='" & Replace(txtuname.Text, "'", "''") & "' and  CreatedDate between #" & CDate(txtdtfrom.Text) & "# and  #" & DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text)) & "#    UNION ALL SELECT  Amount as Debit,  '0' as Credit from DebitDetail where UserName='" & Replace(txtuname.Text, "'", "''") & "' and CreatedDate between #" & CDate(txtdtfrom.Text) & "# and  #" & DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text)) & "#  )", con)
+            com1 = New OleDbCommand("select sum(Debit) as Debit, sum(Credit) as Credit from (SELECT   '0' as Debit,Amount as Credit from CreditDetail where UserName='" & Replace(txtuname.Text, "'", "''") & "' and  CreatedDate between #" & JetDate(CDate(txtdtfrom.Text)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))) & "#    UNION ALL SELECT  Amount as Debit,  '0' as Credit from DebitDetail where UserName='" & Replace(txtuname.Text, "'", "''") & "' and CreatedDate between #" & JetDate(CDate(txtdtfrom.Text)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))) & "#  )", con)
             dr1 = com1.ExecuteReader
             If dr1.Read = True Then
                 lblDr1.Text = dr1.Item("Debit").ToString
@@ -137,6 +139,7 @@ Public Class frmStatement
                 lblDr1.Text = ""
                 lblCr.Text = ""
             End If
+            dr1.Close()
 
             ReadFolder()
             ' This clears the inputs, so query is the only record of the search and export depends
@@ -177,6 +180,7 @@ Public Class frmStatement
         If dr1.Read = True Then
             txtuname.Text = dr1.GetString(0)
         End If
+        dr1.Close()
     End Sub
 
     Private Sub cmdreset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdreset.Click
@@ -247,9 +251,9 @@ Public Class frmStatement
                     a(i) = ""
                 End If
             Next
-            str = (a(0))
+            str = CsvField(a(0))
             For i = 1 To dr.FieldCount - 1
-                str = str + "," + a(i)
+                str = str + "," + CsvField(a(i))
             Next
 
             sw.WriteLine(str)
@@ -259,6 +263,7 @@ Public Class frmStatement
         MsgBox("Export Completed")
     End Sub
     Private Sub WriteExcel()
+        Dim excelBefore As Integer() = ExcelIds()
         Dim portApp As New Excel.Application
         Dim tempdoc As Excel.Workbook
         Dim sheet As Excel.Worksheet
@@ -300,7 +305,7 @@ Public Class frmStatement
                 sheet = Nothing
                 tempdoc = Nothing
                 portApp = Nothing
-                Dim pr As Process() = System.Diagnostics.Process.GetProcessesByName("EXCEL")
+                Dim pr As Process() = ExcelStartedSince(excelBefore)
                 Dim n As Integer
                 For n = 0 To pr.Length - 1
                     proc = pr(n)
@@ -308,7 +313,7 @@ Public Class frmStatement
                 Next
                 MsgBox("Export Completed")
             Else
-                Dim pr As Process() = System.Diagnostics.Process.GetProcessesByName("EXCEL")
+                Dim pr As Process() = ExcelStartedSince(excelBefore)
                 Dim j As Integer
                 For j = 0 To pr.Length - 1
                     proc = pr(j)
