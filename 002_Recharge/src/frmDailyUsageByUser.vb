@@ -31,13 +31,13 @@ Public Class frmDailyUsageByUser
 
     Private Sub frmDailyUsageByUser_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Today's rows are matched by comparing the formatted CurTime with Now.Date as text.
-        ' Grouping is on the raw CurTime, so each distinct timestamp gives its own row, unlike the
-        ' search query.
-        query = "SELECT UserName,channel, Format(CurTime,'Short Date') as [Date],Service,SerType,Sum ( Iif ([Status]='Pending',Amount ,0)) as [Pending],Sum ( Iif ([Status]='InProcess',Amount ,0)) as [InProcess],Sum ( Iif ([Status]='Timeout',Amount ,0)) as [Timeout],Sum ( Iif ([Status]='Success',Amount ,0)) as [Success],Sum ( Iif ([Status]='Failed',Amount ,0)) as [Failed] from rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' group by UserName,Channel,CurTime,Service,SerType"
+        ' Grouping is on the formatted CurTime, so each user, channel and service gives one row
+        ' for the day, as in the search query.
+        query = "SELECT UserName,channel, Format(CurTime,'Short Date') as [Date],Service,SerType,Sum ( Iif ([Status]='Pending',Amount ,0)) as [Pending],Sum ( Iif ([Status]='InProcess',Amount ,0)) as [InProcess],Sum ( Iif ([Status]='Timeout',Amount ,0)) as [Timeout],Sum ( Iif ([Status]='Success',Amount ,0)) as [Success],Sum ( Iif ([Status]='Failed',Amount ,0)) as [Failed] from rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' group by UserName,Channel,Format(CurTime,'Short Date'),Service,SerType"
         ' The totals row sums the five status columns of the grouped query used as a subquery. Its
         ' inner query must stay identical to the list query, or the totals will not match the
         ' list.
-        LiQueryTally = "select sum([Pending]),sum([InProcess]),sum([Timeout]),sum([Success]),sum([Failed]) from (SELECT UserName,channel, Format(CurTime,'Short Date') as [Date],Service,SerType,Sum ( Iif ([Status]='Pending',Amount ,0)) as [Pending],Sum ( Iif ([Status]='InProcess',Amount ,0)) as [InProcess],Sum ( Iif ([Status]='Timeout',Amount ,0)) as [Timeout],Sum ( Iif ([Status]='Success',Amount ,0)) as [Success],Sum ( Iif ([Status]='Failed',Amount ,0)) as [Failed] from rechargetable where Format (CurTime, 'Short Date') = '" & Now.Date & "' group by UserName,Channel,CurTime,Service,SerType)"
+        LiQueryTally = "select sum([Pending]),sum([InProcess]),sum([Timeout]),sum([Success]),sum([Failed]) from (SELECT UserName,channel, Format(CurTime,'Short Date') as [Date],Service,SerType,Sum ( Iif ([Status]='Pending',Amount ,0)) as [Pending],Sum ( Iif ([Status]='InProcess',Amount ,0)) as [InProcess],Sum ( Iif ([Status]='Timeout',Amount ,0)) as [Timeout],Sum ( Iif ([Status]='Success',Amount ,0)) as [Success],Sum ( Iif ([Status]='Failed',Amount ,0)) as [Failed] from rechargetable where Format (CurTime, 'Short Date') = '" & Now.Date & "' group by UserName,Channel,Format(CurTime,'Short Date'),Service,SerType)"
         ReadFolder()
         ReadFolderLsvTally()
     End Sub
@@ -150,19 +150,22 @@ Public Class frmDailyUsageByUser
     End Sub
 
     Private Sub cmdsearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdsearch.Click
-        ' A search is refused unless both date boxes are filled.
+        ' A search is refused unless both date boxes hold dates.
         If txtdtfrom.Text = "" Or txtdtto.Text = "" Then
             MsgBox("Enter Date to Search.", , "Enter Details")
             Exit Sub
+        ElseIf Not IsDate(txtdtfrom.Text) Or Not IsDate(txtdtto.Text) Then
+            MsgBox("Enter a valid Date.", , "Enter Details")
+            Exit Sub
         Else
             flag = False
-            ' The '#' is stripped because the date is placed between # delimiters. The CDate and
-            ' CStr round trip rewrites it in the current culture's date format.
-            Dim dtfrom As String = CStr(CDate(txtdtfrom.Text.Replace("#", "")))
+            ' The '#' is stripped because the date is placed between # delimiters. JetDate rewrites
+            ' it month first, as a # literal is read whatever the machine's date format.
+            Dim dtfrom As String = JetDate(CDate(txtdtfrom.Text.Replace("#", "")))
             ' The upper bound is the To date plus one day, so the whole To day is covered. For
-            ' example, From 01/06 and To 03/06 become between #01/06# and #04/06#.
-            query = "SELECT UserName,channel, Format(CurTime,'Short Date') as [Date],Service,SerType,Sum ( Iif ([Status]='Pending',Amount ,0)) as [Pending],Sum ( Iif ([Status]='InProcess',Amount ,0)) as [InProcess],Sum ( Iif ([Status]='Timeout',Amount ,0)) as [Timeout],Sum ( Iif ([Status]='Success',Amount ,0)) as [Success],Sum ( Iif ([Status]='Failed',Amount ,0)) as [Failed] from rechargetable where CurTime between #" & dtfrom & "# and  #" & DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text)) & "# "
-            LiQueryTally = "select sum([Pending]),sum([InProcess]),sum([Timeout]),sum([Success]),sum([Failed]) from (SELECT UserName,channel, Format(CurTime,'Short Date') as [Date],Service,SerType,Sum ( Iif ([Status]='Pending',Amount ,0)) as [Pending],Sum ( Iif ([Status]='InProcess',Amount ,0)) as [InProcess],Sum ( Iif ([Status]='Timeout',Amount ,0)) as [Timeout],Sum ( Iif ([Status]='Success',Amount ,0)) as [Success],Sum ( Iif ([Status]='Failed',Amount ,0)) as [Failed] from rechargetable where CurTime between #" & dtfrom & "# and  #" & DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text)) & "# "
+            ' example, From 1 June and To 3 June become between #06/01# and #06/04#.
+            query = "SELECT UserName,channel, Format(CurTime,'Short Date') as [Date],Service,SerType,Sum ( Iif ([Status]='Pending',Amount ,0)) as [Pending],Sum ( Iif ([Status]='InProcess',Amount ,0)) as [InProcess],Sum ( Iif ([Status]='Timeout',Amount ,0)) as [Timeout],Sum ( Iif ([Status]='Success',Amount ,0)) as [Success],Sum ( Iif ([Status]='Failed',Amount ,0)) as [Failed] from rechargetable where CurTime between #" & dtfrom & "# and  #" & JetDate(DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))) & "# "
+            LiQueryTally = "select sum([Pending]),sum([InProcess]),sum([Timeout]),sum([Success]),sum([Failed]) from (SELECT UserName,channel, Format(CurTime,'Short Date') as [Date],Service,SerType,Sum ( Iif ([Status]='Pending',Amount ,0)) as [Pending],Sum ( Iif ([Status]='InProcess',Amount ,0)) as [InProcess],Sum ( Iif ([Status]='Timeout',Amount ,0)) as [Timeout],Sum ( Iif ([Status]='Success',Amount ,0)) as [Success],Sum ( Iif ([Status]='Failed',Amount ,0)) as [Failed] from rechargetable where CurTime between #" & dtfrom & "# and  #" & JetDate(DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))) & "# "
             If txtuname.Text <> "" Then
                 ' Single quotes are doubled so the name stays inside the SQL string literal.
                 Dim uname As String = txtuname.Text.Replace("'", "''")
@@ -210,9 +213,11 @@ Public Class frmDailyUsageByUser
     End Sub
 
     Private Sub canceltool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles canceltool.Click
-        ' Only the list is reloaded; lsvtally keeps whatever totals it last showed.
-        query = "SELECT UserName,channel, Format(CurTime,'Short Date') as [Date],Service,SerType,Sum ( Iif ([Status]='Pending',Amount ,0)) as [Pending],Sum ( Iif ([Status]='InProcess',Amount ,0)) as [InProcess],Sum ( Iif ([Status]='Timeout',Amount ,0)) as [Timeout],Sum ( Iif ([Status]='Success',Amount ,0)) as [Success],Sum ( Iif ([Status]='Failed',Amount ,0)) as [Failed] from rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' group by UserName,Channel,CurTime,Service,SerType"
+        ' The list and its totals go back to today's view.
+        query = "SELECT UserName,channel, Format(CurTime,'Short Date') as [Date],Service,SerType,Sum ( Iif ([Status]='Pending',Amount ,0)) as [Pending],Sum ( Iif ([Status]='InProcess',Amount ,0)) as [InProcess],Sum ( Iif ([Status]='Timeout',Amount ,0)) as [Timeout],Sum ( Iif ([Status]='Success',Amount ,0)) as [Success],Sum ( Iif ([Status]='Failed',Amount ,0)) as [Failed] from rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' group by UserName,Channel,Format(CurTime,'Short Date'),Service,SerType"
+        LiQueryTally = "select sum([Pending]),sum([InProcess]),sum([Timeout]),sum([Success]),sum([Failed]) from (SELECT UserName,channel, Format(CurTime,'Short Date') as [Date],Service,SerType,Sum ( Iif ([Status]='Pending',Amount ,0)) as [Pending],Sum ( Iif ([Status]='InProcess',Amount ,0)) as [InProcess],Sum ( Iif ([Status]='Timeout',Amount ,0)) as [Timeout],Sum ( Iif ([Status]='Success',Amount ,0)) as [Success],Sum ( Iif ([Status]='Failed',Amount ,0)) as [Failed] from rechargetable where Format (CurTime, 'Short Date') = '" & Now.Date & "' group by UserName,Channel,Format(CurTime,'Short Date'),Service,SerType)"
         ReadFolder()
+        ReadFolderLsvTally()
     End Sub
 
     Private Sub exporttool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles exporttool.Click
@@ -262,11 +267,11 @@ Public Class frmDailyUsageByUser
                 Else : a(i) = ""
                 End If
             Next
-            ' Fields are joined with commas and no quoting. The .txt and .csv exports share this
-            ' format.
-            str = a(0)
+            ' Fields are joined with commas, quoted where they hold one. The .txt and .csv exports
+            ' share this format.
+            str = CsvField(a(0))
             For i = 1 To dr.FieldCount - 1
-                str = str & "," & a(i)
+                str = str & "," & CsvField(a(i))
             Next
 
             sw.WriteLine(str)
@@ -278,6 +283,7 @@ Public Class frmDailyUsageByUser
     End Sub
 
     Private Sub WriteExcel()
+        Dim excelBefore As Integer() = ExcelIds()
         Dim xlApp As New Microsoft.Office.Interop.Excel.Application
         Try
             Dim dir As String = Replace(Application.StartupPath, "\bin\debug", "", 1, -1, CompareMethod.Text)
@@ -317,16 +323,16 @@ Public Class frmDailyUsageByUser
                 xlBook = Nothing
                 xlApp = Nothing
                 MsgBox("Export Completed")
-                ' Every process named EXCEL is ended after Quit, including any that were opened
-                ' outside this form.
-                Dim procs() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessesByName("EXCEL")
+                ' The EXCEL processes started since this export began are ended after Quit;
+                ' those opened outside this form are left running.
+                Dim procs() As System.Diagnostics.Process = ExcelStartedSince(excelBefore)
                 For Each proc In procs
                     proc.Kill()
                 Next
 
             Else
                 MsgBox("No Data To Export")
-                Dim procs() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessesByName("EXCEL")
+                Dim procs() As System.Diagnostics.Process = ExcelStartedSince(excelBefore)
                 For Each proc In procs
                     proc.Kill()
                 Next
