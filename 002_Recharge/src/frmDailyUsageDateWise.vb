@@ -285,6 +285,7 @@ Public Class frmDailyUsageDateWise
     End Sub
 
     Private Sub WriteExcel()
+        Dim excelBefore As Integer() = ExcelIds()
         Dim oExcel As New Excel.Application
         Try
             Dim str As String = Replace(Application.StartupPath, "\bin\debug", "")
@@ -322,13 +323,13 @@ Public Class frmDailyUsageDateWise
                 obook = Nothing
                 oExcel = Nothing
                 MsgBox("Export Completed")
-                Dim processName As Process() = Process.GetProcessesByName("EXCEL")
+                Dim processName As Process() = ExcelStartedSince(excelBefore)
                 For Each proc As Process In processName
                     proc.Kill()
                 Next
             Else
                 MsgBox("No Data To Export")
-                Dim processName As Process() = Process.GetProcessesByName("EXCEL")
+                Dim processName As Process() = ExcelStartedSince(excelBefore)
                 For Each proc As Process In processName
                     proc.Kill()
                 Next
@@ -339,11 +340,14 @@ Public Class frmDailyUsageDateWise
     End Sub
 
     Private Sub canceltool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles canceltool.Click
-        query = "SELECT channel, Format(CurTime,'Short Date') as [Date],Sum ( Iif ([Status]='Pending',Amount ,0)) as [Pending],Sum ( Iif ([Status]='InProcess',Amount ,0)) as [InProcess],Sum ( Iif ([Status]='Timeout',Amount ,0)) as [Timeout],Sum ( Iif ([Status]='Success',Amount ,0)) as [Success],Sum ( Iif ([Status]='Failed',Amount ,0)) as [Failed] from rechargetable where Format (CurTime, 'Short Date') ='" + Now.Date + "' group by Channel,CurTime"
-        ' The restored query has no "?" markers, so the search parameters must be dropped to avoid
+        query = "SELECT channel, Format(CurTime,'Short Date') as [Date],Sum ( Iif ([Status]='Pending',Amount ,0)) as [Pending],Sum ( Iif ([Status]='InProcess',Amount ,0)) as [InProcess],Sum ( Iif ([Status]='Timeout',Amount ,0)) as [Timeout],Sum ( Iif ([Status]='Success',Amount ,0)) as [Success],Sum ( Iif ([Status]='Failed',Amount ,0)) as [Failed] from rechargetable where Format (CurTime, 'Short Date') ='" + Now.Date + "' group by Channel,Format(CurTime,'Short Date')"
+        LiQueryTally = "select sum([Pending]),sum([InProcess]),sum([Timeout]),sum([Success]),sum([Failed]) from(SELECT channel,Sum ( Iif ([Status]='Pending',Amount ,0)) as [Pending],Sum ( Iif ([Status]='InProcess',Amount ,0)) as [InProcess],Sum ( Iif ([Status]='Timeout',Amount ,0)) as [Timeout],Sum ( Iif ([Status]='Success',Amount ,0)) as [Success],Sum ( Iif ([Status]='Failed',Amount ,0)) as [Failed] from rechargetable where Format (CurTime, 'Short Date') ='" + Now.Date + "' group by Channel,Format(CurTime,'Short Date'))"
+        ' The restored queries have no "?" markers, so the search parameters must be dropped to avoid
         ' binding stale values.
         queryParams.Clear()
+        tallyParams.Clear()
         ReadFolder()
+        ReadFolderLsvTally()
     End Sub
 
     Private Sub dtpfrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpfrom.CloseUp, dtpfrom.ValueChanged, dtpfrom.DropDown
