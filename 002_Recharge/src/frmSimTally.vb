@@ -68,9 +68,9 @@ Public Class frmSimTally
                     End If
                     ' The item's own text fills the blank first column, so field i lands in
                     ' SubItems(i + 1). Field 6 (Net Amount) is therefore SubItems(7).
-                    If i = 6 Then
+                    If i = 6 And Not IsDBNull(reader(i)) Then
                         Dim netamnt As String = CStr(reader.Item(i))
-                        ' Positive net is blue, negative is red and zero is black.
+                        ' Positive net is blue, negative is red and zero is black; a null net stays blank.
                         If reader(i) > 0 Then
                             ' Subitem colours are ignored unless this is False.
                             li.UseItemStyleForSubItems = False
@@ -122,7 +122,7 @@ Public Class frmSimTally
             ' Between compares full timestamps, so the end date is pushed one day forward to take
             ' in the whole last day. For example, To 18/06 becomes 19/06, so a row at 18/06 15:30
             ' is included.
-            query = "SELECT channel, Format(CurTime,'Short Date') as [Date], first(SimBalance)+first(Amount)as [OpenBalance], last(SimBalance) as [LastBalance], first(SimBalance)+first(Amount)-last(SimBalance) as [Total Recharge],Sum(Amount) as SuccessAmount, first(SimBalance)+first(Amount)-last(SimBalance)- Sum(Iif ([Status]='Success',Amount ,0)) as [Net Amount] from rechargetable where CurTime between #" & txtdtfrom.Text & "# and  #" & DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text)) & "# "
+            query = "SELECT channel, Format(CurTime,'Short Date') as [Date], first(SimBalance)+first(Amount)as [OpenBalance], last(SimBalance) as [LastBalance], first(SimBalance)+first(Amount)-last(SimBalance) as [Total Recharge],Sum(Amount) as SuccessAmount, first(SimBalance)+first(Amount)-last(SimBalance)- Sum(Iif ([Status]='Success',Amount ,0)) as [Net Amount] from rechargetable where CurTime between #" & JetDate(CDate(txtdtfrom.Text)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))) & "# "
             query = query & "and Status='Success' group by  Format (CurTime, 'Short Date') ,Channel"
             ReadFolder()
             ' The query string is already built, so clearing the boxes here does not change the
@@ -208,6 +208,7 @@ Public Class frmSimTally
         MsgBox("Export Completed")
     End Sub
     Private Sub WriteExcel()
+        Dim excelBefore As Integer() = ExcelIds()
         Dim xlapp As New Microsoft.Office.Interop.Excel.Application
         Try
             Dim DirPath As String 'This Variable is For Storing the Path
@@ -262,7 +263,7 @@ Public Class frmSimTally
                 MsgBox("Export Completed")
 
                 Dim prs() As Process   'get from processes only the desired process
-                prs = Process.GetProcessesByName("EXCEL")
+                prs = ExcelStartedSince(excelBefore)
                 For count As Integer = 0 To prs.Length - 1 'kill processes one by one
                     proc = prs(count)
                     proc.Kill()
@@ -271,7 +272,7 @@ Public Class frmSimTally
                 MsgBox("No Data To Export")
                 Dim prs() As Process   'get from processes only the desired process
 
-                prs = Process.GetProcessesByName("EXCEL")
+                prs = ExcelStartedSince(excelBefore)
                 For count As Integer = 0 To prs.Length - 1 'kill processes one by one
                     proc = prs(count)
                     proc.Kill()
