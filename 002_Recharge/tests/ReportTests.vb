@@ -63,14 +63,20 @@ Module ReportHelp
     Public Sub ExportsMatch(ByVal form As Object, ByVal list As ListView, ByVal n As Integer)
         Dim shown = ListRows(list).Select(Function(r) String.Join("|", r.Take(n))).ToList()
         Assert.NotEmpty(shown)
-        For Each ext In {"csv", "txt", "xls", "xlsx"}
-            Dim path = IO.Path.Combine(IO.Path.GetTempPath(), form.GetType().Name & "Export." & ext)
-            IO.File.Delete(path)
-            SetField(form, "filename", path)
-            SetField(form, "ext", ext)
-            Invoke(form, If(ext.StartsWith("xls"), "WriteExcel", "WriteText"))
-            Assert.Equal(shown, FileRows(path).Select(Function(r) String.Join("|", r.Take(n))).ToList())
-        Next
+        Dim other = OtherExcel()
+        Try
+            For Each ext In {"csv", "txt", "xls", "xlsx"}
+                Dim path = IO.Path.Combine(IO.Path.GetTempPath(), form.GetType().Name & "Export." & ext)
+                IO.File.Delete(path)
+                SetField(form, "filename", path)
+                SetField(form, "ext", ext)
+                Invoke(form, If(ext.StartsWith("xls"), "WriteExcel", "WriteText"))
+                Assert.Equal(shown, FileRows(path).Select(Function(r) String.Join("|", r.Take(n))).ToList())
+            Next
+            Assert.False(other.HasExited)
+        Finally
+            other.Kill()
+        End Try
         Assert.Equal("Export Completed | Export Completed | Export Completed | Export Completed", Answered())
     End Sub
 End Module
@@ -103,7 +109,7 @@ Public Class ReportTests
         Clean()
         Exec("insert into UserInfo (UName, MobileNo, Balance) values ('st_user', '9700000001', 1000)")
         Dim fn As New frmFunction
-        fn.CreditDebitWithBalance("Cr", "st_user", "Recharge", "", 100, "9811*Airtel*100", 11)
+        fn.CreditDebitWithBalance("Cr", "st_user", "Recharge", "Cash, counter", 100, "9811*Airtel*100", 11)
         fn.CreditDebitWithBalance("Dr", "st_user", "Refund", "", 40, "9811*40*Airtel", 11)
         Exec("insert into DebitDetail values (?, 'old', '', 5, 0, 'Recharge', '', 3, 'st_user')", Today.AddDays(-40))
         Main().mnuStatement.PerformClick()
@@ -120,7 +126,7 @@ Public Class ReportTests
 
         Dim rows = ListRows(s.lsvinbox).OrderBy(Function(r) r(6)).ToList()
         Assert.Equal(2, rows.Count)
-        Assert.Equal({"9811*Airtel*100", "", "100", "900", "Recharge", "", "11"}, {rows(0)(1), rows(0)(2), rows(0)(3), rows(0)(5), rows(0)(6), rows(0)(7), rows(0)(8)})
+        Assert.Equal({"9811*Airtel*100", "Cash, counter", "100", "900", "Recharge", "", "11"}, {rows(0)(1), rows(0)(2), rows(0)(3), rows(0)(5), rows(0)(6), rows(0)(7), rows(0)(8)})
         Assert.Equal({"9811*40*Airtel", "-", "40", "940", "Refund", "11"}, {rows(1)(1), rows(1)(3), rows(1)(4), rows(1)(5), rows(1)(6), rows(1)(8)})
         Assert.Equal("-", rows(0)(4))
         Assert.Equal("100", s.lblDr1.Text)
@@ -135,6 +141,7 @@ Public Class ReportTests
         Clean()
         Exec("insert into UserInfo (UName, Balance) values ('st_open', 500)")
         Call New frmFunction().CreditDebitWithBalance("Cr", "st_open", "Recharge", "", 20, "x", 1)
+        Exec("insert into CreditDetail values (?, 'old', '', 5, 0, 'Balance', '', 0, 'st_open')", Today.AddDays(-40))
         sqlWelmevia = "st_open"
         Main().mnuStatement.PerformClick()
         Assert.Equal("20", ListRows(ObjStatement.lsvinbox).Single()(3))
@@ -149,9 +156,10 @@ Public Class ReportTests
         Exec("insert into dailystatement values (?, 'ds_user', 1000, 900, 'Dr', 'Recharge', 100)", day.AddHours(9))
         Exec("insert into dailystatement values (?, 'ds_user', 900, 1100, 'Cr', 'Balance', 200)", day.AddHours(10))
         Exec("insert into dailystatement values (?, 'ds_user', 1100, 1000, 'Dr', 'Recharge', 50)", day.AddDays(1).AddHours(9))
+        Exec("insert into dailystatement values (?, 'ds_other', 500, 480, 'Dr', 'Recharge', 20)", Now)
         Main().mnuDailyStatement.PerformClick()
         Dim s = ObjDailyStatement
-        Assert.Equal(2, s.lsvinbox.Items.Count)
+        Assert.Equal(3, s.lsvinbox.Items.Count)
 
         Click(s, "serachtool_Click")
         s.txtdtfrom.Text = day.ToShortDateString
@@ -176,16 +184,19 @@ Public Class ReportTests
     <Fact>
     Public Sub SearchWithOneDateAsksForBoth()
         Clean()
+        Main().mnuStatement.PerformClick()
         Main().mnuDailyStatement.PerformClick()
         Main().mnuDailyUsageByUser.PerformClick()
-        For Each s As Form In {ObjDailyStatement, ObjDailyUsageByUser}
+        For Each s As Form In {ObjStatement, ObjDailyStatement, ObjDailyUsageByUser}
             Click(s, "serachtool_Click")
             s.Controls.Find("txtdtfrom", True)(0).Text = Today.ToShortDateString
             Click(s, "cmdsearch_Click")
             s.Controls.Find("txtdtfrom", True)(0).Text = ""
             s.Controls.Find("txtdtto", True)(0).Text = Today.ToShortDateString
             Click(s, "cmdsearch_Click")
-            Assert.Equal("Enter Date to Search. | Enter Date to Search.", Answered())
+            s.Controls.Find("txtdtfrom", True)(0).Text = "x"
+            Click(s, "cmdsearch_Click")
+            Assert.Equal("Enter Date to Search. | Enter Date to Search. | Enter a valid Date.", Answered())
             s.Close()
         Next
     End Sub
@@ -194,25 +205,27 @@ Public Class ReportTests
     Public Sub DailyUsageByUserTotalsEachStatusPerUserAndDayAndExports()
         Clean()
         Recharge(1, "Airtel", 100, "Channel1", "Success", 900, Today.AddHours(1), "du_a")
-        Recharge(2, "Airtel", 20, "Channel1", "Pending", 880, Today.AddHours(2), "du_b")
+        Recharge(2, "Airtel", 20, "Channel1", "Pending", 880, Today.AddHours(2), "du, b")
         Recharge(3, "Idea", 30, "Channel2", "Failed", 500, Today.AddDays(-2), "du_a")
         Recharge(4, "Idea", 40, "Channel2", "Success", 460, Today.AddDays(-2).AddHours(1), "du_a")
+        Recharge(5, "Airtel", 10, "Channel1", "Failed", 880, Today.AddHours(3), "du_a")
         Main().mnuDailyUsageByUser.PerformClick()
         Dim s = ObjDailyUsageByUser
         Assert.Equal(2, s.lsvinbox.Items.Count)
-        Assert.Equal({"20", "0", "0", "100", "0"}, ListRows(s.lsvtally).Single())
+        Assert.Equal({"20", "0", "0", "100", "10"}, ListRows(s.lsvtally).Single())
 
         Click(s, "serachtool_Click")
         s.txtdtfrom.Text = Today.AddDays(-2).ToShortDateString
         s.txtdtto.Text = Today.ToShortDateString
         s.txtuname.Text = "du_a"
         Click(s, "cmdsearch_Click")
-        Assert.Equal({"du_a|Channel1|" & Iso(Today) & "|Airtel|Rr|0|0|0|100|0", "du_a|Channel2|" & Iso(Today.AddDays(-2)) & "|Idea|Rr|0|0|0|40|30"},
+        Assert.Equal({"du_a|Channel1|" & Iso(Today) & "|Airtel|Rr|0|0|0|100|10", "du_a|Channel2|" & Iso(Today.AddDays(-2)) & "|Idea|Rr|0|0|0|40|30"},
                      ListRows(s.lsvinbox).Select(Function(r) String.Join("|", r)).OrderBy(Function(r) r))
-        Assert.Equal({"0", "0", "0", "140", "30"}, ListRows(s.lsvtally).Single())
+        Assert.Equal({"0", "0", "0", "140", "40"}, ListRows(s.lsvtally).Single())
         ExportsMatch(s, s.lsvinbox, 10)
         Click(s, "canceltool_Click")
         Assert.Equal(2, s.lsvinbox.Items.Count)
+        Assert.Equal({"20", "0", "0", "100", "10"}, ListRows(s.lsvtally).Single())
         s.Close()
     End Sub
 
@@ -235,6 +248,9 @@ Public Class ReportTests
                      ListRows(s.lsvinbox).Select(Function(r) String.Join("|", r)).OrderBy(Function(r) r))
         Assert.Equal({"0", "30", "0", "100", "0"}, ListRows(s.lsvtally).Single())
         ExportsMatch(s, s.lsvinbox, 7)
+        Click(s, "canceltool_Click")
+        Assert.Equal({"Channel1|" & Iso(Today) & "|0|0|20|100|0"}, ListRows(s.lsvinbox).Select(Function(r) String.Join("|", r)))
+        Assert.Equal({"0", "0", "20", "100", "0"}, ListRows(s.lsvtally).Single())
         s.Close()
     End Sub
 
@@ -245,6 +261,7 @@ Public Class ReportTests
         Recharge(2, "Airtel", 50, "Channel1", "Success", 840, Today.AddHours(2), "u")
         Recharge(3, "Idea", 30, "Channel2", "Success", 470, Today.AddDays(-1), "u")
         Recharge(4, "Idea", 20, "Channel2", "Success", 450, Today.AddDays(-1).AddHours(1), "u")
+        Recharge(5, "Idea", 10, "Channel3", "Success", Nothing, Today.AddDays(-1).AddHours(2), "u")
         Main().mnuSimTally.PerformClick()
         Dim s = ObjSimTally
         Assert.Equal({"Channel1|" & Iso(Today) & "|1000|840|160|150|10"}, ListRows(s.lsvinbox).Select(Function(r) String.Join("|", r)))
@@ -257,8 +274,40 @@ Public Class ReportTests
         Dim day = s.lsvinbox.Items.Cast(Of ListViewItem)().Single(Function(li) li.SubItems(1).Text = "Channel2")
         Assert.Equal("500|450|50|50|0", String.Join("|", ListRows(s.lsvinbox)(day.Index).Skip(2)))
         Assert.Equal(System.Drawing.Color.Black, day.SubItems(7).ForeColor)
+        Assert.Contains("Channel3|" & Iso(Today.AddDays(-1)) & "||||10|", ListRows(s.lsvinbox).Select(Function(r) String.Join("|", r)))
         ExportsMatch(s, s.lsvinbox, 7)
         s.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SearchesReadDayFirstDatesAsTheMachineWritesThem()
+        Clean()
+        Dim day = New Date(2025, 3, 4)
+        For Each d In {day, New Date(2025, 4, 3)}
+            Exec("insert into CreditDetail values (?, 'x', '', 5, 0, 'Balance', '', 0, 'dm_user')", d.AddHours(10))
+            Exec("insert into dailystatement values (?, 'dm_user', 100, 95, 'Dr', 'Recharge', 5)", d.AddHours(10))
+            Recharge(d.Month, "Airtel", 5, "Channel1", "Success", 95, d.AddHours(10), "dm_user")
+        Next
+        Main().mnuStatement.PerformClick()
+        Main().mnuDailyStatement.PerformClick()
+        Main().mnuDailyUsageByUser.PerformClick()
+        Main().mnuSimTally.PerformClick()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            For Each s As Form In {ObjStatement, ObjDailyStatement, ObjDailyUsageByUser, ObjSimTally}
+                Click(s, "serachtool_Click")
+                Box(s, "txtdtfrom").Text = "04/03/2025"
+                Box(s, "txtdtto").Text = "04/03/2025"
+                If s IsNot ObjSimTally Then Box(s, "txtuname").Text = "dm_user"
+                Click(s, "cmdsearch_Click")
+                Assert.Contains(ListRows(CType(Box(s, "lsvinbox"), ListView)).Single(), Function(c) c.StartsWith(Iso(day).Substring(0, 10)))
+                s.Close()
+            Next
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Equal("", Answered())
     End Sub
 
     <Fact>
