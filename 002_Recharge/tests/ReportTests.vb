@@ -204,11 +204,11 @@ Public Class ReportTests
     <Fact>
     Public Sub DailyUsageByUserTotalsEachStatusPerUserAndDayAndExports()
         Clean()
-        Recharge(1, "Airtel", 100, "Channel1", "Success", 900, Today.AddHours(1), "du_a")
-        Recharge(2, "Airtel", 20, "Channel1", "Pending", 880, Today.AddHours(2), "du, b")
-        Recharge(3, "Idea", 30, "Channel2", "Failed", 500, Today.AddDays(-2), "du_a")
-        Recharge(4, "Idea", 40, "Channel2", "Success", 460, Today.AddDays(-2).AddHours(1), "du_a")
-        Recharge(5, "Airtel", 10, "Channel1", "Failed", 880, Today.AddHours(3), "du_a")
+        Recharge(1, "Airtel", 100, "Channel1", "Success", 900, Today.AddHours(1), "du, a")
+        Recharge(2, "Airtel", 20, "Channel1", "Pending", 880, Today.AddHours(2), "du_b")
+        Recharge(3, "Idea", 30, "Channel2", "Failed", 500, Today.AddDays(-2), "du, a")
+        Recharge(4, "Idea", 40, "Channel2", "Success", 460, Today.AddDays(-2).AddHours(1), "du, a")
+        Recharge(5, "Airtel", 10, "Channel1", "Failed", 880, Today.AddHours(3), "du, a")
         Main().mnuDailyUsageByUser.PerformClick()
         Dim s = ObjDailyUsageByUser
         Assert.Equal(2, s.lsvinbox.Items.Count)
@@ -217,9 +217,9 @@ Public Class ReportTests
         Click(s, "serachtool_Click")
         s.txtdtfrom.Text = Today.AddDays(-2).ToShortDateString
         s.txtdtto.Text = Today.ToShortDateString
-        s.txtuname.Text = "du_a"
+        s.txtuname.Text = "du, a"
         Click(s, "cmdsearch_Click")
-        Assert.Equal({"du_a|Channel1|" & Iso(Today) & "|Airtel|Rr|0|0|0|100|10", "du_a|Channel2|" & Iso(Today.AddDays(-2)) & "|Idea|Rr|0|0|0|40|30"},
+        Assert.Equal({"du, a|Channel1|" & Iso(Today) & "|Airtel|Rr|0|0|0|100|10", "du, a|Channel2|" & Iso(Today.AddDays(-2)) & "|Idea|Rr|0|0|0|40|30"},
                      ListRows(s.lsvinbox).Select(Function(r) String.Join("|", r)).OrderBy(Function(r) r))
         Assert.Equal({"0", "0", "0", "140", "40"}, ListRows(s.lsvtally).Single())
         ExportsMatch(s, s.lsvinbox, 10)
