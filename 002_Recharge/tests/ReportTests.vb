@@ -75,7 +75,7 @@ Module ReportHelp
             Next
             Assert.False(other.HasExited)
         Finally
-            other.Kill()
+            If Not other.HasExited Then other.Kill()
         End Try
         Assert.Equal("Export Completed | Export Completed | Export Completed | Export Completed", Answered())
     End Sub
