@@ -260,9 +260,9 @@ Public Class frmInbox
                     a(i) = ""
                 End If
             Next
-            str = a(0)
+            str = CsvField(a(0))
             For i = 1 To dr.FieldCount - 1
-                str = str & "," & a(i)
+                str = str & "," & CsvField(a(i))
             Next
             sw.WriteLine(str)
         End While
@@ -318,6 +318,8 @@ Public Class frmInbox
             eW = Nothing
             ex = Nothing
         Catch ex1 As Exception
+            ' The Export button's handler shows the error in place of "Export Completed".
+            Throw
         End Try
     End Sub
     Private Sub chkall_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkall.CheckedChanged
@@ -367,9 +369,11 @@ Public Class frmInbox
 
     Private Sub cmdsearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdsearch.Click
         ' At least one criterion is required. The date range counts only when both dates are
-        ' filled.
+        ' filled, and both must then be dates.
         If (txtdtfrom.Text = "" Or txtdtto.Text = "") And txtmobile.Text = "" And txtmes.Text = "" Then
             MsgBox("Enter Details for Proper Search.", , "Enter Details")
+        ElseIf txtdtfrom.Text <> "" And txtdtto.Text <> "" And (Not IsDate(txtdtfrom.Text) Or Not IsDate(txtdtto.Text)) Then
+            MsgBox("Enter a valid Date.", , "Enter Details")
         Else
             ' flag records whether a condition has already been appended, so " and " goes only
             ' between conditions.

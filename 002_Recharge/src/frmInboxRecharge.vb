@@ -280,9 +280,9 @@ Public Class frmInboxRecharge
                     a(i) = ""
                 End If
             Next
-            str = a(0)
+            str = CsvField(a(0))
             For i = 1 To dr.FieldCount - 1
-                str += "," + a(i)
+                str += "," + CsvField(a(i))
             Next
             sw.WriteLine(str)
         End While
@@ -384,6 +384,8 @@ Public Class frmInboxRecharge
         If (Me.txtdtfrom.Text = "" Or Me.txtdtto.Text = "") And Me.txtmobile.Text = "" And Me.txtmes.Text = "" Then
 
             MsgBox("Enter Details for Proper Search.", , "Enter Details")
+        ElseIf Me.txtdtfrom.Text <> "" And Me.txtdtto.Text <> "" And (Not IsDate(Me.txtdtfrom.Text) Or Not IsDate(Me.txtdtto.Text)) Then
+            MsgBox("Enter a valid Date.", , "Enter Details")
         Else
             flag = False
             query = "select top 1000 * from Received where"
@@ -398,11 +400,12 @@ Public Class frmInboxRecharge
                 End If
 
                 ' The upper bound is one day after the "to" date, so times on the last day are
-                ' included. For example, a "to" date of 18/06/2011 becomes #19/06/2011#. Between
-                ' is inclusive, so a row stamped exactly at that midnight also matches.
-                Dim dtfrom As String = CStr(CDate(Me.txtdtfrom.Text))
-                expquery = expquery + " CreateddtTime between #" + dtfrom + "# and  #" + CStr(DateAdd(DateInterval.Day, 1, (CDate(Me.txtdtto.Text)))) + "# "
-                query = query + " CreateddtTime between #" + dtfrom + "# and  #" + CStr(DateAdd(DateInterval.Day, 1, (CDate(Me.txtdtto.Text)))) + "# "
+                ' included. For example, a "to" date of 18/06/2011 becomes #06/19/2011#, month first
+                ' as a date literal is read. Between is inclusive, so a row stamped exactly at that
+                ' midnight also matches.
+                Dim dtfrom As String = JetDate(CDate(Me.txtdtfrom.Text))
+                expquery = expquery + " CreateddtTime between #" + dtfrom + "# and  #" + JetDate(DateAdd(DateInterval.Day, 1, (CDate(Me.txtdtto.Text)))) + "# "
+                query = query + " CreateddtTime between #" + dtfrom + "# and  #" + JetDate(DateAdd(DateInterval.Day, 1, (CDate(Me.txtdtto.Text)))) + "# "
                 flag = True
 
             End If

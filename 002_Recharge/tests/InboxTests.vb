@@ -104,6 +104,11 @@ Public Class InboxTests
         f.txtmes.Text = "RECHARGE"
         Click(f, "cmdsearch_Click")
         Assert.Equal("Old recharge", Texts(f.lsvinbox, 3))
+        Click(f, "serachtool_Click")
+        f.txtdtfrom.Text = "not a date"
+        f.txtdtto.Text = Now.ToShortDateString
+        Click(f, "cmdsearch_Click")
+        Assert.Equal("Enter a valid Date.", Answered())
         Click(f, "alltool_Click")
         Assert.Equal("3 Record(s)", f.lblRecords.Text)
         Click(f, "counttool_Click")
@@ -134,6 +139,7 @@ Public Class InboxTests
 
     <Fact>
     Public Sub ChannelInboxExportsTextAndExcel()
+        AddReceived("5002", "hi, there", Now, "Channel5")
         AddReceived("5001", "hi there", Now, "Channel5", True)
         Dim f = OpenInbox("Channel5")
         Dim csv = TempFile("csv")
@@ -141,7 +147,8 @@ Public Class InboxTests
         Invoke(f, "WriteText")
         Dim lines = IO.File.ReadAllLines(csv)
         Assert.Equal("Mobile No,Message,Created Date Time,Channel,Read", lines(0))
-        Assert.Equal("5001,hi there," & Rows("select CreatedDtTime from Received")(0)(0) & ",Channel5,True", lines(1))
+        Assert.Equal("5001,hi there," & Rows("select CreatedDtTime from Received where MobileNo='5001'")(0)(0) & ",Channel5,True", lines(1))
+        Assert.Equal({"5002", "hi, there"}, FileRows(csv)(1).Take(2))
         Dim xlsx = TempFile("xlsx")
         SetField(f, "filename", xlsx)
         SetField(f, "ext", "xlsx")
@@ -151,6 +158,9 @@ Public Class InboxTests
         Assert.Equal("Mobile No", CStr(used.Cells(1, 1).Text))
         Assert.Equal("hi there", CStr(used.Cells(2, 2).Text))
         book.Close()
+        ' A failed export reaches the Export button's handler, which shows it instead of "Export Completed".
+        SetField(f, "filename", IO.Path.Combine(IO.Path.GetTempPath(), "no such folder", "inbox.xlsx"))
+        Assert.Throws(Of TargetInvocationException)(Sub() Invoke(f, "WriteExcel"))
         f.Close()
     End Sub
 
@@ -250,6 +260,12 @@ Public Class InboxTests
         Click(f, "cmdsearch_Click")
         Assert.Equal("old one", Texts(f.lsvinbox, 3))
         Click(f, "serachtool_Click")
+        f.txtdtfrom.Text = Now.ToShortDateString
+        f.txtdtto.Text = "not a date"
+        Click(f, "cmdsearch_Click")
+        Assert.Equal("Enter a valid Date.", Answered())
+        Click(f, "cmdcancel_Click")
+        Click(f, "serachtool_Click")
         f.txtmes.Text = "ON "
         Click(f, "cmdsearch_Click")
         Assert.Equal("on six,on five", Texts(f.lsvinbox, 3))
@@ -263,8 +279,32 @@ Public Class InboxTests
         SetField(f, "filename", csv)
         Invoke(f, "WriteText")
         Assert.Equal(3, IO.File.ReadAllLines(csv).Length)
+        AddReceived("6002", "a, b", Now, "Channel6")
+        Click(f, "alltool_Click")
+        Invoke(f, "WriteText")
+        Assert.Equal({"6002", "a, b"}, FileRows(csv)(0).Take(2))
         f.Close()
         Assert.Equal("Really  want to Delete Checked Records?", Answered())
+    End Sub
+
+    ''' <summary>A search on a machine that writes dates day first, with days that read as months too.</summary>
+    <Fact>
+    Public Sub AllInboxSearchesDayFirstDates()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            AddReceived("5001", "in march", New Date(2026, 3, 5, 9, 0, 0), "Channel5")
+            Main().mnuInboxRecharge.PerformClick()
+            Dim f = ObjInboxRecharge
+            Click(f, "serachtool_Click")
+            f.dtpfrom.Value = New Date(2026, 3, 4)
+            f.dtpto.Value = New Date(2026, 3, 6)
+            Click(f, "cmdsearch_Click")
+            Assert.Equal("in march", Texts(f.lsvinbox, 3))
+            f.Close()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     ''' <summary>The all-channel inbox's read mark and its export after Cancel use ReadMsg.</summary>
