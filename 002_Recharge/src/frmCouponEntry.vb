@@ -19,6 +19,7 @@ Public Class frmCouponEntry
     Dim ext As String
     Dim com As OleDbCommand
     Dim dr As OleDbDataReader
+    Dim excelBefore As Integer()
 
     Private Sub frmCouponEntry_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
@@ -156,7 +157,7 @@ Public Class frmCouponEntry
     Private Sub cmddelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmddelete.Click
         Try
             com = New OleDbCommand("delete from CouponEntry where autono=" & GetCAutono & " ", con)
-            com.ExecuteReader()
+            com.ExecuteNonQuery()
             MsgBox("Record Deleted", , "Delete Record")
             ClearText()
             ShowGrid()
@@ -264,9 +265,9 @@ Public Class frmCouponEntry
     Private Sub KillExcelProcess()
         'killing Excel process 
         Try
-            ' This ends every process named EXCEL, including workbooks the user opened. Any error
-            ' is ignored.
-            Dim AllProcesses As System.Diagnostics.Process() = System.Diagnostics.Process.GetProcessesByName("EXCEL")
+            ' This ends the Excel processes started since the import began, its own instance, not
+            ' workbooks the user opened. Any error is ignored.
+            Dim AllProcesses As System.Diagnostics.Process() = ExcelStartedSince(excelBefore)
             Dim scrap As System.Diagnostics.Process
             For Each scrap In AllProcesses
                 scrap.Kill()
@@ -275,7 +276,9 @@ Public Class frmCouponEntry
         End Try
     End Sub
     Private Sub cmdstart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdstart.Click
-        ' Excel processes are stopped before the import opens its own instance.
+        ' Excel processes already running are the user's and are left alone; KillExcelProcess ends
+        ' only those started from here on.
+        excelBefore = ExcelIds()
         KillExcelProcess()
         getXlFile()
         ShowGrid()
@@ -328,6 +331,7 @@ Public Class frmCouponEntry
                 End If
 
             Catch ex As Exception
+                MsgBox(ex.Message)
             End Try
         End If
     End Sub

@@ -239,8 +239,12 @@ Public Class frmCouponEntryDetails
     End Sub
 
     Private Sub cmdsearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdsearch.Click
-        If txtdtfrom.Text = "" And txtdtto.Text = "" And cmbsertype.Text = "" And cmbservice.Text = "" And cmbStatus.Text = "" Then
+        If txtdtfrom.Text = "" And txtdtto.Text = "" And cmbsertype.Text = "" And cmbservice.Text = "" And cmbStatus.Text = "" And Trim(txtVno.Text) = "" Then
             MsgBox("Enter Details for Proper Search.", , "Enter Details")
+            Exit Sub
+        End If
+        If txtdtfrom.Text <> "" And txtdtto.Text <> "" And (Not IsDate(txtdtfrom.Text) Or Not IsDate(txtdtto.Text)) Then
+            MsgBox("Enter a valid Date.", , "Enter Details")
             Exit Sub
         End If
 
@@ -252,8 +256,8 @@ Public Class frmCouponEntryDetails
                 query = query & " and "
                 expquery = expquery & " and "
             End If
-            expquery = expquery & " CDateTime between #" & Replace(txtdtfrom.Text, "#", "") & "# and  #" & DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text)) & "# "
-            query = query & " CDateTime between #" & Replace(txtdtfrom.Text, "#", "") & "# and  #" & DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text)) & "# "
+            expquery = expquery & " CDateTime between #" & JetDate(CDate(txtdtfrom.Text)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))) & "# "
+            query = query & " CDateTime between #" & JetDate(CDate(txtdtfrom.Text)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))) & "# "
             flag = True
         End If
 

@@ -121,9 +121,29 @@ Public Class CouponTests
             Assert.Equal({"70", "S2"}, Fields("select Amount, SrNo from CouponEntry where Vno='" & kv.Value & "1'"))
             Click(c, "cmdstart_Click")
         Next
+        ' A spreadsheet the user has open elsewhere stays open through an import.
+        Dim other = OtherExcel()
+        Try
+            Click(c, "cmdstart_Click")
+            Assert.False(other.WaitForExit(1000))
+        Finally
+            other.Kill()
+        End Try
         Assert.Equal(8, Scalar("select count(*) from CouponEntry"))
         Assert.Equal("8 Records", c.lblcount.Text)
         Assert.Equal("", Answered())
+        ' A workbook without Sheet1 is not imported, and the import says so.
+        Dim bad = IO.Path.Combine(dir, "nosheet1.xls")
+        Dim wb As New NPOI.HSSF.UserModel.HSSFWorkbook()
+        wb.CreateSheet("Coupons")
+        Using file = IO.File.Create(bad)
+            wb.Write(file)
+        End Using
+        SetField(c, "str", bad)
+        c.txtfile.Text = bad
+        SetField(c, "stype", "Excel")
+        Click(c, "cmdstart_Click")
+        Assert.Equal("Invalid index.", Answered())
         c.Close()
     End Sub
 
@@ -164,8 +184,14 @@ Public Class CouponTests
         Assert.Equal("4,3", ids())
         search("", "", "", "Used", "V3")
         Assert.Equal("3", ids())
+        search("", "", "", "", "V1")
+        Assert.Equal("1", ids())
         search("", "", "", "", "")
         Assert.Equal("Enter Details for Proper Search.", Answered())
+        d.txtdtfrom.Text = Today.ToShortDateString
+        d.txtdtto.Text = "not a date"
+        Click(d, "cmdsearch_Click")
+        Assert.Equal("Enter a valid Date.", Answered())
         Click(d, "alltool_Click")
         Assert.Equal("4,3,2,1", ids())
 
@@ -189,5 +215,29 @@ Public Class CouponTests
         Click(d, "canceltool_Click")
         Assert.Equal("2", ids())
         d.Close()
+    End Sub
+
+    ''' <summary>A search on a machine that writes dates day first, with days that read as months too.</summary>
+    <Fact>
+    Public Sub CouponDetailsSearchesDayFirstDates()
+        Main()
+        Exec("delete from CouponEntry")
+        Exec("insert into CouponEntry values (5, 'CdAir', 'PP', 100, 'V5', 'S5', 'Used', ?, 5, 'ok', 'done')", New Date(2026, 3, 5, 10, 0, 0))
+        Answered()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Main().mnuCouponEntryDetails.PerformClick()
+            Dim d = ObjCouponView
+            Click(d, "serachtool_Click")
+            d.dtpfrom.Value = New Date(2026, 3, 4)
+            d.dtpto.Value = New Date(2026, 3, 6)
+            Click(d, "cmdsearch_Click")
+            Assert.Equal({"5"}, ListRows(d.lsvinbox).Select(Function(r) r(0)))
+            d.Close()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Equal("", Answered())
     End Sub
 End Class
