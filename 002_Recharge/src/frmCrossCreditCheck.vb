@@ -76,12 +76,12 @@ Public Class frmCrossCreditCheck
             Call CreateColumn("SMSTo", 70)
 
             ' OleDb binds ? placeholders by position, not by name, so the three parameters must
-            ' stay in the order from, to, from-text. The query and the date fields come from
-            ' checkrecords, which must run first.
+            ' stay in the order from, to, from (the debit rows' bound). The query and the date
+            ' fields come from checkrecords, which must run first.
             com = New OleDbCommand(query, con)
             com.Parameters.Add("@dtfrom", OleDbType.Date).Value = dtFromDate
             com.Parameters.Add("@dtto", OleDbType.Date).Value = dtToDate
-            com.Parameters.Add("@dtfromtext", OleDbType.VarWChar).Value = dtFromText
+            com.Parameters.Add("@dtfromtext", OleDbType.Date).Value = dtFromDate
             dr = com.ExecuteReader
             While (dr.Read() = True)
                 li = New ListViewItem
@@ -258,6 +258,10 @@ Public Class frmCrossCreditCheck
 
 
     Private Sub canceltool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles canceltool.Click
+        If Not IsDate(txtdtfrom.Text) Or Not IsDate(txtdtto.Text) Then
+            MsgBox("Enter a valid Date.", , "Enter Details")
+            Exit Sub
+        End If
         checkrecords()
         Call ReadFolder()
     End Sub
@@ -301,6 +305,10 @@ Public Class frmCrossCreditCheck
         Me.Close()
     End Sub
     Private Sub btnSrch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSrch.Click
+        If Not IsDate(txtdtfrom.Text) Or Not IsDate(txtdtto.Text) Then
+            MsgBox("Enter a valid Date.", , "Enter Details")
+            Exit Sub
+        End If
         checkrecords()
         Call ReadFolder()
         Panel3.Visible = False
@@ -342,9 +350,9 @@ Public Class frmCrossCreditCheck
             & ") rt left outer join (select *  from DebitDetail where  Format (CreatedDate, 'Short Date') >= ? )dd " _
             & " on  rt.autono= dd.rechargeid where dd.rechargeid  is null", con)
         ' Positional as well: the order must match the three ? marks in the text above.
-        com1.Parameters.Add("@dtfrom", OleDbType.VarWChar).Value = dtFromText
+        com1.Parameters.Add("@dtfrom", OleDbType.Date).Value = dtFromDate
         com1.Parameters.Add("@dtto", OleDbType.Date).Value = dtToDate
-        com1.Parameters.Add("@dtfromtext", OleDbType.VarWChar).Value = dtFromText
+        com1.Parameters.Add("@dtfromtext", OleDbType.Date).Value = dtFromDate
         dr1 = com1.ExecuteReader
         ' An aggregate returns one row even with no matches. The sum is then null and the label
         ' shows empty.
@@ -354,5 +362,6 @@ Public Class frmCrossCreditCheck
             lblAmnt.Text = ""
 
         End If
+        dr1.Close()
     End Sub
 End Class

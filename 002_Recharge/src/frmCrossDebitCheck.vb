@@ -239,6 +239,10 @@ Public Class frmCrossDebitCheck
     End Sub
 
     Private Sub cmdsearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdsearch.Click
+        If Not IsDate(txtdtfrom.Text) Or Not IsDate(txtdtto.Text) Then
+            MsgBox("Enter a valid Date.", , "Enter Details")
+            Exit Sub
+        End If
         checkrecords()
         Panel1.Visible = False
         ReadFolder()
@@ -292,6 +296,10 @@ Public Class frmCrossDebitCheck
 
     Private Sub canceltool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles canceltool.Click
 
+        If Not IsDate(txtdtfrom.Text) Or Not IsDate(txtdtto.Text) Then
+            MsgBox("Enter a valid Date.", , "Enter Details")
+            Exit Sub
+        End If
         checkrecords()
         ReadFolder()
 
@@ -339,6 +347,7 @@ Public Class frmCrossDebitCheck
         Else
             lblAmnt.Text = ""
         End If
+        dr1.Close()
     End Sub
     Private Sub serachtool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles serachtool.Click
         Panel1.Visible = True

@@ -309,6 +309,10 @@ Public Class ReportTests
         Assert.Equal({"950"}, Fields("select Balance from UserInfo where UName='cc_user'"))
         Assert.Equal({"9822*Airtel*50", "50", "950", "Recharge", "cc_user"}, Fields("select Remark, Amount, CurrentBalance, DebitType, UserName from DebitDetail where RechargeId=22"))
         Assert.Equal({"Dr", "Recharge", "50", "1000", "950"}, Fields("select TransType, Type, Amnt, OpeningBalance, ClosingBalance from dailystatement where Name='cc_user'"))
+        s.txtdtfrom.Text = ""
+        Click(s, "btnSrch_Click")
+        Click(s, "canceltool_Click")
+        Assert.Equal("Enter a valid Date. | Enter a valid Date.", Answered())
         s.Close()
     End Sub
 
@@ -338,6 +342,10 @@ Public Class ReportTests
         Assert.Equal({"540"}, Fields("select Balance from UserInfo where UName='cf_user'"))
         Assert.Equal({"9831*40*Idea", "40", "540", "Refund", "cf_user"}, Fields("select Remark, Amount, CurrentBalance, CreditType, UserName from CreditDetail where RechargeId=31"))
         Assert.Equal({"Cr", "Refund", "40", "500", "540"}, Fields("select TransType, Type, Amnt, OpeningBalance, ClosingBalance from dailystatement where Name='cf_user'"))
+        s.txtdtfrom.Text = ""
+        Click(s, "cmdsearch_Click")
+        Click(s, "canceltool_Click")
+        Assert.Equal("Enter a valid Date. | Enter a valid Date.", Answered())
         s.Close()
     End Sub
 End Class
