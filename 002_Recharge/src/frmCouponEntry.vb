@@ -332,6 +332,8 @@ Public Class frmCouponEntry
 
             Catch ex As Exception
                 MsgBox(ex.Message)
+                ' A failed import ends its own Excel as well.
+                KillExcelProcess()
             End Try
         End If
     End Sub
