@@ -22,6 +22,7 @@ Public Class FrmCheckHttp
         Else
             Me.txtTimer.Text = 30
         End If
+        dr1.Close()
         Me.btnStop.Enabled = False
     End Sub
 

@@ -82,6 +82,12 @@ Public Class frmBackup
             MsgBox("Please Select Path for backup")
             Exit Sub
         End If
+        ' An active timer needs from 1 to 35791 minutes, which its Interval can take; this is
+        ' checked before anything is saved.
+        If checkActive.Checked = True AndAlso (Not IsNumeric(txtCsvMinute.Text) OrElse CDbl(txtCsvMinute.Text) < 1 OrElse CDbl(txtCsvMinute.Text) > 35791) Then
+            MsgBox("Please Enter valid Minutes for backup")
+            Exit Sub
+        End If
 
         Dim checkActiveValue As String
         If checkActive.Checked = True Then
@@ -108,11 +114,9 @@ Public Class frmBackup
         MsgBox("Record Saved")
 
         If checkActive.Checked = True Then
-            ' CInt throws on non-numeric text. By now all three settings are already saved and
-            ' confirmed.
             Dim tmr As Integer = CInt(txtCsvMinute.Text)
-            ' Minutes to milliseconds, e.g. 5 becomes 300000. Above 35791 minutes the Integer
-            ' product overflows, and 0 is not a valid Interval.
+            ' Minutes to milliseconds, e.g. 5 becomes 300000. The check above keeps the Integer
+            ' product from overflowing (above 35791 minutes) and the Interval above 0.
             tmr = tmr * 60000
             MainForm.CsvTimer.Enabled = True
             MainForm.CsvTimer.Interval = tmr

@@ -115,7 +115,7 @@ Public Class frmCircleSeries
         Try
             com = New OleDb.OleDbCommand("delete from mobilecircle where circle=?", con)
             com.Parameters.AddWithValue("@circle", txtcircle.Text)
-            com.ExecuteReader()
+            com.ExecuteNonQuery()
             MsgBox("Record Deleted", , "Delete Record")
             ' The lookup is keyed by the lower-case circle name.
             CircleDictionary.Remove(LCase(txtcircle.Text))

@@ -24,6 +24,11 @@ Public Class frmDeleteData
         Dim iReturn As String
 
         If chkInbox.Checked = True Or chkRchgre.Checked = True Or chkCredit.Checked = True Or chkDebit.Checked = True Or ChkNotify.Checked = True Then
+            ' A typed date that is not a date stops the click before anything is deleted.
+            If txtdate.Text <> "" And Not IsDate(txtdate.Text) Then
+                MsgBox("Enter a valid Date.", , "Enter Details")
+                Exit Sub
+            End If
             iReturn = MessageBox.Show("Really  want to Delete Checked Records?", "Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             ' flag turns True once any routine deletes. If nothing ran, no summary is shown.
             flag = False
@@ -137,9 +142,8 @@ Public Class frmDeleteData
                 ' The count is taken before the delete so the report can say how many rows went.
                 ' Another writer between the two statements would make it inexact.
                 com1 = New OleDb.OleDbCommand("select count(*) as cntt from rechargetable where CurTime<=? ", con)
-                ' CDate throws if txtdate holds text that is not a date, because the box can be
-                ' typed into. A date with no time becomes midnight, so later rows on that same day
-                ' are kept.
+                ' btnDelete_Click has checked that txtdate holds a date. A date with no time
+                ' becomes midnight, so later rows on that same day are kept.
                 com1.Parameters.AddWithValue("@CurTime", CDate(txtdate.Text))
                 dr1 = com1.ExecuteReader()
                 If dr1.Read Then

@@ -30,6 +30,7 @@ Public Class frmNotification
                     Panel2.Hide()
                 End If
             End While
+            dr1.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -109,6 +110,7 @@ Public Class frmNotification
                     txtresponse.Text = dr("response")
                 End If
             End If
+            dr.Close()
 
         End If
         ObjFunction = New frmFunction
@@ -136,7 +138,7 @@ Public Class frmNotification
             End If
             dr.Close()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 End Class

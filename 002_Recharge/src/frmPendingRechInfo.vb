@@ -27,10 +27,10 @@ Public Class frmPendingRechInfo
         If recharge_info_service.Contains(",") Then
             MultiServices = recharge_info_service.Split(",")
             For Each service1 As String In MultiServices
-                ' Every comma-separated entry must contain "(", otherwise IndexOf returns -1 and
-                ' Substring throws. For example, "A (1),B (2)" becomes "A,B,", then "A,B", then
-                ' "A','B", which fits inside In ('...').
-                Service &= Trim((service1.Substring(0, service1.IndexOf("(")))) & ","
+                ' An entry without "(" (part of a service name that holds a comma) is taken whole.
+                ' For example, "A (1),B (2)" becomes "A,B,", then "A,B", then "A','B", which fits
+                ' inside In ('...').
+                Service &= Trim(If(service1.Contains("("), service1.Substring(0, service1.IndexOf("(")), service1)) & ","
             Next
             Service = Service.Substring(0, Service.LastIndexOf(","))
             Service = Trim((Service.Replace(",", "','")))
@@ -361,9 +361,9 @@ Public Class frmPendingRechInfo
                 End If
             Next
 
-            str = a(0)
+            str = CsvField(a(0))
             For i = 1 To dr.FieldCount - 1
-                str = str & "," & a(i)
+                str = str & "," & CsvField(a(i))
             Next
             sw.WriteLine(str)
         Loop
@@ -404,7 +404,10 @@ Public Class frmPendingRechInfo
             objbook = Nothing
             objexecel = Nothing
         Catch ex As Exception
-
+            ' A failure part way still closes the reader and ends the Excel started above.
+            If dr IsNot Nothing Then dr.Close()
+            objexecel.Quit()
+            MsgBox(ex.Message & vbNewLine & ex.StackTrace, MsgBoxStyle.OkOnly, "Error")
         End Try
     End Sub
     Private Sub chkall_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkall.CheckedChanged
@@ -469,7 +472,7 @@ Public Class frmPendingRechInfo
                 chkall.Checked = 0
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message & vbNewLine & ex.StackTrace, MsgBoxStyle.OkOnly, "Error")
         End Try
     End Sub
 End Class

@@ -14,6 +14,7 @@ Public Class frmPersonalizeNotification
             While dr.Read
                 cmbDealer.Items.Add(dr("UName"))
             End While
+            dr.Close()
             query = "select * from PersonalNotification order by uname"
             da = New OleDbDataAdapter(query, con)
             ShowGrid()             'Call Function BTS Grid
@@ -93,6 +94,7 @@ Public Class frmPersonalizeNotification
             ObjFunction = New frmFunction
             ObjFunction.CheckPersonalNotificationDetail()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub ClearText()        'First Make Function and Clear All Textbox Text
@@ -162,8 +164,8 @@ Public Class frmPersonalizeNotification
 
     Private Sub dguserNdealer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles dguserNdealer.Click
         ' Only while Save is disabled (not adding or editing), so clicking the grid cannot
-        ' overwrite text being entered.
-        If cmdsave.Enabled = False Then 'Des Not Click on the Grid When Save BTton is Enabled.
+        ' overwrite text being entered, and only when the grid has a row to load.
+        If cmdsave.Enabled = False And CType(dguserNdealer.DataSource, DataTable).Rows.Count > 0 Then 'Des Not Click on the Grid When Save BTton is Enabled.
             pos = dguserNdealer.CurrentRowIndex()       'Take the Row From Grid That Are Click at that Time
 
             ' Columns are read by position from "select *", so the table order must stay UName,
@@ -193,7 +195,7 @@ Public Class frmPersonalizeNotification
 
             com = New OleDbCommand("delete from PersonalNotification where UName=? ", con)
             com.Parameters.AddWithValue("?", cmbDealer.Text)
-            com.ExecuteReader()
+            com.ExecuteNonQuery()
             MsgBox("Record Deleted", , "Delete Record")
             CheckPersonalNotification.Remove(cmbDealer.Text)
 

@@ -136,7 +136,7 @@ Public Class frmReProcess
             ' in.
             Dim dltCmd As New OleDbCommand("delete from ReProcess where ChannelId=? ", con)
             dltCmd.Parameters.AddWithValue("@ChannelId", cmbChannel.Text)
-            dltCmd.ExecuteReader()
+            dltCmd.ExecuteNonQuery()
 
             MsgBox("Record Deleted", , "Delete Record")
 

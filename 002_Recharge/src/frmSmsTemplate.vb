@@ -42,8 +42,8 @@ Public Class frmSmsTemplate
     End Sub
     Private Sub dgTemplate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgTemplate.Click
         ' Rows only load into the text boxes while Save is disabled, so clicking the grid cannot
-        ' overwrite text being edited.
-        If cmdsave.Enabled = False Then
+        ' overwrite text being edited. An empty grid has no row to load.
+        If cmdsave.Enabled = False And CType(dgTemplate.DataSource, DataTable).Rows.Count > 0 Then
             pos = dgTemplate.CurrentRowIndex
             ' Takes the first two grid columns as name and value, in the column order the select *
             ' query returns.

@@ -21,7 +21,8 @@ Public Class frmTimeoutRecharge
         If (recharge_info_service.Contains(",")) Then
             MultiServices = recharge_info_service.Split(",")
             For Each s In MultiServices
-                Service = Service & Trim(s.Substring(0, s.IndexOf("("))) & ","
+                ' An entry without "(" (part of a service name that holds a comma) is taken whole.
+                Service = Service & Trim(If(s.Contains("("), s.Substring(0, s.IndexOf("(")), s)) & ","
             Next
             Service = Service.Substring(0, Service.LastIndexOf(","))
             Service = Trim(Service.Replace(",", "','"))
@@ -372,9 +373,9 @@ Public Class frmTimeoutRecharge
                 End If
             Next
 
-            str = a(0)
+            str = CsvField(a(0))
             For i = 1 To dr.FieldCount - 1
-                str = str & "," & a(i)
+                str = str & "," & CsvField(a(i))
             Next
             sw.WriteLine(str)
         End While
@@ -415,6 +416,10 @@ Public Class frmTimeoutRecharge
             wb = Nothing
             app = Nothing
         Catch ex As Exception
+            ' A failure part way still closes the reader and ends the Excel started above.
+            If dr IsNot Nothing Then dr.Close()
+            app.Quit()
+            MsgBox(ex.Message)
         End Try
 
     End Sub

@@ -27,6 +27,12 @@ Public Class BackupTests
         Assert.Equal({dir & "/", "2", "True"}, {"CsvPath", "UserInfoTime", "UserInfoTimerActive"}.Select(Function(k) CType(CheckGlobalSetting(k), DictCommonSettings).Vall))
         Assert.True(MainForm.CsvTimer.Enabled)
         Assert.Equal(120000, MainForm.CsvTimer.Interval)
+        ' An interval that is not a number is refused before anything is saved.
+        b.txtCsvMinute.Text = "two"
+        Click(b, "btnCsv_Click")
+        Assert.Equal("Please Enter valid Minutes for backup", Answered())
+        Assert.Equal("2", Fields("select Val from GlobalSettings where KeyName='UserInfoTime'")(0))
+        Assert.Equal(120000, MainForm.CsvTimer.Interval)
         b.Close()
 
         ' A short interval instead of two minutes.
@@ -89,6 +95,12 @@ Public Class BackupTests
                      "1 records deleted from CreditTable." & vbCrLf & "1 records deleted from DebitTable." & vbCrLf & "1 records deleted from InboxTable." & vbCrLf, Answered())
         Assert.Equal("1,1,1,1,1", Counts())
         Assert.Equal({"2"}, Fields("select AutoNo from rechargetable"))
+
+        ' A mistyped date is refused before anything is deleted.
+        d.txtdate.Text = "2020-02-31"
+        delete({d.chkRchgre, d.chkCredit})
+        Assert.Equal("Enter a valid Date.", Answered())
+        Assert.Equal("1,1,1,1,1", Counts())
 
         d.chkAll.Checked = True
         Assert.False(d.txtdate.Enabled)

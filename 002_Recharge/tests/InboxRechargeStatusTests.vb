@@ -145,6 +145,67 @@ Public Class InboxRechargeStatusTests
         Assert.Equal("", Answered())
     End Sub
 
+    ''' <summary>A message text holding a comma stays one field in the text exports.</summary>
+    <Fact>
+    Public Sub StatusTextExportsKeepACommaInAField()
+        AddRecharge("InbSvcA", 50, "Timeout", Now)
+        AddRecharge("InbSvcA", 40, "Pending", Now)
+        Exec("update rechargetable set SMSText='RC 50, ok'")
+        ChooseServices("InbSvcA")
+        Main().mnuPendingRechInfo.PerformClick()
+        For Each f As Form In {OpenTimeout(), ObjPendingRechInfo}
+            Dim csv = TempFile("csv")
+            SetField(f, "filename", csv)
+            Invoke(f, "WriteText")
+            Dim row = FileRows(csv).Single()
+            Assert.Equal({"RC 50, ok", "9000000001"}, {row(12), row(13)})
+            Assert.Equal(19, row.Length)
+            f.Close()
+        Next
+        Assert.Equal("", Answered())
+    End Sub
+
+    ''' <summary>A failed spreadsheet export and a failed status change are shown.</summary>
+    <Fact>
+    Public Sub StatusScreensShowWhatFails()
+        AddRecharge("InbSvcA", 50, "Timeout", Now)
+        AddRecharge("InbSvcA", 40, "Pending", Now)
+        ChooseServices("InbSvcA")
+        Main().mnuPendingRechInfo.PerformClick()
+        Dim p = ObjPendingRechInfo
+        Dim missing = IO.Path.Combine(IO.Path.GetTempPath(), "inbnofolder", "export.xlsx")
+        For Each f As Form In {OpenTimeout(), p}
+            SetField(f, "filename", missing)
+            Invoke(f, "WriteExcel")
+            Assert.Contains("inbnofolder", Answered())
+            If f IsNot p Then f.Close()
+        Next
+        p.lsvinbox.Items(0).Checked = True
+        con.Close()
+        Try
+            Yes(Sub() Click(p, "btnPendingToFail_Click"))
+        Finally
+            con.Open()
+        End Try
+        Assert.StartsWith("Do you really want to change status to Failed(s)? | The connection's current state is closed.", Answered())
+        p.Close()
+    End Sub
+
+    ''' <summary>A service whose name holds a comma does not stop the status screens from opening.</summary>
+    <Fact>
+    Public Sub StatusScreensOpenWithAServiceNamedWithAComma()
+        AddRecharge("InbSvcA", 50, "Timeout", Now)
+        AddRecharge("InbSvcA", 40, "Pending", Now)
+        ChooseServices("InbSvcA", "InbSvc,B")
+        Dim f = OpenTimeout()
+        Assert.Equal("50", Texts(f.lsvinbox, 5))
+        f.Close()
+        Main().mnuPendingRechInfo.PerformClick()
+        Assert.Equal("40", Texts(ObjPendingRechInfo.lsvinbox, 5))
+        ObjPendingRechInfo.Close()
+        Assert.Equal("", Answered())
+    End Sub
+
     <Fact>
     Public Sub ReProcessRuleAddShowEditDelete()
         Exec("delete from ReProcess")

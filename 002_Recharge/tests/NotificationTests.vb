@@ -56,13 +56,17 @@ Public Class NotificationTests
             Main().mnuNotification.PerformClick()
             ObjNotification.txApi1.Text = "x"
             Click(ObjNotification, "btnUpdate_Click_1")
+            Click(ObjNotification, "btnSave_Click")
             Main().mnuPersonalizeNotification.PerformClick()
+            Click(ObjPersonalNotification, "cmdadd_Click")
+            ObjPersonalNotification.cmbDealer.Text = "x"
+            Click(ObjPersonalNotification, "cmdsave_Click")
         Finally
             con.Open()
         End Try
         ObjNotification.Close()
         ObjPersonalNotification.Close()
-        Assert.Equal(String.Join(" | ", Enumerable.Repeat("The connection's current state is closed.", 3)), Answered())
+        Assert.Equal(String.Join(" | ", Enumerable.Repeat("The connection's current state is closed.", 5)), Answered())
     End Sub
 
     <Fact>
@@ -73,6 +77,8 @@ Public Class NotificationTests
         Main().mnuPersonalizeNotification.PerformClick()
         Dim f = ObjPersonalNotification
         Invoke(f.dguserNdealer, "OnEnter", EventArgs.Empty)
+        Click(f, "dguserNdealer_Click")
+        Assert.Equal("", f.cmbDealer.Text)
         Assert.True(f.cmbDealer.Items.Contains("inbdealer"))
         Assert.False(f.cmbDealer.Items.Contains("inbadmin"))
         Click(f, "cmdadd_Click")
@@ -131,6 +137,8 @@ Public Class NotificationTests
         Main().mnuSmsTemplate.PerformClick()
         Dim f = ObjSmsTemp
         Invoke(f.dgTemplate, "OnEnter", EventArgs.Empty)
+        Click(f, "dgTemplate_Click")
+        Assert.Equal("", f.txtValue.Text)
         Click(f, "cmdadd_Click")
         Assert.True(f.cmdsave.Enabled And Ctl(f, "txtTempName").Enabled)
         Ctl(f, "txtTempName").Text = "InbWelcome"
