@@ -32,7 +32,9 @@ Public Class frmBackup
         ' A missing key leaves its control blank.
         If CheckGlobalSetting.ContainsKey("CsvPath") Then
             KeyCsvPath = CheckGlobalSetting("CsvPath")
-            txtCsv.Text = KeyCsvPath.Vall.ToString()
+            ' btnCsv_Click stores the folder with its backslashes doubled; it is shown as typed, so
+            ' saving it again stores the same text.
+            txtCsv.Text = KeyCsvPath.Vall.ToString().Replace("\\", "\")
         End If
 
         If CheckGlobalSetting.ContainsKey("UserInfoTime") Then

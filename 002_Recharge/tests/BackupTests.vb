@@ -53,6 +53,16 @@ Public Class BackupTests
         Assert.Equal("Record Saved", Answered())
         Assert.False(MainForm.CsvTimer.Enabled)
         b.Close()
+
+        ' A folder as the Browse button writes it, with "\", opens again as it was saved.
+        Main().mnuBackup.PerformClick()
+        ObjBackupDb.txtCsv.Text = "C:\Backups\"
+        Click(ObjBackupDb, "btnCsv_Click")
+        ObjBackupDb.Close()
+        Main().mnuBackup.PerformClick()
+        Assert.Equal("C:\Backups\", ObjBackupDb.txtCsv.Text)
+        ObjBackupDb.Close()
+        Assert.Equal("Record Saved", Answered())
     End Sub
 
     Private Shared Sub AddRows(ByVal time As Date, ByVal no As Integer)
