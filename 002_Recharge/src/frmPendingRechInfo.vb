@@ -27,16 +27,16 @@ Public Class frmPendingRechInfo
         If recharge_info_service.Contains(",") Then
             MultiServices = recharge_info_service.Split(",")
             For Each service1 As String In MultiServices
-                ' An entry without "(" (part of a service name that holds a comma) is taken whole.
-                ' For example, "A (1),B (2)" becomes "A,B,", then "A,B", then "A','B", which fits
-                ' inside In ('...').
-                Service &= Trim(If(service1.Contains("("), service1.Substring(0, service1.IndexOf("(")), service1)) & ","
+                ' The name ends at the entry's last "(", where the main window adds its number; an
+                ' entry without "(" (part of a name that holds a comma) is taken whole. For example,
+                ' "A (1),B (2)" becomes "A,B,", then "A,B", then "A','B", which fits inside In ('...').
+                Service &= Trim(If(service1.Contains("("), service1.Substring(0, service1.LastIndexOf("(")), service1)) & ","
             Next
             Service = Service.Substring(0, Service.LastIndexOf(","))
             Service = Trim((Service.Replace(",", "','")))
         Else
             If recharge_info_service.Contains("(") Then
-                Service &= Trim(recharge_info_service.Substring(0, recharge_info_service.IndexOf("(")))
+                Service &= Trim(recharge_info_service.Substring(0, recharge_info_service.LastIndexOf("(")))
             Else
                 Service = recharge_info_service
             End If

@@ -21,14 +21,15 @@ Public Class frmTimeoutRecharge
         If (recharge_info_service.Contains(",")) Then
             MultiServices = recharge_info_service.Split(",")
             For Each s In MultiServices
-                ' An entry without "(" (part of a service name that holds a comma) is taken whole.
-                Service = Service & Trim(If(s.Contains("("), s.Substring(0, s.IndexOf("(")), s)) & ","
+                ' The name ends at the entry's last "(", where the main window adds its number; an
+                ' entry without "(" (part of a name that holds a comma) is taken whole.
+                Service = Service & Trim(If(s.Contains("("), s.Substring(0, s.LastIndexOf("(")), s)) & ","
             Next
             Service = Service.Substring(0, Service.LastIndexOf(","))
             Service = Trim(Service.Replace(",", "','"))
         Else
             If recharge_info_service.Contains("(") Then
-                Service = Service + Trim(recharge_info_service.Substring(0, recharge_info_service.IndexOf("(")))
+                Service = Service + Trim(recharge_info_service.Substring(0, recharge_info_service.LastIndexOf("(")))
             Else
                 Service = recharge_info_service
             End If

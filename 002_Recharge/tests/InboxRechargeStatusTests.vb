@@ -191,18 +191,20 @@ Public Class InboxRechargeStatusTests
         p.Close()
     End Sub
 
-    ''' <summary>A service whose name holds a comma does not stop the status screens from opening.</summary>
+    ''' <summary>Services whose names hold a parenthesis or a comma list on the status screens.</summary>
     <Fact>
-    Public Sub StatusScreensOpenWithAServiceNamedWithAComma()
-        AddRecharge("InbSvcA", 50, "Timeout", Now)
-        AddRecharge("InbSvcA", 40, "Pending", Now)
-        ChooseServices("InbSvcA", "InbSvc,B")
-        Dim f = OpenTimeout()
-        Assert.Equal("50", Texts(f.lsvinbox, 5))
-        f.Close()
-        Main().mnuPendingRechInfo.PerformClick()
-        Assert.Equal("40", Texts(ObjPendingRechInfo.lsvinbox, 5))
-        ObjPendingRechInfo.Close()
+    Public Sub StatusScreensListServicesNamedWithAParenthesisOrAComma()
+        AddRecharge("InbSvc (G)", 50, "Timeout", Now)
+        AddRecharge("InbSvc (G)", 40, "Pending", Now)
+        For Each chosen In {({"InbSvc (G)"}), ({"InbSvc (G)", "InbSvc,B"})}
+            ChooseServices(chosen)
+            Dim f = OpenTimeout()
+            Assert.Equal("50", Texts(f.lsvinbox, 5))
+            f.Close()
+            Main().mnuPendingRechInfo.PerformClick()
+            Assert.Equal("40", Texts(ObjPendingRechInfo.lsvinbox, 5))
+            ObjPendingRechInfo.Close()
+        Next
         Assert.Equal("", Answered())
     End Sub
 
