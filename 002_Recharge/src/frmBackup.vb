@@ -32,7 +32,9 @@ Public Class frmBackup
         ' A missing key leaves its control blank.
         If CheckGlobalSetting.ContainsKey("CsvPath") Then
             KeyCsvPath = CheckGlobalSetting("CsvPath")
-            txtCsv.Text = KeyCsvPath.Vall.ToString()
+            ' btnCsv_Click stores the folder with its backslashes doubled; it is shown as typed, so
+            ' saving it again stores the same text.
+            txtCsv.Text = KeyCsvPath.Vall.ToString().Replace("\\", "\")
         End If
 
         If CheckGlobalSetting.ContainsKey("UserInfoTime") Then
@@ -82,6 +84,12 @@ Public Class frmBackup
             MsgBox("Please Select Path for backup")
             Exit Sub
         End If
+        ' An active timer needs from 1 to 35791 minutes, which its Interval can take; this is
+        ' checked before anything is saved.
+        If checkActive.Checked = True AndAlso (Not IsNumeric(txtCsvMinute.Text) OrElse CDbl(txtCsvMinute.Text) < 1 OrElse CDbl(txtCsvMinute.Text) > 35791) Then
+            MsgBox("Please Enter valid Minutes for backup")
+            Exit Sub
+        End If
 
         Dim checkActiveValue As String
         If checkActive.Checked = True Then
@@ -108,11 +116,9 @@ Public Class frmBackup
         MsgBox("Record Saved")
 
         If checkActive.Checked = True Then
-            ' CInt throws on non-numeric text. By now all three settings are already saved and
-            ' confirmed.
             Dim tmr As Integer = CInt(txtCsvMinute.Text)
-            ' Minutes to milliseconds, e.g. 5 becomes 300000. Above 35791 minutes the Integer
-            ' product overflows, and 0 is not a valid Interval.
+            ' Minutes to milliseconds, e.g. 5 becomes 300000. The check above keeps the Integer
+            ' product from overflowing (above 35791 minutes) and the Interval above 0.
             tmr = tmr * 60000
             MainForm.CsvTimer.Enabled = True
             MainForm.CsvTimer.Interval = tmr

@@ -21,13 +21,15 @@ Public Class frmTimeoutRecharge
         If (recharge_info_service.Contains(",")) Then
             MultiServices = recharge_info_service.Split(",")
             For Each s In MultiServices
-                Service = Service & Trim(s.Substring(0, s.IndexOf("("))) & ","
+                ' The name ends at the entry's last "(", where the main window adds its number; an
+                ' entry without "(" (part of a name that holds a comma) is taken whole.
+                Service = Service & Trim(If(s.Contains("("), s.Substring(0, s.LastIndexOf("(")), s)) & ","
             Next
             Service = Service.Substring(0, Service.LastIndexOf(","))
             Service = Trim(Service.Replace(",", "','"))
         Else
             If recharge_info_service.Contains("(") Then
-                Service = Service + Trim(recharge_info_service.Substring(0, recharge_info_service.IndexOf("(")))
+                Service = Service + Trim(recharge_info_service.Substring(0, recharge_info_service.LastIndexOf("(")))
             Else
                 Service = recharge_info_service
             End If
@@ -372,9 +374,9 @@ Public Class frmTimeoutRecharge
                 End If
             Next
 
-            str = a(0)
+            str = CsvField(a(0))
             For i = 1 To dr.FieldCount - 1
-                str = str & "," & a(i)
+                str = str & "," & CsvField(a(i))
             Next
             sw.WriteLine(str)
         End While
@@ -415,6 +417,10 @@ Public Class frmTimeoutRecharge
             wb = Nothing
             app = Nothing
         Catch ex As Exception
+            ' A failure part way still closes the reader and ends the Excel started above.
+            If dr IsNot Nothing Then dr.Close()
+            app.Quit()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
