@@ -27,6 +27,12 @@ Public Class FrmCheckHttp
     End Sub
 
     Private Sub btnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.Click
+        ' The seconds must give the timer an Interval it can take, from 1 ms up; this is checked
+        ' before anything is saved.
+        If Not IsNumeric(txtTimer.Text) OrElse CDbl(txtTimer.Text) * 1000 < 1 OrElse CDbl(txtTimer.Text) * 1000 > Integer.MaxValue Then
+            MsgBox("Please Enter valid Seconds")
+            Exit Sub
+        End If
 
         com = New OleDb.OleDbCommand("Update GlobalSettings  set  Val = ? where KeyName='CheckHttp'", con)
         com.Parameters.AddWithValue("@Val", Me.txtTimer.Text)
@@ -55,8 +61,8 @@ Public Class FrmCheckHttp
         Dim TimerinSecs As Integer
         Dim ms As Double
         ms = txtTimer.Text
-        ' Seconds become milliseconds, so 30 gives 30000. Zero or a negative entry makes the
-        ' Interval assignment below throw, and non-numeric text already throws on the line above.
+        ' Seconds become milliseconds, so 30 gives 30000. btnStart_Click lets through only
+        ' seconds that give a valid Interval.
         TimerinSecs = ms * 1000
 
         CheckHttp.Interval = TimerinSecs

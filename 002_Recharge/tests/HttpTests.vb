@@ -71,6 +71,10 @@ Public Class HttpTests
         Main().mnuCheckHttp.PerformClick()
         Application.DoEvents()
         Dim w = ObjCheckHttp
+        w.txtTimer.Text = "0"
+        Click(w, "btnStart_Click")
+        Assert.Equal("Please Enter valid Seconds", Answered())
+        Assert.False(w.CheckHttp.Enabled)
         w.txtTimer.Text = "1"
         Click(w, "btnStart_Click")
         Assert.Equal("1", Scalar("select Val from GlobalSettings where KeyName='CheckHttp'"))
