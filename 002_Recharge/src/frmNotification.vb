@@ -118,9 +118,13 @@ Public Class frmNotification
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
+        Dim tran As OleDbTransaction = Nothing
         Try
-            ' The table is emptied before the insert so it holds exactly one settings row.
+            ' The table is emptied before the insert so it holds exactly one settings row; both
+            ' are kept together, or neither when the insert fails.
+            tran = con.BeginTransaction()
             com = New OleDbCommand("delete from settings ", con)
+            com.Transaction = tran
             com.ExecuteNonQuery()
             ' Values bind by column order: URL, format, numbers per request, thread count,
             ' response. Val reads the leading number, so "12abc" gives 12 and empty text gives 0.
@@ -128,7 +132,9 @@ Public Class frmNotification
             com1.Parameters.AddWithValue("@url", txturl.Text)
             com1.Parameters.AddWithValue("@format", cmbmobformat.Text)
             com1.Parameters.AddWithValue("@response", txtresponse.Text)
+            com1.Transaction = tran
             com1.ExecuteNonQuery()
+            tran.Commit()
             MsgBox("Record Saved.")
             com = New OleDbCommand("select InternetURL from Settings", con)
             dr = com.ExecuteReader
@@ -138,6 +144,7 @@ Public Class frmNotification
             End If
             dr.Close()
         Catch ex As Exception
+            If tran IsNot Nothing AndAlso tran.Connection IsNot Nothing Then tran.Rollback()
             MsgBox(ex.Message)
         End Try
     End Sub

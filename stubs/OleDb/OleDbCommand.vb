@@ -7,6 +7,8 @@ Namespace Global.System.Data.OleDb
         Private ReadOnly sql As String
         Private ReadOnly connection As OleDbConnection
         Public ReadOnly Property Parameters As New OleDbParameterCollection
+        ' The connection's own transaction holds whatever runs on it, so this is only kept.
+        Public Property Transaction As OleDbTransaction
 
         Public Sub New()
         End Sub

@@ -59,6 +59,14 @@ Namespace Global.System.Data.OleDb
             End SyncLock
         End Sub
 
+        ' A transaction on the connection: what runs on it from now on is kept or undone together.
+        Public Function BeginTransaction() As OleDbTransaction
+            SyncLock Me
+                If db Is Nothing Then Throw New InvalidOperationException("The connection's current state is closed.")
+                Return New OleDbTransaction With {.Connection = Me, .Tran = db.BeginTransaction()}
+            End SyncLock
+        End Function
+
         ' Runs one statement at a time on this connection. A query's rows are all read at once, so its
         ' reader may stay open while other commands run, as Access allowed.
         Friend Function Run(sql As String, parameters As List(Of OleDbParameter), isQuery As Boolean) As Object
@@ -76,6 +84,22 @@ Namespace Global.System.Data.OleDb
                 End Using
             End SyncLock
         End Function
+    End Class
+
+    ' Stands in for System.Data.OleDb.OleDbTransaction; Connection is Nothing once it is committed or rolled back.
+    Public Class OleDbTransaction
+        Public Property Connection As OleDbConnection
+        Friend Tran As SqliteTransaction
+
+        Public Sub Commit()
+            Tran.Commit()
+            Connection = Nothing
+        End Sub
+
+        Public Sub Rollback()
+            Tran.Rollback()
+            Connection = Nothing
+        End Sub
     End Class
 
 End Namespace
