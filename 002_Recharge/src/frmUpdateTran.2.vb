@@ -458,7 +458,8 @@ Partial Public Class frmUpdateTran
             objWriter.Close()
 
         Catch ex As Exception
-
+            ' Thrown on to exporttool_Click, which shows the error in place of Export Completed.
+            Throw
         End Try
     End Sub
 

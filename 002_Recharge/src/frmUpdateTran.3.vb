@@ -4,6 +4,7 @@ Partial Public Class frmUpdateTran
 
 #Region "Microsoft Excel"
     Private Sub WriteExcel()
+        Dim excelBefore As Integer() = ExcelIds()
         Dim oExcel As New Excel.ApplicationClass
         Dim oBooks As Excel.Workbook
         Dim oSheet As Excel.Worksheet
@@ -46,11 +47,12 @@ Partial Public Class frmUpdateTran
             oSheet = Nothing
             oBooks = Nothing
             oExcel = Nothing
-            For Each p As Process In Process.GetProcessesByName("EXCEL")
+            For Each p As Process In ExcelStartedSince(excelBefore)
                 p.Kill()
             Next
         Catch ex As Exception
-
+            ' Thrown on to exporttool_Click, which shows the error in place of Export Completed.
+            Throw
         End Try
     End Sub
 #End Region
@@ -112,7 +114,7 @@ Partial Public Class frmUpdateTran
     End Function
 
     Private Sub cmdsearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdsearch.Click
-        If txtdtfrom.Text = "" And txtdtto.Text = "" And cmbsertype.Text = "" And cmbservice.Text = "" And cmbUser.Text = "" And cmbStatus.Text = "" Then
+        If txtdtfrom.Text = "" And txtdtto.Text = "" And cmbsertype.Text = "" And cmbservice.Text = "" And cmbUser.Text = "" And cmbStatus.Text = "" And Trim(txtMob.Text) = "" Then
             MsgBox("Enter Details for Proper Search.", MsgBoxStyle.OkOnly, "Enter Details")
             Exit Sub
         End If
@@ -383,14 +385,14 @@ Partial Public Class frmUpdateTran
                 checkItems = lsvinbox.CheckedItems
                 For Each li In checkItems
                     no = CInt(li.SubItems(1).Text)
-                    chnl = li.SubItems(8).Text
-                    intamt = CInt(li.SubItems(7).Text)
-                    businessName = li.SubItems(18).Text
+                    chnl = li.SubItems(6).Text
+                    intamt = CInt(li.SubItems(5).Text)
+                    businessName = li.SubItems(19).Text
                     com = New OleDb.OleDbCommand("update  rechargetable  set status='Discarded' where channel=? and autono=?", con)
                     com.Parameters.AddWithValue("@channel", chnl)
                     com.Parameters.AddWithValue("@autono", no)
                     com.ExecuteNonQuery()
-                    ' The amount is added to the Userinfo balance of the user named in column 18.
+                    ' The amount is added to the Userinfo balance of the user named in column 19.
                     com = New OleDb.OleDbCommand("update Userinfo set Balance= Balance + ? where Uname=?", con)
                     com.Parameters.AddWithValue("@amount", intamt)
                     com.Parameters.AddWithValue("@uname", businessName)
@@ -403,7 +405,7 @@ Partial Public Class frmUpdateTran
                 checkItems = lsvinbox.CheckedItems
                 For Each li In checkItems
                     no = CInt(li.SubItems(1).Text)
-                    chnl = li.SubItems(8).Text
+                    chnl = li.SubItems(6).Text
                     com = New OleDb.OleDbCommand("update  rechargetable  set status='Discarded' where channel=? and autono=?", con)
                     com.Parameters.AddWithValue("@channel", chnl)
                     com.Parameters.AddWithValue("@autono", no)
@@ -413,6 +415,7 @@ Partial Public Class frmUpdateTran
                 chkall.Checked = False
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 

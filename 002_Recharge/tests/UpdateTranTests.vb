@@ -123,6 +123,11 @@ Public Class UpdateTranTests
         u.cmbsertype.Text = "RC"
         Click(u, "cmdsearch_Click")
         Assert.Equal("97011", Listed(u))
+        Click(u, "canceltool_Click")
+        Click(u, "serachtool_Click")
+        u.txtMob.Text = "9797012"
+        Click(u, "cmdsearch_Click")
+        Assert.Equal("97012", Listed(u))
         u.Close()
         Assert.Equal("", Answered())
     End Sub
@@ -173,11 +178,47 @@ Public Class UpdateTranTests
         Dim xlsx = IO.Path.ChangeExtension(csv, "xlsx")
         field("filename").SetValue(u, xlsx)
         field("ext").SetValue(u, "xlsx")
-        Invoke(u, "WriteExcel")
+        Dim other = OtherExcel()
+        Try
+            Invoke(u, "WriteExcel")
+            Assert.False(other.WaitForExit(500))
+        Finally
+            other.Kill()
+        End Try
         Dim sheet = New Microsoft.Office.Interop.Excel.ApplicationClass().Workbooks.Open(xlsx).ActiveSheet
         Assert.Equal("9797032 Success 9797031", sheet.Range("A2").Text & " " & sheet.Range("F2").Text & " " & sheet.Range("A3").Text)
         IO.File.Delete(csv)
         IO.File.Delete(xlsx)
+        u.Close()
+    End Sub
+
+    ''' <summary>Clicks Export and names the file in its Save dialog, as the user does.</summary>
+    Private Sub Export(ByVal u As frmUpdateTran, ByVal path As String)
+        Dim dialog = GetType(CommonDialog).GetField("form", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim pick As New Timer With {.Interval = 100, .Enabled = True}
+        AddHandler pick.Tick, Sub()
+                                  Dim f As Form = dialog.GetValue(u.SaveFileDialog1)
+                                  If f IsNot Nothing AndAlso f.Visible Then
+                                      pick.Stop()
+                                      u.SaveFileDialog1.FileName = path
+                                      f.DialogResult = DialogResult.OK
+                                  End If
+                              End Sub
+        Click(u, "exporttool_Click")
+        pick.Dispose()
+    End Sub
+
+    ''' <summary>An export that cannot be written (its folder is gone) says so, and not Export Completed.</summary>
+    <Fact>
+    Public Sub ExportThatFailsSaysSo()
+        Row(97033, "Timeout", 30, 0)
+        Dim u = Open()
+        For Each ext In {"csv", "txt", "xlsx"}
+            Export(u, "/tmp/ut-no-such-folder/export." & ext)
+            Dim said = Answered()
+            Assert.Contains("ut-no-such-folder", said)
+            Assert.DoesNotContain("Export Completed", said)
+        Next
         u.Close()
     End Sub
 
