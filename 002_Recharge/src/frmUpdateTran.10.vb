@@ -64,6 +64,8 @@ Partial Public Class frmUpdateTran
             chkall.Checked = False
         Catch ex As Exception
             MsgBox(ex.Message.ToString)
+            ' Reloaded so the rows already changed show their new status and are not changed again.
+            ReadFolder()
         End Try
     End Sub
 
@@ -124,6 +126,8 @@ Partial Public Class frmUpdateTran
             chkall.Checked = False
         Catch ex As Exception
             MsgBox(ex.Message.ToString)
+            ' Reloaded so the rows already changed show their new status and are not changed again.
+            ReadFolder()
         End Try
     End Sub
 
@@ -179,6 +183,8 @@ Partial Public Class frmUpdateTran
             chkall.Checked = False
         Catch ex As Exception
             MsgBox(ex.Message.ToString)
+            ' Reloaded so the rows already changed show their new status and are not changed again.
+            ReadFolder()
         End Try
     End Sub
 

@@ -360,6 +360,8 @@ Partial Public Class frmUpdateTran
             chkall.Checked = False
         Catch ex As Exception
             MsgBox(ex.Message)
+            ' Reloaded so the rows already refunded show as Failed and are not refunded again.
+            ReadFolder()
         End Try
     End Sub
 

@@ -390,7 +390,9 @@ Partial Public Class frmUpdateTran
             ReadFolder()
             chkall.Checked = False
         Catch ex As Exception
-
+            MsgBox(ex.Message)
+            ' Reloaded so the rows already charged show as Success and are not charged again.
+            ReadFolder()
         End Try
     End Sub
 End Class

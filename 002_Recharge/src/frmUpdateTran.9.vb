@@ -30,6 +30,9 @@ Partial Public Class frmUpdateTran
                 operationReprocess()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
+            ' Reloaded so the rows already refunded show as Failed and are not refunded again.
+            ReadFolder()
         End Try
     End Sub
 
@@ -191,7 +194,7 @@ Partial Public Class frmUpdateTran
                 tempdate = li.SubItems(18).Text
                 ' Seconds from the request time to now; for example, a request at 10:00:00 checked
                 ' at 10:01:30 gives 90. CDate throws on text it cannot parse, and the catch below
-                ' silently stops the remaining rows.
+                ' stops the remaining rows and shows why.
                 Date2 = DateDiff(DateInterval.Second, CDate(DateRequest), Now)
                 Dim Date3 As Object = DateDiff(DateInterval.Second, CDate(tempdate), Now)
                 ' This is an exact, case-sensitive match, unlike the other operations, which
@@ -234,6 +237,9 @@ Partial Public Class frmUpdateTran
             chkall.Checked = False
             Highlight()
         Catch ex As Exception
+            MsgBox(ex.Message)
+            ' Reloaded so the rows already charged show as Timeout and are not charged again.
+            ReadFolder()
         End Try
     End Sub
 
@@ -246,6 +252,7 @@ Partial Public Class frmUpdateTran
                 operationReprocessFail()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -361,6 +368,8 @@ Partial Public Class frmUpdateTran
             chkall.Checked = False
         Catch ex As Exception
             MsgBox(ex.Message.ToString)
+            ' Reloaded so the rows already changed show their new status and are not changed again.
+            ReadFolder()
         End Try
 
 

@@ -246,6 +246,29 @@ Public Class UpdateTranTests
         u.Close()
     End Sub
 
+    ''' <summary>
+    ''' A checked InProcess row the channel has not yet given its process time stops Success and Timeout:
+    ''' each says so and lists the row it already charged as changed, so a second click charges it no more.
+    ''' </summary>
+    <Fact>
+    Public Sub InProcessChangeThatStopsSaysSoAndListsWhatChanged()
+        Row(97046, "InProcess", 30, 0)
+        Row(97047, "InProcess", 50, 0)
+        Exec("insert into rechargetable (AutoNo,Service,SerType,Amount,Channel,Status,CurTime,UserName,RechargeMobileNo) values (97045,'UtAir','RC',40,'Channel7','InProcess',?,'utuser','9797045')", Today.AddHours(1))
+        Dim u = Open()
+        For Each c In {"btnInpToSuccess_Click 97046", "btnInpToTimeout_Click 97047"}
+            Dim v = c.Split(" "c)
+            For pass = 1 To 2
+                Check(u, 97045, CInt(v(1)))
+                Confirmed(u, v(0))
+                Assert.Contains("'Date'", Answered())
+            Next
+        Next
+        Assert.Equal("Success 0 | Timeout 0 | InProcess 0", String.Join(" | ", {97046, 97047, 97045}.Select(AddressOf Status)))
+        Assert.Equal("920 420", Money())
+        u.Close()
+    End Sub
+
     <Fact>
     Public Sub TimeoutBecomesSuccessOrFailedWithRefund()
         Row(97051, "Timeout", 30, 0)
@@ -316,6 +339,25 @@ Public Class UpdateTranTests
         Check(u, 97072)
         Confirmed(u, "btnResendFail_Click")
         Assert.Equal(2, Scalar("select count(*) from rechargetable where RechargeMobileNo='9797072' and Status='Pending'"))
+        u.Close()
+    End Sub
+
+    ''' <summary>
+    ''' ReSend for a user with no mobile number to text back says so, and lists the row it refunded as
+    ''' Failed, so a second click refunds it no more.
+    ''' </summary>
+    <Fact>
+    Public Sub ReSendThatStopsSaysSoAndListsWhatChanged()
+        Row(97073, "Timeout", 30, 0)
+        Exec("update UserInfo set MobileNo='' where UName='utuser'")
+        Dim u = Open()
+        For pass = 1 To 2
+            Check(u, 97073)
+            Confirmed(u, "btnReProcess_Click")
+        Next
+        Assert.Contains("'Long'", Answered())
+        Assert.Equal("Failed 0", Status(97073))
+        Assert.Equal("1030 530", Money())
         u.Close()
     End Sub
 
