@@ -117,6 +117,9 @@ Partial Public Class frmUpdateTran
         If txtdtfrom.Text = "" And txtdtto.Text = "" And cmbsertype.Text = "" And cmbservice.Text = "" And cmbUser.Text = "" And cmbStatus.Text = "" And Trim(txtMob.Text) = "" Then
             MsgBox("Enter Details for Proper Search.", MsgBoxStyle.OkOnly, "Enter Details")
             Exit Sub
+        ElseIf txtdtfrom.Text <> "" And txtdtto.Text <> "" And (Not IsDate(txtdtfrom.Text) Or Not IsDate(txtdtto.Text)) Then
+            MsgBox("Enter a valid Date.", , "Enter Details")
+            Exit Sub
         End If
         ' flag records whether a condition is already in the WHERE clause, so " and " only goes
         ' between conditions. query and expquery are built in step and must get the same
@@ -133,8 +136,8 @@ Partial Public Class frmUpdateTran
             ' The end date is moved forward one day so every transaction on the last day is
             ' included. BETWEEN is inclusive, so a record stamped exactly at midnight of the
             ' following day also matches.
-            expquery = expquery & " curtime between #" & CStr(CDate(txtdtfrom.Text)) & "# and  #" & CStr(DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))) & "# "
-            query = query & " curtime between #" & CStr(CDate(txtdtfrom.Text)) & "# and  #" & CStr(DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))) & "# "
+            expquery = expquery & " curtime between #" & JetDate(CDate(txtdtfrom.Text)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))) & "# "
+            query = query & " curtime between #" & JetDate(CDate(txtdtfrom.Text)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))) & "# "
             flag = True
         End If
         ' "---All---" means no filter on this field, the same as leaving it empty.

@@ -132,6 +132,33 @@ Public Class UpdateTranTests
         Assert.Equal("", Answered())
     End Sub
 
+    ''' <summary>
+    ''' On a day-first machine the dates picked search those days, and a date mistyped in its box is
+    ''' refused with a message.
+    ''' </summary>
+    <Fact>
+    Public Sub SearchReadsDatesAsTheMachineWritesThem()
+        Row(97014, "Success", 60, 0, #2/3/2025 1:00:00 AM#)
+        Dim u = Open(), was = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Click(u, "serachtool_Click")
+            u.dtpfrom.Value = #2/3/2025#
+            u.dtpto.Value = #2/3/2025#
+            Assert.Equal("03/02/2025", u.txtdtfrom.Text)
+            Click(u, "cmdsearch_Click")
+            Assert.Equal("97014", Listed(u))
+            Click(u, "serachtool_Click")
+            u.txtdtfrom.Text = "31/31/2025"
+            u.txtdtto.Text = "03/02/2025"
+            Click(u, "cmdsearch_Click")
+            Assert.Equal("Enter a valid Date.", Answered())
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = was
+        End Try
+        u.Close()
+    End Sub
+
     ''' <summary>One date alone, or only "---All---", leaves the channel as the search's one condition.</summary>
     <Fact>
     Public Sub SearchWithOneDateOrOnlyAllListsTheChannel()
