@@ -443,9 +443,9 @@ Partial Public Class frmUpdateTran
                     Else
                         line(i) = ""
                     End If
-                    ' Commas are stripped because fields are not quoted, so every line keeps
+                    ' A field holding a comma, quote or line break is quoted, so every row keeps
                     ' exactly 15 fields.
-                    line(i) = line(i).Replace(",", "")
+                    line(i) = CsvField(line(i))
                 Next
                 str = line(0)
                 For i = 1 To 14
