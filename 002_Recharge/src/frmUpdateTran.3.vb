@@ -421,6 +421,8 @@ Partial Public Class frmUpdateTran
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
+            ' Reloaded so the rows already refunded show as Discarded and are not refunded again.
+            ReadFolder()
         End Try
     End Sub
 

@@ -374,11 +374,12 @@ Public Class UpdateTranTests
 
     ''' <summary>
     ''' ReSend for a user with no mobile number to text back says so, and lists the row it refunded as
-    ''' Failed, so a second click refunds it no more.
+    ''' Failed, so a second click refunds it no more; ReSend Fail says so too.
     ''' </summary>
     <Fact>
     Public Sub ReSendThatStopsSaysSoAndListsWhatChanged()
         Row(97073, "Timeout", 30, 0)
+        Row(97074, "Failed", 40, 0)
         Exec("update UserInfo set MobileNo='' where UName='utuser'")
         Dim u = Open()
         For pass = 1 To 2
@@ -388,6 +389,9 @@ Public Class UpdateTranTests
         Assert.Contains("'Long'", Answered())
         Assert.Equal("Failed 0", Status(97073))
         Assert.Equal("1030 530", Money())
+        Check(u, 97074)
+        Confirmed(u, "btnResendFail_Click")
+        Assert.Contains("'Long'", Answered())
         u.Close()
     End Sub
 
