@@ -66,9 +66,9 @@ Partial Public Class frmUpdateTran
                     msg = dr.Item("MobileNo")
                 Else
                     MsgBox("User is not Register")
-                    ' Return leaves the whole loop, so the remaining checked rows are skipped and
-                    ' the list is not refreshed.
-                    Return
+                    ' Exit For leaves the whole loop, so the remaining checked rows are skipped and
+                    ' the list is refreshed to show the rows already refunded as Failed.
+                    Exit For
                 End If
                 ' The wallet refund, channel balance and status change happen inside this call
                 ' before the text is sent, so a failed send does not undo them.

@@ -373,8 +373,9 @@ Public Class UpdateTranTests
     End Sub
 
     ''' <summary>
-    ''' ReSend for a user with no mobile number to text back says so, and lists the row it refunded as
-    ''' Failed, so a second click refunds it no more; ReSend Fail says so too.
+    ''' ReSend for a user with no mobile number to text back, or of a user no longer registered, says so,
+    ''' and lists the rows it refunded as Failed, so a second click refunds them no more; ReSend Fail
+    ''' says so too.
     ''' </summary>
     <Fact>
     Public Sub ReSendThatStopsSaysSoAndListsWhatChanged()
@@ -392,6 +393,18 @@ Public Class UpdateTranTests
         Check(u, 97074)
         Confirmed(u, "btnResendFail_Click")
         Assert.Contains("'Long'", Answered())
+        Exec("update UserInfo set MobileNo='7000000971' where UName='utuser'")
+        Row(97075, "Timeout", 20, 0)
+        Exec("update rechargetable set UserName='nobody' where AutoNo=97075")
+        Row(97076, "Timeout", 10, 0)
+        Click(u, "canceltool_Click")
+        For pass = 1 To 2
+            Check(u, 97075, 97076)
+            Confirmed(u, "btnReProcess_Click")
+            Assert.Contains("User is not Register", Answered())
+        Next
+        Assert.Equal("Failed 0 | Timeout 0", Status(97076) & " | " & Status(97075))
+        Assert.Equal("1040 540", Money())
         u.Close()
     End Sub
 
