@@ -123,8 +123,40 @@ Public Class UpdateTranTests
         u.cmbsertype.Text = "RC"
         Click(u, "cmdsearch_Click")
         Assert.Equal("97011", Listed(u))
+        Click(u, "canceltool_Click")
+        Click(u, "serachtool_Click")
+        u.txtMob.Text = "9797012"
+        Click(u, "cmdsearch_Click")
+        Assert.Equal("97012", Listed(u))
         u.Close()
         Assert.Equal("", Answered())
+    End Sub
+
+    ''' <summary>
+    ''' On a day-first machine the dates picked search those days, and a date mistyped in its box is
+    ''' refused with a message.
+    ''' </summary>
+    <Fact>
+    Public Sub SearchReadsDatesAsTheMachineWritesThem()
+        Row(97014, "Success", 60, 0, #2/3/2025 1:00:00 AM#)
+        Dim u = Open(), was = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Click(u, "serachtool_Click")
+            u.dtpfrom.Value = #2/3/2025#
+            u.dtpto.Value = #2/3/2025#
+            Assert.Equal("03/02/2025", u.txtdtfrom.Text)
+            Click(u, "cmdsearch_Click")
+            Assert.Equal("97014", Listed(u))
+            Click(u, "serachtool_Click")
+            u.txtdtfrom.Text = "31/31/2025"
+            u.txtdtto.Text = "03/02/2025"
+            Click(u, "cmdsearch_Click")
+            Assert.Equal("Enter a valid Date.", Answered())
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = was
+        End Try
+        u.Close()
     End Sub
 
     ''' <summary>One date alone, or only "---All---", leaves the channel as the search's one condition.</summary>
@@ -170,14 +202,53 @@ Public Class UpdateTranTests
         Dim lines = IO.File.ReadAllLines(csv)
         Assert.Equal(3, lines.Length)
         Assert.StartsWith("9797032,UtAir,RC,40,Channel7,Success,0,900,3,4, , , , ,", lines(1))
+        Exec("update rechargetable set SMSText=? where AutoNo=97031", "RC 30, ""9797031""" & vbLf & "thanks")
+        Invoke(u, "WriteText")
+        Assert.Equal("RC 30, ""9797031""" & vbLf & "thanks", FileRows(csv)(1)(12))
         Dim xlsx = IO.Path.ChangeExtension(csv, "xlsx")
         field("filename").SetValue(u, xlsx)
         field("ext").SetValue(u, "xlsx")
-        Invoke(u, "WriteExcel")
+        Dim other = OtherExcel()
+        Try
+            Invoke(u, "WriteExcel")
+            Assert.False(other.WaitForExit(500))
+        Finally
+            other.Kill()
+        End Try
         Dim sheet = New Microsoft.Office.Interop.Excel.ApplicationClass().Workbooks.Open(xlsx).ActiveSheet
         Assert.Equal("9797032 Success 9797031", sheet.Range("A2").Text & " " & sheet.Range("F2").Text & " " & sheet.Range("A3").Text)
         IO.File.Delete(csv)
         IO.File.Delete(xlsx)
+        u.Close()
+    End Sub
+
+    ''' <summary>Clicks Export and names the file in its Save dialog, as the user does.</summary>
+    Private Sub Export(ByVal u As frmUpdateTran, ByVal path As String)
+        Dim dialog = GetType(CommonDialog).GetField("form", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim pick As New Timer With {.Interval = 100, .Enabled = True}
+        AddHandler pick.Tick, Sub()
+                                  Dim f As Form = dialog.GetValue(u.SaveFileDialog1)
+                                  If f IsNot Nothing AndAlso f.Visible Then
+                                      pick.Stop()
+                                      u.SaveFileDialog1.FileName = path
+                                      f.DialogResult = DialogResult.OK
+                                  End If
+                              End Sub
+        Click(u, "exporttool_Click")
+        pick.Dispose()
+    End Sub
+
+    ''' <summary>An export that cannot be written (its folder is gone) says so, and not Export Completed.</summary>
+    <Fact>
+    Public Sub ExportThatFailsSaysSo()
+        Row(97033, "Timeout", 30, 0)
+        Dim u = Open()
+        For Each ext In {"csv", "txt", "xlsx"}
+            Export(u, "/tmp/ut-no-such-folder/export." & ext)
+            Dim said = Answered()
+            Assert.Contains("ut-no-such-folder", said)
+            Assert.DoesNotContain("Export Completed", said)
+        Next
         u.Close()
     End Sub
 
@@ -202,6 +273,29 @@ Public Class UpdateTranTests
         Assert.Equal("9797043*UtAir*50 9797044*UtAir*60", String.Join(" ", From n In {97043, 97044} Select Scalar("select Remark from DebitDetail where RechargeId=?", n)))
         Assert.Equal(2, Scalar("select count(*) from notify where AutoNo in (97042, 97044)"))
         Assert.Equal("Timeout", u.lsvinbox.Items.Cast(Of ListViewItem)().Single(Function(li) li.SubItems(1).Text = "97043").SubItems(7).Text)
+        u.Close()
+    End Sub
+
+    ''' <summary>
+    ''' A checked InProcess row the channel has not yet given its process time stops Success and Timeout:
+    ''' each says so and lists the row it already charged as changed, so a second click charges it no more.
+    ''' </summary>
+    <Fact>
+    Public Sub InProcessChangeThatStopsSaysSoAndListsWhatChanged()
+        Row(97046, "InProcess", 30, 0)
+        Row(97047, "InProcess", 50, 0)
+        Exec("insert into rechargetable (AutoNo,Service,SerType,Amount,Channel,Status,CurTime,UserName,RechargeMobileNo) values (97045,'UtAir','RC',40,'Channel7','InProcess',?,'utuser','9797045')", Today.AddHours(1))
+        Dim u = Open()
+        For Each c In {"btnInpToSuccess_Click 97046", "btnInpToTimeout_Click 97047"}
+            Dim v = c.Split(" "c)
+            For pass = 1 To 2
+                Check(u, 97045, CInt(v(1)))
+                Confirmed(u, v(0))
+                Assert.Contains("'Date'", Answered())
+            Next
+        Next
+        Assert.Equal("Success 0 | Timeout 0 | InProcess 0", String.Join(" | ", {97046, 97047, 97045}.Select(AddressOf Status)))
+        Assert.Equal("920 420", Money())
         u.Close()
     End Sub
 
@@ -275,6 +369,42 @@ Public Class UpdateTranTests
         Check(u, 97072)
         Confirmed(u, "btnResendFail_Click")
         Assert.Equal(2, Scalar("select count(*) from rechargetable where RechargeMobileNo='9797072' and Status='Pending'"))
+        u.Close()
+    End Sub
+
+    ''' <summary>
+    ''' ReSend for a user with no mobile number to text back, or of a user no longer registered, says so,
+    ''' and lists the rows it refunded as Failed, so a second click refunds them no more; ReSend Fail
+    ''' says so too.
+    ''' </summary>
+    <Fact>
+    Public Sub ReSendThatStopsSaysSoAndListsWhatChanged()
+        Row(97073, "Timeout", 30, 0)
+        Row(97074, "Failed", 40, 0)
+        Exec("update UserInfo set MobileNo='' where UName='utuser'")
+        Dim u = Open()
+        For pass = 1 To 2
+            Check(u, 97073)
+            Confirmed(u, "btnReProcess_Click")
+        Next
+        Assert.Contains("'Long'", Answered())
+        Assert.Equal("Failed 0", Status(97073))
+        Assert.Equal("1030 530", Money())
+        Check(u, 97074)
+        Confirmed(u, "btnResendFail_Click")
+        Assert.Contains("'Long'", Answered())
+        Exec("update UserInfo set MobileNo='7000000971' where UName='utuser'")
+        Row(97075, "Timeout", 20, 0)
+        Exec("update rechargetable set UserName='nobody' where AutoNo=97075")
+        Row(97076, "Timeout", 10, 0)
+        Click(u, "canceltool_Click")
+        For pass = 1 To 2
+            Check(u, 97075, 97076)
+            Confirmed(u, "btnReProcess_Click")
+            Assert.Contains("User is not Register", Answered())
+        Next
+        Assert.Equal("Failed 0 | Timeout 0", Status(97076) & " | " & Status(97075))
+        Assert.Equal("1040 540", Money())
         u.Close()
     End Sub
 
