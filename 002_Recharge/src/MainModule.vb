@@ -380,6 +380,11 @@ Module MainModule
         Return d.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture)
     End Function
 
+    ''' <summary>A date and time as a #date# literal reads it: month first, whatever the machine's format.</summary>
+    Public Function JetTime(ByVal d As Date) As String
+        Return d.ToString("MM/dd/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+    End Function
+
     ''' <summary>The ids of the Excel processes running now, taken before an export starts its own.</summary>
     Public Function ExcelIds() As Integer()
         Return Array.ConvertAll(Process.GetProcessesByName("EXCEL"), Function(p) p.Id)

@@ -16,7 +16,7 @@ Partial Public Class frmUpdateTran
         chnl = "Channel" & chnll
         Dim j As Integer = 0
         Dim k As Integer
-        com = New OleDbCommand("select count(*) as cnt from rechargetable where channel='" & Me.chnl & "' and Format (curtime, 'Short Date') ='" & Now.Date & "' and CurTime between #" & FTime & "# and #" & MinTime & "#", con)
+        com = New OleDbCommand("select count(*) as cnt from rechargetable where channel='" & Me.chnl & "' and Format (curtime, 'Short Date') ='" & Now.Date & "' and CurTime between #" & JetTime(FTime) & "# and #" & JetTime(MinTime) & "#", con)
         ' This reader is closed before the window query opens its own reader on the same
         ' connection.
         dr = com.ExecuteReader
@@ -38,9 +38,9 @@ Partial Public Class frmUpdateTran
                     ' The inner query keeps the oldest TotalCnt rows by autono and the outer takes
                     ' the five newest of them, descending. With 10 rows the first window is rows 6
                     ' to 10, with index 0 the newest.
-                    com1 = New OleDbCommand("select top 5 * from [Select top " & TotalCnt & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & chnl & "' and CurTime between #" & FTime & "# and #" & MinTime & "# order by autono ; ]. as t1 where Channel='" & chnl & "' order by autono desc", con)
+                    com1 = New OleDbCommand("select top 5 * from [Select top " & TotalCnt & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & chnl & "' and CurTime between #" & JetTime(FTime) & "# and #" & JetTime(MinTime) & "# order by autono ; ]. as t1 where Channel='" & chnl & "' order by autono desc", con)
                 Else
-                    com1 = New OleDbCommand("select top 5 * from [Select top " & TotalCnt & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & chnl & "' and CurTime between #" & FTime & "# and #" & MinTime & "# order by autono ; ]. as t1 where Channel='" & chnl & "' order by autono desc", con)
+                    com1 = New OleDbCommand("select top 5 * from [Select top " & TotalCnt & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & chnl & "' and CurTime between #" & JetTime(FTime) & "# and #" & JetTime(MinTime) & "# order by autono ; ]. as t1 where Channel='" & chnl & "' order by autono desc", con)
                 End If
                 dr1 = com1.ExecuteReader
                 Dim b As Integer = 0

@@ -29,7 +29,7 @@ Partial Public Class frmUpdateTran
         chnl = "Channel" & chnll
         ' OLE DB binds ? parameters by position, not by name. The date test needs Format(...,
         ' 'Short Date') and the text of Now().Date to use the same short-date layout.
-        com = New OleDbCommand("select count(*) as cnt from rechargetable where channel=? and Format (curtime, 'Short Date') ='" & Now().Date & "' and CurTime between #" + FTime + "# and #" + MinTime + "#", con)
+        com = New OleDbCommand("select count(*) as cnt from rechargetable where channel=? and Format (curtime, 'Short Date') ='" & Now().Date & "' and CurTime between #" + JetTime(FTime) + "# and #" + JetTime(MinTime) + "#", con)
         com.Parameters.AddWithValue("@channel", chnl)
         dr = com.ExecuteReader()
         Dim abcd As Integer
@@ -46,9 +46,9 @@ Partial Public Class frmUpdateTran
                     ' The inner query takes the first abcd rows by autono, and the outer keeps the
                     ' last six of them, newest first. Index 0 is the newest row and index 5 the
                     ' oldest.
-                    com1 = New OleDbCommand("select top 6 * from [Select top " & abcd & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now().Date & "' and  Channel=? and CurTime between #" + FTime + "# and #" + MinTime + "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
+                    com1 = New OleDbCommand("select top 6 * from [Select top " & abcd & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now().Date & "' and  Channel=? and CurTime between #" + JetTime(FTime) + "# and #" + JetTime(MinTime) + "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
                 Else
-                    com1 = New OleDbCommand("select top 6 * from [Select top " & abcd & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now().Date & "'  and  Channel=? and CurTime between #" + FTime + "# and #" + MinTime + "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
+                    com1 = New OleDbCommand("select top 6 * from [Select top " & abcd & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now().Date & "'  and  Channel=? and CurTime between #" + JetTime(FTime) + "# and #" + JetTime(MinTime) + "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
                 End If
                 ' The inner and outer query each have one ? placeholder, and both are bound to the
                 ' channel in this order.

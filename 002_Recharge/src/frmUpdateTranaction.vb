@@ -43,7 +43,7 @@ Partial Public Class frmUpdateTran
         chnl = "Channel" & chnll
         ' Only today's rows for this channel inside the FTime to MinTime range are counted; total
         ' sets both the pass count and where the first window ends.
-        com = New OleDbCommand("select count(*) as cnt from rechargetable where channel=? and Format (curtime, 'Short Date') ='" & Now.Date & "' and CurTime between #" & FTime & "# and #" & MinTime & "#", con)
+        com = New OleDbCommand("select count(*) as cnt from rechargetable where channel=? and Format (curtime, 'Short Date') ='" & Now.Date & "' and CurTime between #" & JetTime(FTime) & "# and #" & JetTime(MinTime) & "#", con)
         com.Parameters.AddWithValue("@channel", chnl)
         dr = com.ExecuteReader()
         If dr.Read() Then
@@ -58,9 +58,9 @@ Partial Public Class frmUpdateTran
                     ' The inner query takes the first total rows by autono; the outer one keeps
                     ' the last four of them, highest autono first, so index 0 is the newest row
                     ' and index 3 the oldest.
-                    com1 = New OleDbCommand("select top " & doubt + 1 & " * from [Select top " & total & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel=? and CurTime between #" & FTime & "# and #" & MinTime & "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
+                    com1 = New OleDbCommand("select top " & doubt + 1 & " * from [Select top " & total & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel=? and CurTime between #" & JetTime(FTime) & "# and #" & JetTime(MinTime) & "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
                 Else
-                    com1 = New OleDbCommand("select top " & doubt + 1 & " * from [Select top " & total & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel=? and CurTime between #" & FTime & "# and #" & MinTime & "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
+                    com1 = New OleDbCommand("select top " & doubt + 1 & " * from [Select top " & total & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel=? and CurTime between #" & JetTime(FTime) & "# and #" & JetTime(MinTime) & "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
                 End If
                 ' OLE DB parameters are positional: the first value fills the inner Channel=? and
                 ' the second the outer one, so this order must match the SQL.
