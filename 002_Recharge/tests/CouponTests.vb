@@ -224,9 +224,7 @@ Public Class CouponTests
         Exec("delete from CouponEntry")
         Exec("insert into CouponEntry values (5, 'CdAir', 'PP', 100, 'V5', 'S5', 'Used', ?, 5, 'ok', 'done')", New Date(2026, 3, 5, 10, 0, 0))
         Answered()
-        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
-        Try
+        DayFirst(Sub()
             Main().mnuCouponEntryDetails.PerformClick()
             Dim d = ObjCouponView
             Click(d, "serachtool_Click")
@@ -235,9 +233,7 @@ Public Class CouponTests
             Click(d, "cmdsearch_Click")
             Assert.Equal({"5"}, ListRows(d.lsvinbox).Select(Function(r) r(0)))
             d.Close()
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = culture
-        End Try
+        End Sub)
         Assert.Equal("", Answered())
     End Sub
 End Class

@@ -290,9 +290,7 @@ Public Class InboxTests
     ''' <summary>A search on a machine that writes dates day first, with days that read as months too.</summary>
     <Fact>
     Public Sub AllInboxSearchesDayFirstDates()
-        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
-        Try
+        DayFirst(Sub()
             AddReceived("5001", "in march", New Date(2026, 3, 5, 9, 0, 0), "Channel5")
             Main().mnuInboxRecharge.PerformClick()
             Dim f = ObjInboxRecharge
@@ -302,9 +300,7 @@ Public Class InboxTests
             Click(f, "cmdsearch_Click")
             Assert.Equal("in march", Texts(f.lsvinbox, 3))
             f.Close()
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = culture
-        End Try
+        End Sub)
     End Sub
 
     ''' <summary>The all-channel inbox's read mark and its export after Cancel use ReadMsg.</summary>

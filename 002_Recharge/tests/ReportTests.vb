@@ -292,9 +292,7 @@ Public Class ReportTests
         Main().mnuDailyStatement.PerformClick()
         Main().mnuDailyUsageByUser.PerformClick()
         Main().mnuSimTally.PerformClick()
-        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
-        Try
+        DayFirst(Sub()
             For Each s As Form In {ObjStatement, ObjDailyStatement, ObjDailyUsageByUser, ObjSimTally}
                 Click(s, "serachtool_Click")
                 Box(s, "txtdtfrom").Text = "04/03/2025"
@@ -304,9 +302,7 @@ Public Class ReportTests
                 Assert.Contains(ListRows(CType(Box(s, "lsvinbox"), ListView)).Single(), Function(c) c.StartsWith(Iso(day).Substring(0, 10)))
                 s.Close()
             Next
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = culture
-        End Try
+        End Sub)
         Assert.Equal("", Answered())
     End Sub
 

@@ -44,6 +44,17 @@ Module TestSupport
         End Try
     End Sub
 
+    ''' <summary>Runs the action on a machine that writes dates day first (en-GB).</summary>
+    Public Sub DayFirst(ByVal action As Action)
+        Dim was = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            action()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = was
+        End Try
+    End Sub
+
     ''' <summary>Returns and forgets the message boxes shown so far.</summary>
     Public Function Answered() As String
         Dim s = String.Join(" | ", Shown)

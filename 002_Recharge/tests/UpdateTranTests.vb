@@ -139,9 +139,8 @@ Public Class UpdateTranTests
     <Fact>
     Public Sub SearchReadsDatesAsTheMachineWritesThem()
         Row(97014, "Success", 60, 0, #2/3/2025 1:00:00 AM#)
-        Dim u = Open(), was = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
-        Try
+        Dim u = Open()
+        DayFirst(Sub()
             Click(u, "serachtool_Click")
             u.dtpfrom.Value = #2/3/2025#
             u.dtpto.Value = #2/3/2025#
@@ -153,9 +152,7 @@ Public Class UpdateTranTests
             u.txtdtto.Text = "03/02/2025"
             Click(u, "cmdsearch_Click")
             Assert.Equal("Enter a valid Date.", Answered())
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = was
-        End Try
+        End Sub)
         u.Close()
     End Sub
 
