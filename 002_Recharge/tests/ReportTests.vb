@@ -73,7 +73,7 @@ Module ReportHelp
                 Invoke(form, If(ext.StartsWith("xls"), "WriteExcel", "WriteText"))
                 Assert.Equal(shown, FileRows(path).Select(Function(r) String.Join("|", r.Take(n))).ToList())
             Next
-            Assert.False(other.HasExited)
+            Assert.False(other.WaitForExit(500))
         Finally
             If Not other.HasExited Then other.Kill()
         End Try
