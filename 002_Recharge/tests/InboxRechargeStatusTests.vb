@@ -118,11 +118,15 @@ Public Class InboxRechargeStatusTests
         Assert.Equal("Do you really want to change status to Failed(s)? | Really  want to Delete Checked Records?", Answered())
     End Sub
 
-    ''' <summary>The text exports' header names the columns the rows hold, after Load and after All.</summary>
+    ''' <summary>
+    ''' The text exports' header names the columns the rows hold, after Load and after All; a message
+    ''' text holding a comma stays one field.
+    ''' </summary>
     <Fact>
     Public Sub StatusTextExportsNameTheirColumns()
         AddRecharge("InbSvcA", 50, "Timeout", Now)
         AddRecharge("InbSvcA", 40, "Pending", Now)
+        Exec("update rechargetable set SMSText='RC 50, ok'")
         ChooseServices("InbSvcA")
         Dim check = Sub(f As Form)
                         For Each view In {"", "alltool_Click"}
@@ -130,38 +134,18 @@ Public Class InboxRechargeStatusTests
                             Dim csv = TempFile("csv")
                             SetField(f, "filename", csv)
                             Invoke(f, "WriteText")
-                            Dim lines = IO.File.ReadAllLines(csv)
-                            Dim head = lines(0).Split(","c)
-                            Assert.Equal(lines(1).Split(","c).Length, head.Length)
+                            Dim head = IO.File.ReadAllLines(csv)(0).Split(","c)
+                            Dim row = FileRows(csv)(0)
+                            Assert.Equal(row.Length, head.Length)
                             Assert.Equal({"RechargeMobileNo", "Service", "SerType", "Amount", "Channel", "Status"}, head.Take(6), StringComparer.OrdinalIgnoreCase)
                             Assert.Equal("SMSTo", head.Last())
-                            Assert.Equal("InbSvcA", lines(1).Split(","c)(1))
+                            Assert.Equal({"InbSvcA", "RC 50, ok"}, {row(1), row(12)})
                         Next
                         f.Close()
                     End Sub
         check(OpenTimeout())
         Main().mnuPendingRechInfo.PerformClick()
         check(ObjPendingRechInfo)
-        Assert.Equal("", Answered())
-    End Sub
-
-    ''' <summary>A message text holding a comma stays one field in the text exports.</summary>
-    <Fact>
-    Public Sub StatusTextExportsKeepACommaInAField()
-        AddRecharge("InbSvcA", 50, "Timeout", Now)
-        AddRecharge("InbSvcA", 40, "Pending", Now)
-        Exec("update rechargetable set SMSText='RC 50, ok'")
-        ChooseServices("InbSvcA")
-        Main().mnuPendingRechInfo.PerformClick()
-        For Each f As Form In {OpenTimeout(), ObjPendingRechInfo}
-            Dim csv = TempFile("csv")
-            SetField(f, "filename", csv)
-            Invoke(f, "WriteText")
-            Dim row = FileRows(csv).Single()
-            Assert.Equal({"RC 50, ok", "9000000001"}, {row(12), row(13)})
-            Assert.Equal(19, row.Length)
-            f.Close()
-        Next
         Assert.Equal("", Answered())
     End Sub
 
