@@ -14,17 +14,15 @@ namespace GateWayLogic.Logic
     {
         public GateWayLogic.DTO.RechargeResponseDTO BrasatixLogic(GateWayLogic.DTO.RechargeAndGatewayDTO objrng)
         {
-            GateWayLogic.DTO.RechargeResponseDTO Obj = new GateWayLogic.DTO.RechargeResponseDTO();
-
             IdoRecharge objIdoRecharge = new Brasatix();
 
-            Obj = objIdoRecharge.doRecharge(objrng);
+            GateWayLogic.DTO.RechargeResponseDTO Obj = objIdoRecharge.doRecharge(objrng);
 
             // The order matters: "Processed" is tested before "Success", so a reply containing
             // both is pending. String.Contains is ordinal and case-sensitive.
             if (Obj.ResponseText.Contains("Processed"))
             {
-                Obj.Status = Convert.ToInt32(0);
+                Obj.Status = 0;
                 string[] pendingSplit = Obj.ResponseText.Split(',');
                 // The id is the text after the first colon in the third comma field. For example,
                 // "a,b,k:123" gives "123". Fewer than three fields, or no colon in that field,
@@ -35,7 +33,7 @@ namespace GateWayLogic.Logic
             }
             else if (Obj.ResponseText.Contains("Success"))
             {
-                Obj.Status = Convert.ToInt32(2);
+                Obj.Status = 2;
                 string[] successSplit = Obj.ResponseText.Split(',');
                 string[] successResponseId = successSplit[2].Split(':');
                 Obj.RechargeId = successResponseId[1];
@@ -43,7 +41,7 @@ namespace GateWayLogic.Logic
             }
             else
             {
-                Obj.Status = Convert.ToInt32(1);
+                Obj.Status = 1;
 
                 if (Obj.ResponseText.Contains("TxId") || Obj.ResponseText.Contains("Transcation Id"))
                 {
@@ -77,15 +75,13 @@ namespace GateWayLogic.Logic
         /// </summary>
         public GateWayLogic.DTO.RechargeResponseDTO BrasatixDesktop(GateWayLogic.DTO.RechargeAndGatewayDTO objrng)
         {
-            GateWayLogic.DTO.RechargeResponseDTO Obj = new GateWayLogic.DTO.RechargeResponseDTO();
-
             IdoRecharge objIdoRecharge = new BrasatixDesktop();
 
-            Obj = objIdoRecharge.doRecharge(objrng);
+            GateWayLogic.DTO.RechargeResponseDTO Obj = objIdoRecharge.doRecharge(objrng);
 
             if (Obj.ResponseText.Contains("Processed"))
             {
-                Obj.Status = Convert.ToInt32(0);
+                Obj.Status = 0;
                 string[] pendingSplit = Obj.ResponseText.Split(',');
                 string[] pendingResponseId = pendingSplit[2].Split(':');
                 Obj.RechargeId = pendingResponseId[1];
@@ -93,7 +89,7 @@ namespace GateWayLogic.Logic
             }
             else if (Obj.ResponseText.Contains("Success"))
             {
-                Obj.Status = Convert.ToInt32(0);
+                Obj.Status = 0;
                 string[] successSplit = Obj.ResponseText.Split(',');
                 string[] successResponseId = successSplit[2].Split(':');
                 Obj.RechargeId = successResponseId[1];
@@ -101,7 +97,7 @@ namespace GateWayLogic.Logic
             }
             else
             {
-                Obj.Status = Convert.ToInt32(1);
+                Obj.Status = 1;
 
                 if (Obj.ResponseText.Contains("TxId") || Obj.ResponseText.Contains("Transcation Id"))
                 {
@@ -127,15 +123,13 @@ namespace GateWayLogic.Logic
 
         public GateWayLogic.DTO.RechargeResponseDTO BrasatixWebApi(GateWayLogic.DTO.RechargeAndGatewayDTO objrng)
         {
-            GateWayLogic.DTO.RechargeResponseDTO Obj = new GateWayLogic.DTO.RechargeResponseDTO();
-
             IdoRecharge objIdoRecharge = new BrasatixWebApi();
 
-            Obj = objIdoRecharge.doRecharge(objrng);
+            GateWayLogic.DTO.RechargeResponseDTO Obj = objIdoRecharge.doRecharge(objrng);
 
             if (Obj.ResponseText.Contains("Processed"))
             {
-                Obj.Status = Convert.ToInt32(0);
+                Obj.Status = 0;
                 string[] pendingSplit = Obj.ResponseText.Split(',');
                 string[] pendingResponseId = pendingSplit[2].Split(':');
                 Obj.RechargeId = pendingResponseId[1];
@@ -143,7 +137,7 @@ namespace GateWayLogic.Logic
             }
             else if (Obj.ResponseText.Contains("pending"))
             {
-                Obj.Status = Convert.ToInt32(0);
+                Obj.Status = 0;
                 string[] pendingSplit = Obj.ResponseText.Split(',');
                 string[] pendingResponseId = pendingSplit[2].Split(':');
                 Obj.RechargeId = pendingResponseId[1];
@@ -151,7 +145,7 @@ namespace GateWayLogic.Logic
             }
             else if (Obj.ResponseText.Contains("Success"))
             {
-                Obj.Status = Convert.ToInt32(2);
+                Obj.Status = 2;
                 string[] successSplit = Obj.ResponseText.Split(',');
                 string[] successResponseId = successSplit[2].Split(':');
                 Obj.RechargeId = successResponseId[1];
@@ -159,7 +153,7 @@ namespace GateWayLogic.Logic
             }
             else
             {
-                Obj.Status = Convert.ToInt32(1);
+                Obj.Status = 1;
 
                 if (Obj.ResponseText.Contains("TxId") || Obj.ResponseText.Contains("Transcation Id"))
                 {
@@ -185,15 +179,13 @@ namespace GateWayLogic.Logic
 
         public GateWayLogic.DTO.RechargeResponseDTO BrasatixLucky1(GateWayLogic.DTO.RechargeAndGatewayDTO objrng)
         {
-            GateWayLogic.DTO.RechargeResponseDTO Obj = new GateWayLogic.DTO.RechargeResponseDTO();
-
             IdoRecharge objIdoRecharge = new BrasatixLucky1();
 
-            Obj = objIdoRecharge.doRecharge(objrng);
+            GateWayLogic.DTO.RechargeResponseDTO Obj = objIdoRecharge.doRecharge(objrng);
 
             if (Obj.ResponseText.Contains("Processed"))
             {
-                Obj.Status = Convert.ToInt32(0);
+                Obj.Status = 0;
                 string[] pendingSplit = Obj.ResponseText.Split(',');
                 string[] pendingResponseId = pendingSplit[2].Split(':');
                 Obj.RechargeId = pendingResponseId[1];
@@ -201,7 +193,7 @@ namespace GateWayLogic.Logic
             }
             else if (Obj.ResponseText.Contains("pending"))
             {
-                Obj.Status = Convert.ToInt32(0);
+                Obj.Status = 0;
                 string[] pendingSplit = Obj.ResponseText.Split(',');
                 string[] pendingResponseId = pendingSplit[2].Split(':');
                 Obj.RechargeId = pendingResponseId[1];
@@ -209,7 +201,7 @@ namespace GateWayLogic.Logic
             }
             else if (Obj.ResponseText.Contains("Success"))
             {
-                Obj.Status = Convert.ToInt32(2);
+                Obj.Status = 2;
                 string[] successSplit = Obj.ResponseText.Split(',');
                 string[] successResponseId = successSplit[2].Split(':');
                 Obj.RechargeId = successResponseId[1];
@@ -217,7 +209,7 @@ namespace GateWayLogic.Logic
             }
             else
             {
-                Obj.Status = Convert.ToInt32(1);
+                Obj.Status = 1;
 
                 if (Obj.ResponseText.Contains("TxId") || Obj.ResponseText.Contains("Transcation Id"))
                 {
@@ -248,16 +240,14 @@ namespace GateWayLogic.Logic
         /// </summary>
         public GateWayLogic.DTO.RechargeResponseDTO GoProcessingLogic(GateWayLogic.DTO.RechargeAndGatewayDTO objrng)
         {
-            GateWayLogic.DTO.RechargeResponseDTO Obj = new GateWayLogic.DTO.RechargeResponseDTO();
-
             IdoRecharge objIdoRecharge = new GoProcessing();
 
-            Obj = objIdoRecharge.doRecharge(objrng);
-            string nname = "";
-            string sstatus = "";
-            string mmessage = "";
+            GateWayLogic.DTO.RechargeResponseDTO Obj = objIdoRecharge.doRecharge(objrng);
+            string elementName = "";
+            string status = "";
+            string transId = "";
             string ResponseCode = "";
-            string oopty = "";
+            string operatorTransId = "";
 
             // Newlines are stripped before parsing. A newline inside an element's text is removed
             // too.
@@ -269,31 +259,31 @@ namespace GateWayLogic.Logic
                     switch (reader.NodeType)
                     {
                         case XmlNodeType.Element: // The node is an element.
-                            nname = reader.Name;
+                            elementName = reader.Name;
 
                             break;
                         case XmlNodeType.Text:
 
 
-                            if (nname == "status")
+                            if (elementName == "status")
                             {
-                                sstatus = reader.Value;
+                                status = reader.Value;
                             }
-                            else if (nname == "opr_transid")
+                            else if (elementName == "opr_transid")
                             {
-                                oopty = reader.Value;
+                                operatorTransId = reader.Value;
                             }
 
-                            else if (nname == "trans_id")
+                            else if (elementName == "trans_id")
                             {
-                                mmessage = reader.Value;
+                                transId = reader.Value;
                             }
-                            else if (nname == "response_code")
+                            else if (elementName == "response_code")
                             {
                                 ResponseCode = reader.Value;
 
                             }
-                            else if (nname == "Message")
+                            else if (elementName == "Message")
                             {
                                 // A Message text is appended to response_code, so the reason reads
                                 // as code, then message, then trans_id.
@@ -310,31 +300,31 @@ namespace GateWayLogic.Logic
                             {
                                 // Status names are compared exactly. Any value other than the
                                 // three listed counts as failed.
-                                if (sstatus == "Failed")
+                                if (status == "Failed")
                                 {
-                                    Obj.Status = Convert.ToInt32(1);
-                                    Obj.Reason = ResponseCode + mmessage;
+                                    Obj.Status = 1;
+                                    Obj.Reason = ResponseCode + transId;
 
                                 }
 
-                                else if (sstatus == "Success")
+                                else if (status == "Success")
                                 {
-                                    Obj.Status = Convert.ToInt32(2);
+                                    Obj.Status = 2;
                                     // On success the id comes from opr_transid. On pending it
                                     // comes from trans_id.
-                                    Obj.RechargeId = oopty;
+                                    Obj.RechargeId = operatorTransId;
                                 }
 
-                                else if (sstatus == "Pending")
+                                else if (status == "Pending")
                                 {
-                                    Obj.Status = Convert.ToInt32(0);
-                                    Obj.RechargeId = mmessage;
+                                    Obj.Status = 0;
+                                    Obj.RechargeId = transId;
                                 }
 
                                 else
                                 {
-                                    Obj.Status = Convert.ToInt32(1);
-                                    Obj.Reason = ResponseCode + mmessage;
+                                    Obj.Status = 1;
+                                    Obj.Reason = ResponseCode + transId;
                                 }
 
 
@@ -356,19 +346,17 @@ namespace GateWayLogic.Logic
         /// </summary>
         public GateWayLogic.DTO.RechargeResponseDTO BonrixtestLogic(GateWayLogic.DTO.RechargeAndGatewayDTO objrng)
         {
-            GateWayLogic.DTO.RechargeResponseDTO Obj = new GateWayLogic.DTO.RechargeResponseDTO();
-
             IdoRecharge objIdoRecharge = new Bonrixtest();
 
-            Obj = objIdoRecharge.doRecharge(objrng);
+            GateWayLogic.DTO.RechargeResponseDTO Obj = objIdoRecharge.doRecharge(objrng);
 
             if (Obj.ResponseText.Contains("Successful"))
             {
-                Obj.Status = Convert.ToInt32(2);
+                Obj.Status = 2;
             }
             else
             {
-                Obj.Status = Convert.ToInt32(1);
+                Obj.Status = 1;
                 Obj.Reason = Obj.ResponseText;
             }
 
@@ -378,22 +366,20 @@ namespace GateWayLogic.Logic
 
         public GateWayLogic.DTO.RechargeResponseDTO PreRecharge(GateWayLogic.DTO.RechargeAndGatewayDTO objrng)
         {
-            GateWayLogic.DTO.RechargeResponseDTO Obj = new GateWayLogic.DTO.RechargeResponseDTO();
-
             IdoRecharge objIdoRecharge = new PreRecharge();
 
-            Obj = objIdoRecharge.doRecharge(objrng);
+            GateWayLogic.DTO.RechargeResponseDTO Obj = objIdoRecharge.doRecharge(objrng);
 
             if (Obj.ResponseText.Contains("Successfully"))
             {
                 // The raw reply is replaced by "Successful", so it is no longer available to
                 // callers such as Form1.
                 Obj.ResponseText = "Successful";
-                Obj.Status = Convert.ToInt32(2);
+                Obj.Status = 2;
             }
             else
             {
-                Obj.Status = Convert.ToInt32(1);
+                Obj.Status = 1;
                 Obj.Reason = Obj.ResponseText;
             }
 
@@ -403,22 +389,20 @@ namespace GateWayLogic.Logic
 
         public GateWayLogic.DTO.RechargeResponseDTO ecxpress(GateWayLogic.DTO.RechargeAndGatewayDTO objrng)
         {
-            GateWayLogic.DTO.RechargeResponseDTO Obj = new GateWayLogic.DTO.RechargeResponseDTO();
-
             IdoRecharge objIdoRecharge = new ecxpress();
 
-            Obj = objIdoRecharge.doRecharge(objrng);
+            GateWayLogic.DTO.RechargeResponseDTO Obj = objIdoRecharge.doRecharge(objrng);
 
             // "1200" anywhere in the reply counts as success, including inside a longer number. On
             // success the raw reply is overwritten.
             if (Obj.ResponseText.Contains("1200"))
             {
                 Obj.ResponseText = "Successful";
-                Obj.Status = Convert.ToInt32(2);
+                Obj.Status = 2;
             }
             else
             {
-                Obj.Status = Convert.ToInt32(1);
+                Obj.Status = 1;
                 Obj.Reason = Obj.ResponseText;
             }
 
@@ -428,25 +412,23 @@ namespace GateWayLogic.Logic
 
         public GateWayLogic.DTO.RechargeResponseDTO CyberPlate(GateWayLogic.DTO.RechargeAndGatewayDTO objrng)
         {
-            GateWayLogic.DTO.RechargeResponseDTO Obj = new GateWayLogic.DTO.RechargeResponseDTO();
-
             IdoRecharge objIdoRecharge = new CyberPlate();
 
-            Obj = objIdoRecharge.doRecharge(objrng);
+            GateWayLogic.DTO.RechargeResponseDTO Obj = objIdoRecharge.doRecharge(objrng);
 
             if (Obj.ResponseText.Contains("Successfull"))
             {
-                Obj.Status = Convert.ToInt32(2);
+                Obj.Status = 2;
                 // The id is the text after the first '=' in the second '*' field. For example,
                 // "ok*ID=55*x" gives "55". A success reply without a '*' or '=' throws
                 // IndexOutOfRangeException.
-                string[] Split1 = Obj.ResponseText.Split('*');
-                string[] transid = Split1[1].Split('=');
-                Obj.RechargeId = transid[1].ToString();
+                string[] successSplit = Obj.ResponseText.Split('*');
+                string[] successResponseId = successSplit[1].Split('=');
+                Obj.RechargeId = successResponseId[1];
             }
             else
             {
-                Obj.Status = Convert.ToInt32(1);
+                Obj.Status = 1;
                 Obj.Reason = Obj.ResponseText;
             }
 
@@ -456,11 +438,9 @@ namespace GateWayLogic.Logic
 
         public GateWayLogic.DTO.RechargeResponseDTO smsachariya(GateWayLogic.DTO.RechargeAndGatewayDTO objrng)
         {
-            GateWayLogic.DTO.RechargeResponseDTO Obj = new GateWayLogic.DTO.RechargeResponseDTO();
-
             IdoRecharge objIdoRecharge = new smsachariya();
 
-            Obj = objIdoRecharge.doRecharge(objrng);
+            GateWayLogic.DTO.RechargeResponseDTO Obj = objIdoRecharge.doRecharge(objrng);
             // For RechargeType "6" nothing is parsed. Status stays 0 and RechargeId and Reason
             // stay null.
             if (objrng.RechargeType != "6")
@@ -472,19 +452,19 @@ namespace GateWayLogic.Logic
                     // "77,SUCCESS" gives "77".
                     string[] successSplit = Obj.ResponseText.Split(',');
                     Obj.RechargeId = successSplit[0];
-                    Obj.Status = Convert.ToInt32(2);
+                    Obj.Status = 2;
 
                 }
                 else if (Obj.ResponseText.Contains("PENDING"))
                 {
                     string[] pendingSplit = Obj.ResponseText.Split(',');
                     Obj.RechargeId = pendingSplit[0];
-                    Obj.Status = Convert.ToInt32(0);
+                    Obj.Status = 0;
 
                 }
                 else
                 {
-                    Obj.Status = Convert.ToInt32(1);
+                    Obj.Status = 1;
 
                     string[] failed = Obj.ResponseText.Split(',');
                     if (failed.Length > 2)
@@ -515,25 +495,23 @@ namespace GateWayLogic.Logic
         /// </summary>
         public GateWayLogic.DTO.RechargeResponseDTO GeneralLogic(GateWayLogic.DTO.RechargeAndGatewayDTO objrng)
         {
-            GateWayLogic.DTO.RechargeResponseDTO Obj = new GateWayLogic.DTO.RechargeResponseDTO();
-
             IdoRecharge objIdoRecharge = new GeneralLogic();
 
-            Obj = objIdoRecharge.doRecharge(objrng);
+            GateWayLogic.DTO.RechargeResponseDTO Obj = objIdoRecharge.doRecharge(objrng);
 
             if (Obj.ResponseText.Contains("Processed"))
             {
-                Obj.Status = Convert.ToInt32(0);
+                Obj.Status = 0;
                 Obj.RechargeId = "";
             }
             else if (Obj.ResponseText.Contains("Success"))
             {
-                Obj.Status = Convert.ToInt32(0);
+                Obj.Status = 0;
                 Obj.RechargeId = "";
             }
             else
             {
-                Obj.Status = Convert.ToInt32(0);
+                Obj.Status = 0;
 
                 if (Obj.ResponseText.Contains("TxId") || Obj.ResponseText.Contains("Transcation Id"))
                 {
@@ -559,19 +537,16 @@ namespace GateWayLogic.Logic
         /// </summary>
         public GateWayLogic.DTO.RechargeResponseDTO joinrecharge(GateWayLogic.DTO.RechargeAndGatewayDTO objrng)
         {
-            GateWayLogic.DTO.RechargeResponseDTO Obj = new GateWayLogic.DTO.RechargeResponseDTO();
-
             IdoRecharge objIdoRecharge = new joinRecharge();
 
-            Obj = objIdoRecharge.doRecharge(objrng);
-            string nname = "";
-            string sstatus = "";
+            GateWayLogic.DTO.RechargeResponseDTO Obj = objIdoRecharge.doRecharge(objrng);
+            string elementName = "";
+            string status = "";
 
-            string ooppppid = "";
-            string ooopty = "";
-            string mmessage = "";
-            string Descrip = "";
-            string cerror = "";
+            string operatorTxnId = "";
+            string orderId = "";
+            string description = "";
+            string error = "";
 
 
             using (XmlReader reader = XmlReader.Create(new StringReader(Obj.ResponseText)))
@@ -581,75 +556,75 @@ namespace GateWayLogic.Logic
                     switch (reader.NodeType)
                     {
                         case XmlNodeType.Element: // The node is an element.
-                            nname = reader.Name;
+                            elementName = reader.Name;
 
                             break;
                         case XmlNodeType.Text:
 
 
-                            if (nname == "Status")
+                            if (elementName == "Status")
                             {
-                                sstatus = reader.Value;
+                                status = reader.Value;
                             }
-                            else if (nname == "OperatorTxnId")
+                            else if (elementName == "OperatorTxnId")
                             {
-                                ooopty = reader.Value;
+                                operatorTxnId = reader.Value;
                             }
 
-                            else if (nname == "OrderId")
+                            else if (elementName == "OrderId")
                             {
-                                mmessage = reader.Value;
+                                orderId = reader.Value;
                             }
-                            else if (nname == "Description")
+                            else if (elementName == "Description")
                             {
-                                Descrip = reader.Value;
+                                description = reader.Value;
 
                             }
-                            else if (nname == "Error")
+                            else if (elementName == "Error")
                             {
-                                cerror = reader.Value;
+                                error = reader.Value;
                             }
 
                             break;
                         case XmlNodeType.EndElement:
                             if (reader.Name == "Data")
                             {
-                                // cerror starts as "" and is never assigned null, so this branch
+                                // error starts as "" and is never assigned null, so this branch
                                 // always runs. The reason becomes Error text followed by
                                 // Description text.
-                                if (cerror != null)
+                                if (error != null)
                                 {
-                                    Obj.Reason = cerror;
+                                    Obj.Reason = error;
                                 }
-                                Obj.Reason = Obj.Reason + Descrip;
+                                Obj.Reason = Obj.Reason + description;
                                 // OrderId becomes the RechargeId whatever the status.
-                                Obj.RechargeId = mmessage;
-                                if (sstatus == "FAILED")
+                                Obj.RechargeId = orderId;
+                                if (status == "FAILED")
                                 {
-                                    Obj.Status = Convert.ToInt32(1);
+                                    Obj.Status = 1;
 
                                 }
 
-                                else if (sstatus == "SUCCESS")
+                                else if (status == "SUCCESS")
                                 {
-                                    Obj.Status = Convert.ToInt32(2);
+                                    Obj.Status = 2;
 
                                 }
 
-                                else if (sstatus == "TIMEOUT")
+                                else if (status == "TIMEOUT")
                                 {
-                                    Obj.Status = Convert.ToInt32(0);
+                                    Obj.Status = 0;
 
                                 }
-                                else if (sstatus == "PENDING")
+                                else if (status == "PENDING")
                                 {
-                                    Obj.Status = Convert.ToInt32(0);
+                                    Obj.Status = 0;
 
                                 }
 
                                 else
                                 {
-                                    Obj.Status = Convert.ToInt32(1);
+                                    Obj.Status = 1;
 
                                 }
 
