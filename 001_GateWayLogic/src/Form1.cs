@@ -18,12 +18,11 @@ namespace GateWayLogic
         /// </summary>
         private void Form1_Load(object sender, EventArgs e)
         {
-            GateWayLogic.Logic.RechargeLogic responseRecharge = new GateWayLogic.Logic.RechargeLogic();
+            GateWayLogic.Logic.RechargeLogic rechargeLogic = new GateWayLogic.Logic.RechargeLogic();
 
             GateWayLogic.DTO.RechargeAndGatewayDTO rechargeObj = new GateWayLogic.DTO.RechargeAndGatewayDTO();
             GateWayLogic.DTO.RechargeResponseDTO rechargeResponseObj = new GateWayLogic.DTO.RechargeResponseDTO();
 
-            // Transid is assigned again below with the same value.
             rechargeObj.Transid = 12;
             rechargeObj.DistributorName = "testdistributor";
             rechargeObj.RechargeType = "1";
@@ -34,7 +33,6 @@ namespace GateWayLogic
             rechargeObj.Password = "PASSWORD_PLACEHOLDER";
             rechargeObj.Logic = "Brasatix";
             rechargeObj.URL = "recharge.example";
-            rechargeObj.Transid = 12;
 
 
 
@@ -44,28 +42,28 @@ namespace GateWayLogic
             // null ResponseText.
             if (rechargeObj.Logic == "Brasatix")
             {
-                rechargeResponseObj = responseRecharge.BrasatixLogic(rechargeObj);
+                rechargeResponseObj = rechargeLogic.BrasatixLogic(rechargeObj);
             }
             else if (rechargeObj.Logic == "GoProcessing")
             {
-                rechargeResponseObj = responseRecharge.GoProcessingLogic(rechargeObj);
+                rechargeResponseObj = rechargeLogic.GoProcessingLogic(rechargeObj);
             }
             else if (rechargeObj.Logic == "CyberPlate")
             {
-                rechargeResponseObj = responseRecharge.CyberPlate(rechargeObj);
+                rechargeResponseObj = rechargeLogic.CyberPlate(rechargeObj);
 
             }
             else if (rechargeObj.Logic == "PreRecharge")
             {
-                rechargeResponseObj = responseRecharge.PreRecharge(rechargeObj);
+                rechargeResponseObj = rechargeLogic.PreRecharge(rechargeObj);
             }
             else if (rechargeObj.Logic == "ecxpress")
             {
-                rechargeResponseObj = responseRecharge.ecxpress(rechargeObj);
+                rechargeResponseObj = rechargeLogic.ecxpress(rechargeObj);
             }
             else if (rechargeObj.Logic == "Bonrixtest")
             {
-                rechargeResponseObj = responseRecharge.BonrixtestLogic(rechargeObj);
+                rechargeResponseObj = rechargeLogic.BonrixtestLogic(rechargeObj);
             }
 
             // For PreRecharge and ecxpress successes, this shows the replacement text "Successful"

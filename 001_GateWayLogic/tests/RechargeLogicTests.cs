@@ -71,7 +71,7 @@ namespace GateWayLogic.Tests
             Assert.Equal(reason, r.Reason);
         }
 
-        // G1: Form1's load routes its sample (Logic "Brasatix") to BrasatixLogic and shows ResponseText.
+        // Form1's load routes its sample (Logic "Brasatix") to BrasatixLogic and shows ResponseText.
         [Fact]
         public void Form1SampleGetsTheProvidersReply()
         {
@@ -82,7 +82,7 @@ namespace GateWayLogic.Tests
             Check(r, 2, @"^\d+$", null);
         }
 
-        // G2: each provider's successful recharge, read into Status, RechargeId and Reason.
+        // Each provider's successful recharge, read into Status, RechargeId and Reason.
         [Theory]
         [InlineData("BrasatixLogic", 2, @"^\d+$", null)]
         [InlineData("BrasatixDesktop", 0, @"^\d+$", null)]

@@ -42,7 +42,7 @@ namespace GateWayLogic.DTO
 
         #endregion
 
-        #region MaseterLogic
+        #region MasterLogic
 
         private string _Logic;
 
