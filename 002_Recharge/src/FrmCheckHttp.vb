@@ -58,14 +58,14 @@ Public Class FrmCheckHttp
     End Sub
 
     Public Sub CheckHttpLink()
-        Dim TimerinSecs As Integer
-        Dim ms As Double
-        ms = txtTimer.Text
+        Dim TimerInMs As Integer
+        Dim secs As Double
+        secs = txtTimer.Text
         ' Seconds become milliseconds, so 30 gives 30000. btnStart_Click lets through only
         ' seconds that give a valid Interval.
-        TimerinSecs = ms * 1000
+        TimerInMs = secs * 1000
 
-        CheckHttp.Interval = TimerinSecs
+        CheckHttp.Interval = TimerInMs
         CheckHttp.Enabled = True
         btnStart.Enabled = False
         btnStop.Enabled = True
