@@ -1,6 +1,4 @@
 Public Class TestClass
-    Private Values As String
-
 
     Private mydata() As String
     ''' <summary>
@@ -41,9 +39,9 @@ Public Class TestClass
     ''' and with sum 30 "2" and "0 1" both match, giving {"False"}.
     ''' </summary>
     Public Function MatchValue(ByRef RechargeData() As String, ByVal ArraySize As Integer, ByVal SumValue As Integer)
-        Dim OnePair As Integer = 0
+        Dim MatchCount As Integer = 0
         Dim i As Integer
-        Dim getFirstVal(RechargeData.Length - 3) As String
+        Dim Flags(RechargeData.Length - 3) As String
         Dim ValueIndex As Integer = 0
         Dim TrimednewRechargeData(RechargeData.Length - 3) As String
 
@@ -58,8 +56,8 @@ Public Class TestClass
 
         ' Any ArraySize other than 1 to 6 leaves mydata as it was before this call.
         If ArraySize = 1 Then
-            getFirstVal = New String() {"False"}
-            Return getFirstVal
+            Flags = New String() {"False"}
+            Return Flags
         End If
 
         If ArraySize = 2 Then
@@ -81,7 +79,7 @@ Public Class TestClass
 
         For i = 0 To mydata.Length - 1
 
-            Dim GetVal As Integer = 0
+            Dim Total As Integer = 0
             If mydata(i).Contains(" ") = True Then
                 Dim FullArray() As String
                 FullArray = mydata(i).Split(CChar(" "))
@@ -92,23 +90,23 @@ Public Class TestClass
                         Continue For
                     End If
 
-                    GetVal = GetVal + Convert.ToInt32(TrimednewRechargeData(CInt(FullArray(k))))
+                    Total = Total + Convert.ToInt32(TrimednewRechargeData(CInt(FullArray(k))))
 
                 Next
 
-                If GetVal = SumValue Then
-                    OnePair = OnePair + 1
+                If Total = SumValue Then
+                    MatchCount = MatchCount + 1
                     ' Members of the combination are marked "S", and every other position is
                     ' marked "F" unless it already holds "S".
                     For j = 0 To TrimednewRechargeData.Length - 1
                         For l = 0 To FullArray.Length - 1
-                            If Convert.ToInt32(j) = Convert.ToInt32(FullArray(l)) Then
-                                getFirstVal(j) = "S"
+                            If j = Convert.ToInt32(FullArray(l)) Then
+                                Flags(j) = "S"
                                 Exit For
                             End If
-                            If Convert.ToInt32(j) <> Convert.ToInt32(FullArray(l)) Then
-                                If getFirstVal(j) <> "S" Then
-                                    getFirstVal(j) = "F"
+                            If j <> Convert.ToInt32(FullArray(l)) Then
+                                If Flags(j) <> "S" Then
+                                    Flags(j) = "F"
                                 End If
                             End If
 
@@ -117,9 +115,9 @@ Public Class TestClass
                 End If
 
                 ' A second match rejects the request immediately.
-                If OnePair > 1 Then
-                    getFirstVal = New String() {"False"}
-                    Return getFirstVal
+                If MatchCount > 1 Then
+                    Flags = New String() {"False"}
+                    Return Flags
                 End If
             Else
                 If TrimednewRechargeData(CInt(mydata(i))) = 0 Then
@@ -130,22 +128,22 @@ Public Class TestClass
                     If TrimednewRechargeData(CInt(mydata(i))) = SumValue Then
                         ' A second single match raises the count to 2, which the check after the
                         ' loop rejects.
-                        If OnePair <= 1 Then
-                            OnePair = OnePair + 1
-                            getFirstVal(i) = "S"
+                        If MatchCount <= 1 Then
+                            MatchCount = MatchCount + 1
+                            Flags(i) = "S"
                         Else
-                            getFirstVal = New String() {"False"}
-                            Return getFirstVal
+                            Flags = New String() {"False"}
+                            Return Flags
                         End If
                     End If
                 Else
                     If TrimednewRechargeData(CInt(mydata(i))) = SumValue Then
-                        If OnePair <= 1 Then
-                            OnePair = OnePair + 1
-                            getFirstVal(i) = "S"
+                        If MatchCount <= 1 Then
+                            MatchCount = MatchCount + 1
+                            Flags(i) = "S"
                         Else
-                            getFirstVal = New String() {"False"}
-                            Return getFirstVal
+                            Flags = New String() {"False"}
+                            Return Flags
                         End If
                     End If
                 End If
@@ -155,16 +153,16 @@ Public Class TestClass
 
 
         ' Positions left blank are filled with "F" so that every amount has a flag.
-        If OnePair = 1 Then
-            For j = 0 To getFirstVal.Length - 1
-                If getFirstVal(j) = "" Then
-                    getFirstVal(j) = "F"
+        If MatchCount = 1 Then
+            For j = 0 To Flags.Length - 1
+                If Flags(j) = "" Then
+                    Flags(j) = "F"
                 End If
             Next
-            Return getFirstVal
+            Return Flags
         Else
-            getFirstVal = New String() {"False"}
-            Return getFirstVal
+            Flags = New String() {"False"}
+            Return Flags
         End If
 
 
