@@ -32,7 +32,6 @@ Partial Public Class MyHandler
                 odr.Close()
                 odr = ocmd.ExecuteReader
             End If
-            ddl = ""
             While odr.Read
                 ddl += "<option value= """ & HttpUtility.HtmlEncode(odr.Item("MobileNo")) & """>" & HttpUtility.HtmlEncode(odr.Item("MobileNo")) & "(" & HttpUtility.HtmlEncode(odr.Item("UName")) & ") </option>"
             End While
@@ -47,12 +46,12 @@ Partial Public Class MyHandler
         Dim odr As OleDbDataReader
         ocmd = New OleDbCommand(query, con)
         odr = ocmd.ExecuteReader
-        Dim ClntTR, UName, NewSMSTo, NewSMSFrom, NewSMSText, NewSendSms, SimOrSMS As String
+        Dim ClntTR, TransID, NewSMSTo, NewSMSFrom, NewSMSText, NewSendSms, SimTransID As String
         While odr.Read
             NewSMSTo = odr.Item("SMSTo").ToString
             NewSendSms = odr.Item("SendSms").ToString
-            SimOrSMS = odr.Item("SimTransId").ToString
-            UName = odr.Item("Transid").ToString
+            SimTransID = odr.Item("SimTransId").ToString
+            TransID = odr.Item("Transid").ToString
             ClntTR = odr.Item("ClientTransID").ToString
             NewSMSText = odr.Item("SMSText").ToString
             NewSMSFrom = odr.Item("SMSFrom").ToString
@@ -62,11 +61,11 @@ Partial Public Class MyHandler
             If NewSendSms = " " Then
                 NewSendSms = "-"
             End If
-            If SimOrSMS = " " Then
-                SimOrSMS = "-"
+            If SimTransID = " " Then
+                SimTransID = "-"
             End If
-            If UName = " " Then
-                UName = "-"
+            If TransID = " " Then
+                TransID = "-"
             End If
             If ClntTR = " " Then
                 ClntTR = "-"
@@ -79,7 +78,7 @@ Partial Public Class MyHandler
             End If
             SrchResults.Add(New With {.autono = odr.Item("AutoNo"), .mob = odr.Item("RechargeMobileno"), .ser = odr.Item("Service"), .sertyp = odr.Item("SerType"), .amt = odr.Item("Amount"), .chnl = odr.Item("Channel"), _
                                        .sts = odr.Item("Status"), .chnlbal = odr.Item("ChannelBalance"), .simbal = odr.Item("SimBalance"), .reqdur = odr.Item("RequestDuration"), .resdur = odr.Item("ResponseDuration"), _
-                                       .prstime = odr.Item("ProcessTime"), .simtxid = SimOrSMS, .txid = UName, .clnttxid = ClntTR, .smstxt = NewSMSText, .smsfrm = NewSMSFrom, .curtimr = odr.Item("CurTime"), .usr = odr.Item("UserName"), .simorsms = odr.Item("SimOrSMS"), .sendsms = NewSendSms, _
+                                       .prstime = odr.Item("ProcessTime"), .simtxid = SimTransID, .txid = TransID, .clnttxid = ClntTR, .smstxt = NewSMSText, .smsfrm = NewSMSFrom, .curtimr = odr.Item("CurTime"), .usr = odr.Item("UserName"), .simorsms = odr.Item("SimOrSMS"), .sendsms = NewSendSms, _
                                        .smsto = NewSMSTo, .repcnt = odr.Item("ReProcess_Count"), .ipadd = IPAdd})
         End While
         odr.Close()
