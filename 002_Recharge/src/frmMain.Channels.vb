@@ -62,8 +62,7 @@ Partial Public Class frmMain
         If txtChnlLog.Text <> s Then txtChnlLog.Text = s
     End Sub
 
-    Public Sub ThreadStart(ByVal index As Integer)
-        Dim i As Integer = index
+    Public Sub ThreadStart(ByVal i As Integer)
         If ThreadStartStop(i) Then Exit Sub
         ' A channel stopped just before is started again only once its last threads have ended.
         For Each t As Thread In New Thread() {thr_r(i), thr_YahooReadOut(i), thr_YahooWriteOut(i), thrProcessQOut(i), thr_FbReadOut(i), thr_FbWriteOut(i), thrProcessQOutFb(i)}
@@ -135,8 +134,7 @@ Partial Public Class frmMain
     ''' A chat channel's writer sends its client the exit command; a modem channel's reader closes the
     ''' port when it sees the flag cleared.
     ''' </summary>
-    Public Sub ThreadStop(ByVal index As Integer)
-        Dim i As Integer = index
+    Public Sub ThreadStop(ByVal i As Integer)
         If Not ThreadStartStop(i) Then Exit Sub
         ThreadStartStop(i) = False
         If YahooConnect(i) Then
