@@ -1,4 +1,4 @@
-' Types that only a MainModule declaration names; no job uses or opens them.
+' Types that only a MainModule declaration names; nothing else uses or opens them.
 Public Class RechargeClass
 End Class
 Public Class PreUssdSetting

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Net
 
 ''' <summary>
-''' The program's own HTTP listener, started with the main window on PortSetting.HttpPort: each job
+''' The program's own HTTP listener, started with the main window on PortSetting.HttpPort: each page
 ''' over a real request to it, the watchdog FrmCheckHttp, and the recharge request intake's branches.
 ''' </summary>
 Public Class HttpTests
