@@ -55,28 +55,28 @@ Class UninorGSMMsgDecoder
             ' the text also has lowercase "successful".
             If msg.Contains("successful") = True Then
                 decodedmsg = "success"
-                Dim msgstator() As String = msg.Split(New [Char]() {" "c, ","c, "."c})
+                Dim parts() As String = msg.Split(New [Char]() {" "c, ","c, "."c})
 
-                decodedmsg += " " & msgstator(7)
-                decodedmsg += " " & msgstator(3)
-                decodedmsg += " " & msgstator(14)
-                decodedmsg += " " & msgstator(18)
+                decodedmsg += " " & parts(7)
+                decodedmsg += " " & parts(3)
+                decodedmsg += " " & parts(14)
+                decodedmsg += " " & parts(18)
             ElseIf msg.Contains("Recharge Success") = True Then
                 decodedmsg = "success"
                 ' Colons are separators and empty tokens are removed, so labels such as "Amount:"
                 ' become their own tokens.
-                Dim msgstator() As String = msg.Split(New [Char]() {" "c, "."c, ":"c}, StringSplitOptions.RemoveEmptyEntries)
-                decodedmsg += " " & msgstator(8)
-                decodedmsg += " " & msgstator(5).Replace(",", "")
-                decodedmsg += " " & msgstator(11).Replace(",", "")
-                decodedmsg += " " & msgstator(23)
+                Dim parts() As String = msg.Split(New [Char]() {" "c, "."c, ":"c}, StringSplitOptions.RemoveEmptyEntries)
+                decodedmsg += " " & parts(8)
+                decodedmsg += " " & parts(5).Replace(",", "")
+                decodedmsg += " " & parts(11).Replace(",", "")
+                decodedmsg += " " & parts(23)
             ElseIf msg.Contains("balance") = True Then
                 decodedmsg = "balance"
-                Dim msgstator() As String = msg.Split(New [Char]() {" "c})
+                Dim parts() As String = msg.Split(New [Char]() {" "c})
                 ' Splits on spaces only, so token 9 keeps its trailing character. That character
                 ' is cut off and the commas removed: "1,250." becomes "1250". An empty token
                 ' throws, leaving just "balance".
-                decodedmsg += " " & msgstator(9).Substring(0, msgstator(9).Length - 1).Replace(",", "")
+                decodedmsg += " " & parts(9).Substring(0, parts(9).Length - 1).Replace(",", "")
             Else
                 Dim frmchckdic As New frmFunction
                 decodedmsg += frmchckdic.ChckDictionary("uninor", msg)
@@ -101,19 +101,19 @@ Class MtnlGSMMsgDecoder
         Try
             If msg.Contains("made") = True Then
                 decodedmsg = "success"
-                Dim msgstator() As String = msg.Split(New [Char]() {" "c, ","c, "."c})
+                Dim parts() As String = msg.Split(New [Char]() {" "c, ","c, "."c})
 
-                decodedmsg += " " & msgstator(9)
-                decodedmsg += " " & msgstator(3)
-                decodedmsg += " " & msgstator(21)
+                decodedmsg += " " & parts(9)
+                decodedmsg += " " & parts(3)
+                decodedmsg += " " & parts(21)
                 ' Only a space is appended, so the output ends where other decoders put a fourth
                 ' value.
                 decodedmsg += " "
 
             ElseIf msg.Contains("balance") = True Then
                 decodedmsg = "balance"
-                Dim msgstator() As String = msg.Split(New [Char]() {" "c, "."c})
-                decodedmsg += " " & msgstator(6)
+                Dim parts() As String = msg.Split(New [Char]() {" "c, "."c})
+                decodedmsg += " " & parts(6)
             Else
                 Dim frmchckdic As New frmFunction
                 decodedmsg += frmchckdic.ChckDictionary("mtnl", msg)
@@ -134,20 +134,20 @@ Class MTSCDMAMsgDecoder
         Try
             If msg.Contains("successful") = True Then
                 decodedmsg = "success"
-                Dim msgstator() As String = msg.Split(New [Char]() {" "c, "."c})
+                Dim parts() As String = msg.Split(New [Char]() {" "c, "."c})
 
                 ' Skips the first character and takes the next 10. A token shorter than 11
                 ' characters throws, leaving "success".
-                decodedmsg += " " & msgstator(6).Substring(1, 10)
-                decodedmsg += " " & msgstator(3)
-                decodedmsg += " " & msgstator(11).Replace(",", "")
+                decodedmsg += " " & parts(6).Substring(1, 10)
+                decodedmsg += " " & parts(3)
+                decodedmsg += " " & parts(11).Replace(",", "")
                 ' Colon is not a separator here, so the token still carries its "TransID:" prefix.
-                decodedmsg += " " & msgstator(14).Replace("TransID:", "")
+                decodedmsg += " " & parts(14).Replace("TransID:", "")
 
             ElseIf msg.Contains("balance") = True Then
                 decodedmsg = "balance"
-                Dim msgstator() As String = msg.Split(New [Char]() {" "c})
-                decodedmsg += " " & msgstator(8).Replace(",", "")
+                Dim parts() As String = msg.Split(New [Char]() {" "c})
+                decodedmsg += " " & parts(8).Replace(",", "")
             Else
                 Dim frmchckdic As New frmFunction
                 decodedmsg += frmchckdic.ChckDictionary("mts", msg)
@@ -173,18 +173,18 @@ Class LoopGSMMsgDecoder
         Try
             If msg.Contains("recharged successfully") = True Then
                 decodedmsg = "success"
-                Dim msgstator() As String = msg.Split(New [Char]() {" "c, ","c, "."c})
+                Dim parts() As String = msg.Split(New [Char]() {" "c, ","c, "."c})
                 ' Skips two characters and takes 10. The token must be at least 12 characters
                 ' long.
-                decodedmsg += " " & msgstator(1).Substring(2, 10)
-                decodedmsg += " " & msgstator(8)
-                decodedmsg += " " & msgstator(13)
-                decodedmsg += " " & msgstator(18)
+                decodedmsg += " " & parts(1).Substring(2, 10)
+                decodedmsg += " " & parts(8)
+                decodedmsg += " " & parts(13)
+                decodedmsg += " " & parts(18)
             ElseIf msg.Contains("balance") = True Then
                 decodedmsg = "balance"
                 ' Double quotes are separators too, so a quoted amount comes out as its own token.
-                Dim msgstator() As String = msg.Split(New [Char]() {" "c, """"c})
-                decodedmsg += " " & msgstator(7)
+                Dim parts() As String = msg.Split(New [Char]() {" "c, """"c})
+                decodedmsg += " " & parts(7)
             End If
         Catch ex As Exception
 

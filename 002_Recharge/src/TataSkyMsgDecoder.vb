@@ -24,29 +24,29 @@ Class TataSkyMsgDecoder
                 decodedmsg = "success"
                 ' Chr(92) is the backslash. Empty tokens are removed, so the indexes below count
                 ' only non-empty words.
-                Dim msgstator() As String = msg.Split(New [Char]() {Chr(92), Chr(92), Chr(92), " "c, "."c, ","c}, StringSplitOptions.RemoveEmptyEntries)
+                Dim parts() As String = msg.Split(New [Char]() {Chr(92), Chr(92), Chr(92), " "c, "."c, ","c}, StringSplitOptions.RemoveEmptyEntries)
                 ' There are two layouts. If token 1 holds SubId the fields start earlier;
                 ' otherwise every index shifts.
-                If msgstator(1).Contains("SubId") = True Then
-                    decodedmsg += " " & msgstator(2).Replace("Usage", "").Replace(vbLf, "")
-                    decodedmsg += " " & msgstator(4).Replace(",", "")
-                    decodedmsg += " " & msgstator(6).Replace(",", "")
-                    decodedmsg += " " & msgstator(1).Replace("SubId", "")
+                If parts(1).Contains("SubId") = True Then
+                    decodedmsg += " " & parts(2).Replace("Usage", "").Replace(vbLf, "")
+                    decodedmsg += " " & parts(4).Replace(",", "")
+                    decodedmsg += " " & parts(6).Replace(",", "")
+                    decodedmsg += " " & parts(1).Replace("SubId", "")
                 Else
-                    decodedmsg += " " & msgstator(4).Replace("SubName", "")
-                    decodedmsg += " " & msgstator(7).Replace(",", "")
-                    decodedmsg += " " & msgstator(10).Replace(",", "")
-                    decodedmsg += " " & msgstator(2).Replace("SubId", "")
+                    decodedmsg += " " & parts(4).Replace("SubName", "")
+                    decodedmsg += " " & parts(7).Replace(",", "")
+                    decodedmsg += " " & parts(10).Replace(",", "")
+                    decodedmsg += " " & parts(2).Replace("SubId", "")
                 End If
             ElseIf msg.Contains("is completed") = True Then
                 decodedmsg = "success"
                 ' Empty entries are kept here, so each doubled separator adds a token and moves
                 ' the indexes 8, 4, 17 and 21.
-                Dim msgstator() As String = msg.Split(New [Char]() {" "c, ","c, "."c})
-                decodedmsg += " " & msgstator(8)
-                decodedmsg += " " & msgstator(4)
-                decodedmsg += " " & msgstator(17)
-                decodedmsg += " " & msgstator(21)
+                Dim parts() As String = msg.Split(New [Char]() {" "c, ","c, "."c})
+                decodedmsg += " " & parts(8)
+                decodedmsg += " " & parts(4)
+                decodedmsg += " " & parts(17)
+                decodedmsg += " " & parts(21)
             Else
                 Dim frmchckdic As New frmFunction
                 decodedmsg += frmchckdic.ChckDictionary("tatasky", msg)
