@@ -7,8 +7,6 @@ Class DishDTHMsgDecoder
     ''' </summary>
     Function Status(ByVal msg As String) As Object Implements MessageDecoder.Status
         Dim rs As Object = ""
-        Dim st As Object = ""
-        Dim ac As Object = ""
         Try
 
             Dim obj As New frmFunction

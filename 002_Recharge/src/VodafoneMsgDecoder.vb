@@ -8,10 +8,8 @@ Class VodafoneMsgDecoder
     ''' </summary>
     Function Status(ByVal msg As String) As Object Implements MessageDecoder.Status
         Dim rs As Object
-        Dim [type] As Object
         Try
             rs = ""
-            [type] = 0
             If msg.Contains("is successful") Then
                 rs = "success"
                 Dim b() As String = msg.Split(New Char() {" "c})
