@@ -23,7 +23,6 @@ Public Class ProcessQueueOutFb
                 If MainModule.ArrayListRequestQueueOutFb(i).Count <> 0 Then
                     Dim row As String = ""
                     While MainModule.ArrayListRequestQueueOutFb(i).Count <> 0
-                        row = ""
                         row = MainModule.ArrayListRequestQueueOutFb(i).Item(0)
                         Dim s() As String = row.Split(New [Char]() {"|"c})
 
@@ -64,7 +63,7 @@ Public Class ProcessQueueOutFb
             Catch ex As Exception
                 ' Drops the head row so a malformed row cannot block the queue.
                 MainModule.ArrayListRequestQueueOutFb(i).RemoveAt(0)
-                MainModule.txtlog(i) = MainModule.txtlog(i).Insert(0, " Error in FbOut: " & ex.Message.ToString() & ex.StackTrace.ToString() & ControlChars.CrLf)
+                MainModule.txtlog(i) = MainModule.txtlog(i).Insert(0, " Error in FbOut: " & ex.Message & ex.StackTrace & ControlChars.CrLf)
             End Try
         Loop
     End Sub

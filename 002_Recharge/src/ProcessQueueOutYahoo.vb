@@ -26,7 +26,6 @@ Public Class ProcessQueueOutYahoo
                 If MainModule.ArrayListRequestQueueOut(i).Count <> 0 Then
                     Dim row As String = ""
                     While MainModule.ArrayListRequestQueueOut(i).Count <> 0
-                        row = ""
                         ' Always works on the head row. s(0) is the buddy and s(2) is the message,
                         ' so a row with fewer than three "|" fields throws into the outer catch.
                         row = MainModule.ArrayListRequestQueueOut(i).Item(0)
@@ -142,7 +141,7 @@ Public Class ProcessQueueOutYahoo
             Catch ex As Exception
                 ' Drops the head row so a row that always throws is not retried forever.
                 MainModule.ArrayListRequestQueueOut(i).RemoveAt(0)
-                MainModule.txtlog(i) = MainModule.txtlog(i).Insert(0, " Error in YahooOut: " & ex.Message.ToString() & ex.StackTrace.ToString() & ControlChars.CrLf)
+                MainModule.txtlog(i) = MainModule.txtlog(i).Insert(0, " Error in YahooOut: " & ex.Message & ex.StackTrace & ControlChars.CrLf)
             End Try
         Loop
     End Sub
