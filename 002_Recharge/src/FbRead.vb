@@ -46,7 +46,7 @@ Public Class FbRead
                         FbIn = True
                     Else
                         If output.Contains("message") Then
-                            Dim iel As String = ""
+                            Dim text As String = ""
                             Dim ic As Integer = 0
                             a = output.Split(":")
                             ' Drops the first two characters of a(1) and keeps everything up to
@@ -61,12 +61,12 @@ Public Class FbRead
                                 For Each b As String In a
                                     ic = ic + 1
                                     If ic > 2 Then
-                                        iel = iel & " " & b
+                                        text = text & " " & b
                                     End If
                                 Next
                                 ' Queued as the text, then "||", then the part cut from a(1);
                                 ' readers split on "||".
-                                ArrayListRequestQueueInFb.Add((iel.Trim & "||" & messtr.Trim))
+                                ArrayListRequestQueueInFb.Add((text.Trim & "||" & messtr.Trim))
                             Else
                                 ArrayListRequestQueueInFb.Add((a(2).Trim & "||" & messtr.Trim))
                             End If
@@ -88,7 +88,7 @@ Public Class FbRead
                 End If
                 Thread.Sleep(200)
             Catch ex As Exception
-                FbLog = FbLog.Insert(0, "Error In Incoming fb Read " & ex.Message.ToString & vbCrLf)
+                FbLog = FbLog.Insert(0, "Error In Incoming fb Read " & ex.Message & vbCrLf)
             End Try
         End While
     End Sub

@@ -53,7 +53,7 @@ Public Class FbReadOut
                         FbButtonsOut(i) = True
                     Else
                         If output.Contains("message") Then
-                            Dim iel As String = ""
+                            Dim text As String = ""
                             Dim ic As Integer = 0
                             a = output.Split(":")
                             ' Same parsing as the incoming reader: a(1) loses two characters and
@@ -66,10 +66,10 @@ Public Class FbReadOut
                                 For Each b As String In a
                                     ic = ic + 1
                                     If ic > 2 Then
-                                        iel = iel & " " & b
+                                        text = text & " " & b
                                     End If
                                 Next
-                                ArrayListRequestQueueOutFb(i).Add((iel.Trim & "||" & messtr.Trim))
+                                ArrayListRequestQueueOutFb(i).Add((text.Trim & "||" & messtr.Trim))
                             Else
                                 ArrayListRequestQueueOutFb(i).Add((a(2).Trim & "||" & messtr.Trim))
                             End If
@@ -92,7 +92,7 @@ Public Class FbReadOut
                 Thread.Sleep(200)
             Catch ex As Exception
                 ' Errors are logged per index, newest first, and the loop keeps running.
-                txtlog(i) = txtlog(i).Insert(0, "Error In OutGoing Fb ReadOut " & ex.Message.ToString & vbCrLf)
+                txtlog(i) = txtlog(i).Insert(0, "Error In OutGoing Fb ReadOut " & ex.Message & vbCrLf)
             End Try
         End While
     End Sub

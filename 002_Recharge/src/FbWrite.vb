@@ -37,7 +37,7 @@ Public Class FbWrite
                     SentFb = False
                 End If
             Catch ex As Exception
-                FbLog = FbLog.Insert(0, "Error In Incoming fb Write " & ex.Message.ToString & vbCrLf)
+                FbLog = FbLog.Insert(0, "Error In Incoming fb Write " & ex.Message & vbCrLf)
             End Try
             Thread.Sleep(500)
         End While

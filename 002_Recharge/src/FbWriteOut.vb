@@ -49,7 +49,7 @@ Public Class FbWriteOut
                     End If
                 End If
             Catch ex As Exception
-                txtlog(i) = txtlog(i).Insert(0, "Error In OutGoing Fb WriteOut " & ex.Message.ToString & vbCrLf)
+                txtlog(i) = txtlog(i).Insert(0, "Error In OutGoing Fb WriteOut " & ex.Message & vbCrLf)
             End Try
             Thread.Sleep(500)
         End While
