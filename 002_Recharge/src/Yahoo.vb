@@ -37,7 +37,7 @@ Public Class YahooWrite
                     Recharge.Sent = False
                 End If
             Catch ex As Exception
-                Recharge.YahooLog = Recharge.YahooLog.Insert(0, "Error In Incoming Yahoo Write " & ex.Message.ToString & vbNewLine)
+                Recharge.YahooLog = Recharge.YahooLog.Insert(0, "Error In Incoming Yahoo Write " & ex.Message & vbNewLine)
             End Try
             Threading.Thread.Sleep(500)
         Loop
@@ -86,7 +86,7 @@ Public Class YahooWriteOut
                     End If
                 End If
             Catch ex As Exception
-                Recharge.txtlog(i) = Recharge.txtlog(i).Insert(0, "Error In OutGoing Yahoo WriteOut " & ex.Message.ToString & vbCrLf)
+                Recharge.txtlog(i) = Recharge.txtlog(i).Insert(0, "Error In OutGoing Yahoo WriteOut " & ex.Message & vbCrLf)
             End Try
             Threading.Thread.Sleep(500)
         Loop

@@ -49,9 +49,8 @@ Public Class YahooRead
                         ' The third space-separated token is taken as the sender. Its first
                         ' occurrence is removed from the text after the first nine characters, and
                         ' the rest is queued as "sender||text".
-                        a = output.Split(CChar(" "))
-                        messtr = output
-                        messtr = messtr.Substring(9)
+                        a = output.Split(" "c)
+                        messtr = output.Substring(9)
                         messtr = Trim(messtr.Remove(messtr.IndexOf(a(2)), a(2).Length))
                         ArrayListRequestQueueIn.Add(a(2) & "||" & messtr)
                     ElseIf output.Contains("Logout") = True Then
@@ -69,7 +68,7 @@ Public Class YahooRead
                 Thread.Sleep(200)
             Catch ex As Exception
                 ' Errors are added to the front of YahooLog, and reading continues.
-                YahooLog = YahooLog.Insert(0, "Error In Incoming Yahoo Read " & ex.Message.ToString & vbNewLine)
+                YahooLog = YahooLog.Insert(0, "Error In Incoming Yahoo Read " & ex.Message & vbNewLine)
             End Try
         Loop
     End Sub

@@ -62,8 +62,7 @@ Public Class YahooReadOut
                         ' The third space-separated token is the sender. A queue entry looks like
                         ' bob||hi.
                         a = output.Split(" ")
-                        messtr = output
-                        messtr = messtr.Substring(9)
+                        messtr = output.Substring(9)
                         messtr = Trim(messtr.Remove(messtr.IndexOf(a(2)), a(2).Length))
                         Recharge.ArrayListRequestQueueOut(i).Add(a(2) & "||" & messtr)
                     ElseIf output.Contains("Logout") Then
@@ -77,7 +76,7 @@ Public Class YahooReadOut
                 End If
                 Threading.Thread.Sleep(200)
             Catch ex As Exception
-                Recharge.txtlog(i) = Recharge.txtlog(i).Insert(0, "Error In OutGoing Yahoo ReadOut " & ex.Message.ToString & vbCrLf)
+                Recharge.txtlog(i) = Recharge.txtlog(i).Insert(0, "Error In OutGoing Yahoo ReadOut " & ex.Message & vbCrLf)
             End Try
         Loop
 
