@@ -2,10 +2,9 @@ Imports System.Data.OleDb
 
 Public Class frmInbox
 
-    Dim str, filename, pname, query, expquery, ext, files(), a(5), fls(50), mobile, mes, strdttime, strdttime1 As String
+    Dim str, filename, query, expquery, ext, a(5), mobile As String
     Dim f As System.IO.FileInfo
-    Dim sr As System.IO.StreamReader
-    Dim i, j, k, l, count, no As Integer
+    Dim i, j, k, no As Integer
     Dim col As ColumnHeader
     Dim li As ListViewItem
     Dim first, flag As Boolean
@@ -107,7 +106,7 @@ Public Class frmInbox
 
         ' Figure out the new sorting order.
         Dim sort_order As System.Windows.Forms.SortOrder
-        ' col is shared with CreateColumn and CreateColumn111, so it holds whichever header was
+        ' col is shared with CreateColumn and CreateCountColumn, so it holds whichever header was
         ' last built or sorted. Once the form has loaded it is never Nothing here.
         If col Is Nothing Then
             ' New column. Sort ascending.
@@ -445,7 +444,7 @@ Public Class frmInbox
     ''' <summary>
     ''' This also assigns col, which SortRecord reads as the previous sort column.
     ''' </summary>
-    Private Sub CreateColumn111(ByVal s As String, ByVal w As Integer)
+    Private Sub CreateCountColumn(ByVal s As String, ByVal w As Integer)
         col = New ColumnHeader
         col.Text = s
         col.Width = w
@@ -457,8 +456,8 @@ Public Class frmInbox
         Panel2.Show()
         lsvcount.View = View.Details
         lsvcount.Clear()
-        CreateColumn111("Mobile No", 200)
-        CreateColumn111("No. of Time", 100)
+        CreateCountColumn("Mobile No", 200)
+        CreateCountColumn("No. of Time", 100)
         ' The count covers today's messages on this channel, whatever search is shown. Here the
         ' channel value comes before the date, matching this statement's own placeholder order.
         com = New OleDbCommand("select mobileno,count(*) from received where channel = ?  and Format (createddttime, 'Short Date') = ? group by mobileno ", con)
@@ -519,7 +518,6 @@ Public Class frmInbox
             Dim lic As ListView.CheckedListViewItemCollection = lsvinbox.CheckedItems
             For Each li In lic
                 no = li.SubItems(1).Text
-                mobile = li.SubItems(2).Text
                 ' Rows are matched by Auto No alone. The reload below shows the changed Read
                 ' column.
                 com = New OleDbCommand("update Received set ReadMsg = false where autono=" & no, con)
@@ -555,98 +553,98 @@ Public Class frmInbox
             PnlMsgParser.Hide()
         ElseIf count = 1 Then
 
-            Dim cmd111 As New Data.OleDb.OleDbCommand
+            Dim cmdLookup As Data.OleDb.OleDbCommand
             ' SimSms in cominfo gives the kind of service the current channel uses. The branches
             ' below look up the service name in that kind's settings table.
-            cmd111 = New Data.OleDb.OleDbCommand("select SimSms from cominfo where channel=? ", con)
-            AddParams(cmd111, inbox_channel_no)
-            Dim dr11 As Data.OleDb.OleDbDataReader = cmd111.ExecuteReader
-            If dr11.Read Then
-                service = dr11("SimSms")
+            cmdLookup = New Data.OleDb.OleDbCommand("select SimSms from cominfo where channel=? ", con)
+            AddParams(cmdLookup, inbox_channel_no)
+            Dim drLookup As Data.OleDb.OleDbDataReader = cmdLookup.ExecuteReader
+            If drLookup.Read Then
+                service = drLookup("SimSms")
             End If
-            dr11.Close()
+            drLookup.Close()
 
             mob = lsvinbox.CheckedItems(0).SubItems(2).Text
             ' If SimSms matches none of these names, txtSerDict stays empty, yet the panel still
             ' opens.
             If service = "Sim" Then
-                cmd111 = New Data.OleDb.OleDbCommand("select SimApp from cominfo where channel=? ", con)
-                AddParams(cmd111, inbox_channel_no)
-                dr11 = cmd111.ExecuteReader
-                If dr11.Read Then
-                    app = dr11("SimApp")
+                cmdLookup = New Data.OleDb.OleDbCommand("select SimApp from cominfo where channel=? ", con)
+                AddParams(cmdLookup, inbox_channel_no)
+                drLookup = cmdLookup.ExecuteReader
+                If drLookup.Read Then
+                    app = drLookup("SimApp")
                     txtSerDict.Text = app
                 End If
             ElseIf service = "Sms" Then
-                cmd111 = New Data.OleDb.OleDbCommand("select SmsApplication from SmsSetting where SmsFrom like ? ", con)
+                cmdLookup = New Data.OleDb.OleDbCommand("select SmsApplication from SmsSetting where SmsFrom like ? ", con)
                 ' A settings row matches when its sender field contains the inbox sender text, and
                 ' the first match wins.
-                AddParams(cmd111, "%" & mob & "%")
-                dr11 = cmd111.ExecuteReader
-                If dr11.Read Then
-                    app = dr11("SmsApplication")
+                AddParams(cmdLookup, "%" & mob & "%")
+                drLookup = cmdLookup.ExecuteReader
+                If drLookup.Read Then
+                    app = drLookup("SmsApplication")
                     txtSerDict.Text = app
                 End If
             ElseIf service = "Ussd" Then
-                cmd111 = New Data.OleDb.OleDbCommand("select UssdApplication from UssdSetting where SmsFrom like ? ", con)
-                AddParams(cmd111, "%" & mob & "%")
-                dr11 = cmd111.ExecuteReader
-                If dr11.Read Then
-                    app = dr11("UssdApplication")
+                cmdLookup = New Data.OleDb.OleDbCommand("select UssdApplication from UssdSetting where SmsFrom like ? ", con)
+                AddParams(cmdLookup, "%" & mob & "%")
+                drLookup = cmdLookup.ExecuteReader
+                If drLookup.Read Then
+                    app = drLookup("UssdApplication")
                     txtSerDict.Text = app
                 End If
             ElseIf service = "UssdStk" Then
-                cmd111 = New Data.OleDb.OleDbCommand("select UssdApplication from ussdstksetting where SmsFrom like ? ", con)
-                AddParams(cmd111, "%" & mob & "%")
-                dr11 = cmd111.ExecuteReader
-                If dr11.Read Then
-                    app = dr11("UssdApplication")
+                cmdLookup = New Data.OleDb.OleDbCommand("select UssdApplication from ussdstksetting where SmsFrom like ? ", con)
+                AddParams(cmdLookup, "%" & mob & "%")
+                drLookup = cmdLookup.ExecuteReader
+                If drLookup.Read Then
+                    app = drLookup("UssdApplication")
                     txtSerDict.Text = app
                 End If
             ElseIf service = "Coupon" Then
-                    cmd111 = New Data.OleDb.OleDbCommand("select Service from CouponSetting where CFrom like ? ", con)
-                    AddParams(cmd111, "%" & mob & "%")
-                    dr11 = cmd111.ExecuteReader
-                    If dr11.Read Then
-                        app = dr11("Service")
+                    cmdLookup = New Data.OleDb.OleDbCommand("select Service from CouponSetting where CFrom like ? ", con)
+                    AddParams(cmdLookup, "%" & mob & "%")
+                    drLookup = cmdLookup.ExecuteReader
+                    If drLookup.Read Then
+                        app = drLookup("Service")
                         txtSerDict.Text = app
                     End If
             ElseIf service = "Gtalk" Then
-                cmd111 = New Data.OleDb.OleDbCommand("select SmsApplication from GtalkSetting where SmsFrom like ? ", con)
-                AddParams(cmd111, "%" & mob & "%")
-                dr11 = cmd111.ExecuteReader
-                If dr11.Read Then
-                    app = dr11("SmsApplication")
+                cmdLookup = New Data.OleDb.OleDbCommand("select SmsApplication from GtalkSetting where SmsFrom like ? ", con)
+                AddParams(cmdLookup, "%" & mob & "%")
+                drLookup = cmdLookup.ExecuteReader
+                If drLookup.Read Then
+                    app = drLookup("SmsApplication")
                     txtSerDict.Text = app
                 End If
             ElseIf service = "Yahoo" Then
-                cmd111 = New Data.OleDb.OleDbCommand("select SmsApplication from YahooSetting where SmsFrom like ? ", con)
-                AddParams(cmd111, "%" & mob & "%")
-                dr11 = cmd111.ExecuteReader
-                If dr11.Read Then
-                    app = dr11("SmsApplication")
+                cmdLookup = New Data.OleDb.OleDbCommand("select SmsApplication from YahooSetting where SmsFrom like ? ", con)
+                AddParams(cmdLookup, "%" & mob & "%")
+                drLookup = cmdLookup.ExecuteReader
+                If drLookup.Read Then
+                    app = drLookup("SmsApplication")
                     txtSerDict.Text = app
                 End If
             ElseIf service = "Fb" Then
-                cmd111 = New Data.OleDb.OleDbCommand("select SmsApplication from FbSetting where SmsFrom like ? ", con)
-                AddParams(cmd111, "%" & mob & "%")
-                dr11 = cmd111.ExecuteReader
-                If dr11.Read Then
-                    app = dr11("SmsApplication")
+                cmdLookup = New Data.OleDb.OleDbCommand("select SmsApplication from FbSetting where SmsFrom like ? ", con)
+                AddParams(cmdLookup, "%" & mob & "%")
+                drLookup = cmdLookup.ExecuteReader
+                If drLookup.Read Then
+                    app = drLookup("SmsApplication")
                     txtSerDict.Text = app
                 End If
             ElseIf service = "HttpApi" Then
-                    cmd111 = New Data.OleDb.OleDbCommand("select SmsApplication from RechargeApiSetting where ApiFrom like ? ", con)
-                    AddParams(cmd111, "%" & mob & "%")
-                    dr11 = cmd111.ExecuteReader
-                    If dr11.Read Then
-                        app = dr11("SmsApplication")
+                    cmdLookup = New Data.OleDb.OleDbCommand("select SmsApplication from RechargeApiSetting where ApiFrom like ? ", con)
+                    AddParams(cmdLookup, "%" & mob & "%")
+                    drLookup = cmdLookup.ExecuteReader
+                    If drLookup.Read Then
+                        app = drLookup("SmsApplication")
                         txtSerDict.Text = app
                     End If
                 End If
             ' Only the last reader opened is closed here. In the Sim branch, the first reader was
             ' already closed above.
-            dr11.Close()
+            drLookup.Close()
             PnlMsgParser.Show()
 
            
@@ -660,18 +658,16 @@ Public Class frmInbox
     ''' happen even when the kind matches none of the names and nothing is written.
     ''' </summary>
     Public Function Load2Dict(ByVal inboxMobNo As String, ByVal inboxMsg As String, ByVal MsgType As String)
-        Dim ServiceApp, comName As String
-
-        Dim cmd111 As New Data.OleDb.OleDbCommand
-        Dim dr11 As Data.OleDb.OleDbDataReader
+        Dim cmdLookup As Data.OleDb.OleDbCommand
+        Dim drLookup As Data.OleDb.OleDbDataReader
         Dim service As String = ""
-        cmd111 = New Data.OleDb.OleDbCommand("select SimSms from cominfo where channel=? ", con)
-        AddParams(cmd111, inbox_channel_no)
-        dr11 = cmd111.ExecuteReader
-        If dr11.Read Then
-            service = dr11("SimSms")
+        cmdLookup = New Data.OleDb.OleDbCommand("select SimSms from cominfo where channel=? ", con)
+        AddParams(cmdLookup, inbox_channel_no)
+        drLookup = cmdLookup.ExecuteReader
+        If drLookup.Read Then
+            service = drLookup("SimSms")
         End If
-        dr11.Close()
+        drLookup.Close()
         If service = "Sim" Then
             Load2DictDb(inboxMobNo, inboxMsg, MsgType, "Sim")
         ElseIf service = "Sms" Then
@@ -702,87 +698,85 @@ Public Class frmInbox
     ''' appends inboxMsg to the MsgType column of that service's MessageParser row.
     ''' </summary>
     Public Function Load2DictDb(ByVal inboxMobNo As String, ByVal inboxMsg As String, ByVal MsgType As String, ByVal SimOrSms As String)
-        Dim ServiceApp, comName As String
-
-        Dim cmd111 As New Data.OleDb.OleDbCommand
-        Dim dr11 As Data.OleDb.OleDbDataReader
+        Dim cmdLookup As Data.OleDb.OleDbCommand
+        Dim drLookup As Data.OleDb.OleDbDataReader
         Dim serApp As String
         If SimOrSms = "Sim" Then
-            cmd111 = New Data.OleDb.OleDbCommand("select SimApp from cominfo where channel=?  ", con)
-            AddParams(cmd111, inbox_channel_no)
-            dr11 = cmd111.ExecuteReader
-            If dr11.Read Then
-                serApp = dr11("SimApp")
+            cmdLookup = New Data.OleDb.OleDbCommand("select SimApp from cominfo where channel=?  ", con)
+            AddParams(cmdLookup, inbox_channel_no)
+            drLookup = cmdLookup.ExecuteReader
+            If drLookup.Read Then
+                serApp = drLookup("SimApp")
             End If
-            dr11.Close()
+            drLookup.Close()
         ElseIf SimOrSms = "Sms" Then
-            cmd111 = New Data.OleDb.OleDbCommand("select SmsApplication from SmsSetting where  SmsFrom like ?", con)
-            AddParams(cmd111, "%" & inboxMobNo & "%")
-            dr11 = cmd111.ExecuteReader
-            If dr11.Read Then
-                serApp = dr11("SmsApplication")
+            cmdLookup = New Data.OleDb.OleDbCommand("select SmsApplication from SmsSetting where  SmsFrom like ?", con)
+            AddParams(cmdLookup, "%" & inboxMobNo & "%")
+            drLookup = cmdLookup.ExecuteReader
+            If drLookup.Read Then
+                serApp = drLookup("SmsApplication")
             End If
 
-            dr11.Close()
+            drLookup.Close()
         ElseIf SimOrSms = "Ussd" Then
-            cmd111 = New Data.OleDb.OleDbCommand("select UssdApplication from UssdSetting where  SmsFrom like ?", con)
-            AddParams(cmd111, "%" & inboxMobNo & "%")
-            dr11 = cmd111.ExecuteReader
-            If dr11.Read Then
-                serApp = dr11("UssdApplication")
+            cmdLookup = New Data.OleDb.OleDbCommand("select UssdApplication from UssdSetting where  SmsFrom like ?", con)
+            AddParams(cmdLookup, "%" & inboxMobNo & "%")
+            drLookup = cmdLookup.ExecuteReader
+            If drLookup.Read Then
+                serApp = drLookup("UssdApplication")
             End If
-            dr11.Close()
+            drLookup.Close()
         ElseIf SimOrSms = "UssdStk" Then
-            cmd111 = New Data.OleDb.OleDbCommand("select UssdApplication from UssdStkSetting where  SmsFrom like ?", con)
-            AddParams(cmd111, "%" & inboxMobNo & "%")
-            dr11 = cmd111.ExecuteReader
-            If dr11.Read Then
-                serApp = dr11("UssdApplication")
+            cmdLookup = New Data.OleDb.OleDbCommand("select UssdApplication from UssdStkSetting where  SmsFrom like ?", con)
+            AddParams(cmdLookup, "%" & inboxMobNo & "%")
+            drLookup = cmdLookup.ExecuteReader
+            If drLookup.Read Then
+                serApp = drLookup("UssdApplication")
             End If
-            dr11.Close()
+            drLookup.Close()
         ElseIf SimOrSms = "Coupon" Then
-            cmd111 = New Data.OleDb.OleDbCommand("select Service from CouponSetting where  CFrom like ?", con)
-            AddParams(cmd111, "%" & inboxMobNo & "%")
-            dr11 = cmd111.ExecuteReader
-            If dr11.Read Then
-                serApp = dr11("Service")
+            cmdLookup = New Data.OleDb.OleDbCommand("select Service from CouponSetting where  CFrom like ?", con)
+            AddParams(cmdLookup, "%" & inboxMobNo & "%")
+            drLookup = cmdLookup.ExecuteReader
+            If drLookup.Read Then
+                serApp = drLookup("Service")
             End If
-            dr11.Close()
+            drLookup.Close()
         ElseIf SimOrSms = "Gtalk" Then
-            cmd111 = New Data.OleDb.OleDbCommand("select SmsApplication from GtalkSetting where  SmsFrom like ?", con)
-            AddParams(cmd111, "%" & inboxMobNo & "%")
-            dr11 = cmd111.ExecuteReader
-            If dr11.Read Then
-                serApp = dr11("SmsApplication")
+            cmdLookup = New Data.OleDb.OleDbCommand("select SmsApplication from GtalkSetting where  SmsFrom like ?", con)
+            AddParams(cmdLookup, "%" & inboxMobNo & "%")
+            drLookup = cmdLookup.ExecuteReader
+            If drLookup.Read Then
+                serApp = drLookup("SmsApplication")
             End If
-            dr11.Close()
+            drLookup.Close()
         ElseIf SimOrSms = "Yahoo" Then
-            cmd111 = New Data.OleDb.OleDbCommand("select SmsApplication from YahooSetting where  SmsFrom like ?", con)
-            AddParams(cmd111, "%" & inboxMobNo & "%")
-            dr11 = cmd111.ExecuteReader
-            If dr11.Read Then
-                serApp = dr11("SmsApplication")
+            cmdLookup = New Data.OleDb.OleDbCommand("select SmsApplication from YahooSetting where  SmsFrom like ?", con)
+            AddParams(cmdLookup, "%" & inboxMobNo & "%")
+            drLookup = cmdLookup.ExecuteReader
+            If drLookup.Read Then
+                serApp = drLookup("SmsApplication")
             End If
-            dr11.Close()
+            drLookup.Close()
         ElseIf SimOrSms = "Fb" Then
-            cmd111 = New Data.OleDb.OleDbCommand("select SmsApplication from FbSetting where  SmsFrom like ?", con)
-            AddParams(cmd111, "%" & inboxMobNo & "%")
-            dr11 = cmd111.ExecuteReader
-            If dr11.Read Then
-                serApp = dr11("SmsApplication")
+            cmdLookup = New Data.OleDb.OleDbCommand("select SmsApplication from FbSetting where  SmsFrom like ?", con)
+            AddParams(cmdLookup, "%" & inboxMobNo & "%")
+            drLookup = cmdLookup.ExecuteReader
+            If drLookup.Read Then
+                serApp = drLookup("SmsApplication")
             End If
-            dr11.Close()
+            drLookup.Close()
         ElseIf SimOrSms = "HttpApi" Then
-            cmd111 = New Data.OleDb.OleDbCommand("select SmsApplication from RechargeApiSetting where  ApiFrom like ?", con)
-            AddParams(cmd111, "%" & inboxMobNo & "%")
-            dr11 = cmd111.ExecuteReader
-            If dr11.Read Then
-                serApp = dr11("SmsApplication")
+            cmdLookup = New Data.OleDb.OleDbCommand("select SmsApplication from RechargeApiSetting where  ApiFrom like ?", con)
+            AddParams(cmdLookup, "%" & inboxMobNo & "%")
+            drLookup = cmdLookup.ExecuteReader
+            If drLookup.Read Then
+                serApp = drLookup("SmsApplication")
             End If
-            dr11.Close()
+            drLookup.Close()
         End If
 
-        Dim cmd As New Data.OleDb.OleDbCommand
+        Dim cmd As Data.OleDb.OleDbCommand
         Dim dr As Data.OleDb.OleDbDataReader
 
         ' MsgType is spliced into the SQL as a column name, so it must be one of MessageParser's
