@@ -7,13 +7,10 @@ Public Class frmInboxRecharge
     ''' both, so an export matches the current filter. The list is capped at 1000 rows, but the
     ''' export query has no cap.
     ''' </summary>
-    Dim str, filename, pname, query, expquery, ext As String
-    Dim files() As String
-    Dim a(5), fls(50) As String
-    Dim mobile, mes, strdttime, strdttime1 As String
-    Dim f As FileInfo
-    Dim sr As StreamReader
-    Dim i, j, k, l, count, no As Integer
+    Dim str, filename, query, expquery, ext As String
+    Dim a(5) As String
+    Dim mobile As String
+    Dim i, j, k, no As Integer
     Dim col As ColumnHeader
     Dim li As ListViewItem
     Dim first, flag As Boolean
@@ -154,7 +151,7 @@ Public Class frmInboxRecharge
     Private Sub DeleteRecords()
         Try
 
-            Dim result As String = CInt(MessageBox.Show("Really  want to Delete Checked Records?", "Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Question))
+            Dim result As String = MessageBox.Show("Really  want to Delete Checked Records?", "Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             If result = vbYes Then
 
                 Dim checkeditems As ListView.CheckedListViewItemCollection = Me.lsvinbox.CheckedItems
@@ -453,7 +450,7 @@ Public Class frmInboxRecharge
         Me.Panel2.Hide()
     End Sub
 
-    Private Sub CreateColumn111(ByVal s As String, ByVal w As Integer)
+    Private Sub CreateCountColumn(ByVal s As String, ByVal w As Integer)
         col = New ColumnHeader
         col.Text = s
         col.Width = w
@@ -467,8 +464,8 @@ Public Class frmInboxRecharge
         Me.lsvcount.View = View.Details
         Me.lsvcount.Clear()
 
-        Me.CreateColumn111("Mobile No", 200)
-        Me.CreateColumn111("No. of Time", 100)
+        Me.CreateCountColumn("Mobile No", 200)
+        Me.CreateCountColumn("No. of Time", 100)
         com = New OleDbCommand("select mobileno,count(*) from received group by mobileno ", con)
         dr = com.ExecuteReader
 
