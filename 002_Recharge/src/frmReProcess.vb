@@ -7,7 +7,6 @@ Public Class frmReProcess
     Dim flag As Boolean
     Dim pos As Integer
     Dim context As String
-    Dim s As String
     ''' <summary>
     ''' The four time and buffer text boxes are not set here; their Enabled state follows the
     ''' Timeout and InProcess check boxes.
@@ -37,7 +36,7 @@ Public Class frmReProcess
 
         End Try
     End Sub
-    Private Sub frmUser_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmReProcess_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Dim dt As New DataTable
             da = New OleDbDataAdapter("select ChannelId from ChannelBalance order by ChannelId", con)
@@ -188,10 +187,10 @@ Public Class frmReProcess
     ''' </summary>
     Sub checkAlready()
         Try
-            Dim chkUser As New OleDbCommand("select * from ReProcess where ChannelId=? ", con)
-            chkUser.Parameters.AddWithValue("@ChannelId", cmbChannel.Text)
+            Dim cmd As New OleDbCommand("select * from ReProcess where ChannelId=? ", con)
+            cmd.Parameters.AddWithValue("@ChannelId", cmbChannel.Text)
             Dim dr As OleDbDataReader
-            dr = chkUser.ExecuteReader
+            dr = cmd.ExecuteReader
             If dr.Read Then
                 flag = True
                 MsgBox("Record Already Exist.", , "Exist")
@@ -269,7 +268,7 @@ Public Class frmReProcess
     ''' Unchecking resets the time and buffer to 0, so a rule that is switched off never keeps old
     ''' values.
     ''' </summary>
-    Private Sub lblTimeout_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkTimeout.CheckedChanged
+    Private Sub chkTimeout_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkTimeout.CheckedChanged
         Try
             If chkTimeout.Checked = True Then
                 txtTimeOut.Enabled = True
