@@ -3,16 +3,13 @@ Imports System.Data.OleDb
 Imports Microsoft.Office.Interop
 
 Public Class frmTimeoutRecharge
-    Dim str, filename, pname, query, expquery, Service As String
-    Dim files(), a(5), fls(50), MultiServices() As String
-    Dim chnl, mes, strdttime, strdttime1 As String
-    Dim f As System.IO.FileInfo
-    Dim sr As System.IO.StreamReader
-    Dim i, j, k, l, count, no As Integer
+    Dim str, filename, query, expquery, Service As String
+    Dim a(5), MultiServices() As String
+    Dim chnl As String
+    Dim i, j, k, no As Integer
     Dim col As ColumnHeader
     Dim li As ListViewItem
-    Dim first, flag As Boolean
-    Dim operation As Object
+    Dim first As Boolean
     Dim com As OleDbCommand
     Dim dr As OleDbDataReader
 
@@ -52,9 +49,6 @@ Public Class frmTimeoutRecharge
     End Sub
 
     Private Sub ReadFolder()
-        Dim no As Object = 0
-        Dim k As Object = 0
-
         Try
             
             first = True
@@ -250,7 +244,7 @@ Public Class frmTimeoutRecharge
 
         Catch ex As Exception
 
-            MsgBox(ex.Message & vbCrLf & ex.StackTrace, 0, "Error")
+            MsgBox(ex.Message & vbCrLf & ex.StackTrace, MsgBoxStyle.OkOnly, "Error")
         End Try
     End Sub
 
@@ -299,7 +293,7 @@ Public Class frmTimeoutRecharge
         Dim Result As String
         Try
             Result = MessageBox.Show("Really  want to Delete Checked Records?", "Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-            If Result = 6 Then
+            If Result = vbYes Then
                 Dim chk As ListView.CheckedListViewItemCollection = lsvinbox.CheckedItems
                 For Each li In chk
                     no = li.SubItems(1).Text
@@ -315,7 +309,7 @@ Public Class frmTimeoutRecharge
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message & vbCrLf & ex.StackTrace, 0, "Error")
+            MsgBox(ex.Message & vbCrLf & ex.StackTrace, MsgBoxStyle.OkOnly, "Error")
         End Try
     End Sub
 
@@ -353,7 +347,7 @@ Public Class frmTimeoutRecharge
 
             End If
         Catch ex As Exception
-            MsgBox(ex.Message & vbCrLf & ex.StackTrace, 0, "Error")
+            MsgBox(ex.Message & vbCrLf & ex.StackTrace, MsgBoxStyle.OkOnly, "Error")
         End Try
     End Sub
     Private Sub WriteText()
@@ -461,7 +455,7 @@ Public Class frmTimeoutRecharge
         Try
             Dim result As String
             result = MessageBox.Show("Do you really want to change status to Success(es)?", "Success", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-            If result = 6 Then
+            If result = vbYes Then
                 operationSuccess()
             End If
         Catch ex As Exception
@@ -473,12 +467,10 @@ Public Class frmTimeoutRecharge
             Dim chk As ListView.CheckedListViewItemCollection = lsvinbox.CheckedItems
             Dim st As String
             Dim amt As Integer
-            Dim acctno As String
             For Each li In chk
                 no = li.SubItems(1).Text
                 chnl = li.SubItems(6).Text
                 amt = li.SubItems(5).Text
-                acctno = li.SubItems(19).Text
                 st = li.SubItems(7).Text
 
                 If LCase(st) = "timeout" Then
@@ -501,7 +493,7 @@ Public Class frmTimeoutRecharge
         Try
             Dim result As String
             result = MessageBox.Show("Do you really want to change status to Failed(s)?", "Failed", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-            If result = 6 Then
+            If result = vbYes Then
                 operationFailed()
             End If
         Catch ex As Exception
@@ -511,7 +503,7 @@ Public Class frmTimeoutRecharge
     Private Sub operationFailed()
         Try
             Dim chk As ListView.CheckedListViewItemCollection = lsvinbox.CheckedItems
-            Dim st, sr, am As String
+            Dim st, mob, ser As String
             Dim amt As Integer
             Dim acctno As String
             For Each li In chk
@@ -520,11 +512,11 @@ Public Class frmTimeoutRecharge
                 amt = li.SubItems(5).Text
                 acctno = li.SubItems(19).Text
                 st = li.SubItems(7).Text
-                sr = li.SubItems(2).Text
-                am = li.SubItems(3).Text
+                mob = li.SubItems(2).Text
+                ser = li.SubItems(3).Text
 
-                If LCase(st) = LCase("Timeout") Then
-                    ObjFunction.CreditDebitWithBalance("Dr", acctno, "Refund", "", amt, sr & "*" & am & "*" & amt, no)
+                If LCase(st) = "timeout" Then
+                    ObjFunction.CreditDebitWithBalance("Dr", acctno, "Refund", "", amt, mob & "*" & ser & "*" & amt, no)
                     com = New OleDbCommand("update ChannelBalance set Balance = Balance + " & amt & " where ChannelId = ?", con)
                     com.Parameters.AddWithValue("ChannelId", chnl)
                     com.ExecuteNonQuery()
