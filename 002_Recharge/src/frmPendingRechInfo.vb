@@ -8,20 +8,18 @@ Imports Microsoft.Office.Interop
 ''' </summary>
 Public Class frmPendingRechInfo
     Inherits System.Windows.Forms.Form
-    Dim str, filename, pname, query, expquery, Service As String
-    Dim files(), a(5), fls(50), MultiServices() As String
-    Dim chnl, mes, strdttime, strdttime1 As String
+    Dim str, filename, query, expquery, Service As String
+    Dim a(5), MultiServices() As String
+    Dim chnl As String
     Dim f As System.IO.FileInfo
-    Dim sr As StreamReader
-    Dim i, j, k, l, count, no As Integer
+    Dim i, j, k, no As Integer
     Dim col As ColumnHeader
     Dim li As ListViewItem
-    Dim first, flag As Boolean
-    Dim operation As Object
+    Dim first As Boolean
     Dim com As OleDbCommand
     Dim dr As OleDbDataReader
 
-    Private Sub frmRecharge_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmPendingRechInfo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Single quotes are removed because Service is placed inside quoted SQL literals below.
         recharge_info_service = recharge_info_service.Replace("'", "")
         If recharge_info_service.Contains(",") Then
@@ -56,9 +54,6 @@ Public Class frmPendingRechInfo
         lsvinbox.Columns.Add(col)
     End Sub
     Private Sub ReadFolder()
-        Dim Totalrecords, MoneyRecord As Object
-        MoneyRecord = 0
-        Totalrecords = 0
         Try
             ' CreateColumn leaves the shared col field pointing at the last header it adds, and
             ' SortRecord reads col as the previously sorted column. Setting first to True stops
@@ -95,7 +90,7 @@ Public Class frmPendingRechInfo
             dr = com.ExecuteReader
             Do While dr.Read
                 li = New ListViewItem()
-                li.Checked = 0
+                li.Checked = False
                 i = 0
                 ' A DBNull or empty value gives an empty string, which VB treats as equal to
                 ' Nothing, so a single space is added instead. Every row then has the same subitem
@@ -302,7 +297,7 @@ Public Class frmPendingRechInfo
                 Call ReadFolder()
                 ' Setting chkall to False raises CheckedChanged only if it was checked, which then
                 ' unchecks every listed item.
-                chkall.Checked = 0
+                chkall.Checked = False
             End If
         Catch ex As Exception
             MsgBox(ex.Message & vbNewLine & ex.StackTrace, MsgBoxStyle.OkOnly, "Error")
@@ -371,16 +366,16 @@ Public Class frmPendingRechInfo
         sw.Close()
     End Sub
     Private Sub WriteExcel()
-        Dim objexecel As Excel.Application = New Excel.Application()
+        Dim objexcel As Excel.Application = New Excel.Application()
         Try
             ' Removing "\bin\debug" (case-insensitive) points debug runs at the project folder,
             ' where Data\DummyRecharge.xlsx is expected. The template is then copied over the
             ' chosen file, replacing it.
-            Dim filaname1 As String = Replace(Application.StartupPath(), "\bin\debug", "", 1, -1, CompareMethod.Text)
-            filaname1 &= "\Data\DummyRecharge.xlsx"
-            f = New System.IO.FileInfo(filaname1)
+            Dim template As String = Replace(Application.StartupPath(), "\bin\debug", "", 1, -1, CompareMethod.Text)
+            template &= "\Data\DummyRecharge.xlsx"
+            f = New System.IO.FileInfo(template)
             f.CopyTo(filename, True)
-            Dim objbook As Excel.Workbook = objexecel.Workbooks.Open(filename)
+            Dim objbook As Excel.Workbook = objexcel.Workbooks.Open(filename)
             Dim objsheet As Excel.Worksheet = objbook.ActiveSheet
             com = New OleDbCommand(expquery, con)
             dr = com.ExecuteReader()
@@ -399,14 +394,14 @@ Public Class frmPendingRechInfo
             dr.Close()
             objbook.Save()
             objbook.Close()
-            objexecel.Quit()
+            objexcel.Quit()
             objsheet = Nothing
             objbook = Nothing
-            objexecel = Nothing
+            objexcel = Nothing
         Catch ex As Exception
             ' A failure part way still closes the reader and ends the Excel started above.
             If dr IsNot Nothing Then dr.Close()
-            objexecel.Quit()
+            objexcel.Quit()
             MsgBox(ex.Message & vbNewLine & ex.StackTrace, MsgBoxStyle.OkOnly, "Error")
         End Try
     End Sub
@@ -456,7 +451,7 @@ Public Class frmPendingRechInfo
                     Dim status As String = li.SubItems(7).Text
                     ' Only rows whose Status text reads Pending, in any case, are changed. Other
                     ' checked rows are skipped.
-                    If LCase(status) = LCase("Pending") Then
+                    If LCase(status) = "pending" Then
                         com = New OleDbCommand("update  rechargetable  set status='Failed' where channel=? and autono=?", con)
                         com.Parameters.AddWithValue("@channel", chnl)
                         com.Parameters.AddWithValue("@autono", no)
@@ -469,7 +464,7 @@ Public Class frmPendingRechInfo
                     End If
                 Next
                 Call ReadFolder()
-                chkall.Checked = 0
+                chkall.Checked = False
             End If
         Catch ex As Exception
             MsgBox(ex.Message & vbNewLine & ex.StackTrace, MsgBoxStyle.OkOnly, "Error")
