@@ -16,9 +16,8 @@ Public Class frmNotification
             com1 = New OleDbCommand("select KeyName,Val from GlobalSettings where Val='Sms' or Val='Api'", con)
             dr1 = com1.ExecuteReader()
             While dr1.Read()
-                Dim nm As Object = dr1("KeyName")
-                Dim Val As Object = dr1("Val")
-                If Val = "Api" Then
+                Dim notifyVia As Object = dr1("Val")
+                If notifyVia = "Api" Then
                     ' Setting Checked raises CheckedChanged, which writes NotifyVia and fills the
                     ' panel's fields through CheckRadio.
                     rdbApi.Checked = True

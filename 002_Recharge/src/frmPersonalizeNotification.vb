@@ -47,7 +47,6 @@ Public Class frmPersonalizeNotification
     Private Sub cmdsave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdsave.Click
         Try
 
-            Dim msg As String
             ' These strings are what the grid click compares against, so both places must use the
             ' same spelling. With no button checked, the source is saved as "Yahoo".
             If rdbApi.Checked = True Then
@@ -71,8 +70,7 @@ Public Class frmPersonalizeNotification
                     com.Parameters.AddWithValue("?", txtApiFail.Text)
                     com.Parameters.AddWithValue("?", source)
                     com.ExecuteNonQuery()
-                    msg = "Record Saved"
-                    MsgBox(msg, , "Insert Record")
+                    MsgBox("Record Saved", , "Insert Record")
 
                 End If
             Else
@@ -84,8 +82,7 @@ Public Class frmPersonalizeNotification
                 com.Parameters.AddWithValue("?", source)
                 com.Parameters.AddWithValue("?", cmbDealer.Text)
                 com.ExecuteNonQuery()
-                msg = "Record Updated"
-                MsgBox(msg, , "Update Record")
+                MsgBox("Record Updated", , "Update Record")
             End If
             ClearText()                 'Call ClearText() Function
             EnableText(False)           'Call EnableText(False) Function
@@ -211,9 +208,7 @@ Public Class frmPersonalizeNotification
         com.Parameters.AddWithValue("?", cmbDealer.Text)
         dr = com.ExecuteReader()
         If dr.Read = True Then
-            Dim dname As Object = ""
-            dname = dr("UName")
-            flag = False
+            Dim dname As Object = dr("UName")
 
             If cmbDealer.Text = dname Then
                 MsgBox("UserName already Exists.")

@@ -3,13 +3,7 @@ Imports System.Data
 Public Class frmSmsTemplate
 
     Dim context As String
-    Dim s As String
     Dim query As String
-    Dim expquery As String
-    Dim str As String
-    Dim filename As String
-
-    Dim ext As String
     Dim pos As Integer
     Dim flag As Boolean
     Private Sub frmSmsTemplate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -125,9 +119,7 @@ Public Class frmSmsTemplate
         Dim rd As OleDbDataReader
         rd = cmd.ExecuteReader()
         If rd.Read Then
-            Dim val As Object = ""
-            val = rd.Item("TemplateName")
-            flag = False
+            Dim val As Object = rd.Item("TemplateName")
             If txtTempName.Text = val Then
                 MsgBox("Template Name already Exists.")
                 flag = True
