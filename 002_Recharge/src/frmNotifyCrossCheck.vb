@@ -1,16 +1,8 @@
 Public Class frmNotifyCrossCheck
-    Dim str, filename, pname, query, expquery, ext As String
-    Dim files As String()
-    Dim fls(50) As String
-    Dim chnl, mes, strdttime, strdttime1, ans As String
-    Dim f As System.IO.FileInfo
-    Dim sr As System.IO.StreamReader
-    Dim i, j, k, l, count, no, sum As Integer
+    Dim query As String
+    Dim i, no As Integer
     Dim col As ColumnHeader
     Dim li As ListViewItem
-    Dim first, flag As Boolean
-    Dim operation As Object
-    Dim GetAns() As String
 
     Dim com As OleDb.OleDbCommand
     Dim dr As OleDb.OleDbDataReader
@@ -33,12 +25,7 @@ Public Class frmNotifyCrossCheck
     End Sub
 
     Private Sub ReadFolder()
-        Dim a, j, x, y As Object
-        x = 0
-        y = 0
-        a = 0
         Try
-            first = True
             lsvinbox.View = View.Details
             ' Clear removes the columns as well as the items, so the headers are rebuilt on every
             ' reload instead of piling up.
@@ -80,7 +67,6 @@ Public Class frmNotifyCrossCheck
                 ' below becomes SubItems(1), matching the TxID header.
                 li = New ListViewItem
                 li.Checked = False
-                a = a + 1
 
                 ' Values are added in header order, not reader order, and operationNotify reads
                 ' them back by subitem index; changing this order or the header list changes which
@@ -276,7 +262,7 @@ Public Class frmNotifyCrossCheck
     Private Sub operationNotify()
         Dim chArray As ListView.CheckedListViewItemCollection
         'to store status msg
-        Dim method, simid, msg, status As String
+        Dim status As String
         Dim amt As Integer
         Try
             chArray = lsvinbox.CheckedItems
@@ -286,15 +272,11 @@ Public Class frmNotifyCrossCheck
             For Each li In chArray
                 'cur-row data read
                 no = li.SubItems(1).Text
-                chnl = li.SubItems(6).Text
                 ' A non-numeric amount, including the single space used for nulls, throws here;
                 ' inserts made for earlier rows are kept because there is no transaction.
                 amt = CInt(li.SubItems(5).Text)
-                simid = li.SubItems(19).Text
                 status = li.SubItems(7).Text
-                method = li.SubItems(2).Text
-                msg = li.SubItems(3).Text
-                If LCase(status) = LCase("Failed") Or LCase(status) = LCase("Success") Then
+                If LCase(status) = "failed" Or LCase(status) = "success" Then
                     ' Values are written by position in the notify table's column order, with the
                     ' transaction number first.
                     com = New OleDb.OleDbCommand("insert into notify values (" & no & ", false, '',false )", con)
