@@ -48,7 +48,6 @@ Namespace Global.System.Data.OleDb
 
     Public Enum OleDbType
         [Date] = 7
-        VarWChar = 202
     End Enum
 
 End Namespace

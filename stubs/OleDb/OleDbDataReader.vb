@@ -43,12 +43,6 @@ Namespace Global.System.Data.OleDb
             End Get
         End Property
 
-        Public ReadOnly Property HasRows As Boolean
-            Get
-                Return rows.Count > 0
-            End Get
-        End Property
-
         Public Function Read() As Boolean
             row += 1
             Return row < rows.Count
@@ -78,10 +72,6 @@ Namespace Global.System.Data.OleDb
 
         Public Function GetString(ordinal As Integer) As String
             Return DirectCast(Item(ordinal), String)
-        End Function
-
-        Public Function IsDBNull(ordinal As Integer) As Boolean
-            Return TypeOf Item(ordinal) Is DBNull
         End Function
 
         Public Sub Close()
