@@ -15,17 +15,17 @@ Public Class FbRead
     ''' </summary>
     Public Sub New(ByVal s As String)
         
-        Ping_runStartInfoFb.FileName = "java"
-        Ping_runStartInfoFb.UseShellExecute = False
-        Ping_runStartInfoFb.CreateNoWindow = True
-        Ping_runStartInfoFb.Arguments = s
-        Ping_runStartInfoFb.RedirectStandardOutput = True
-        Ping_runStartInfoFb.RedirectStandardInput = True
-        Ping_runProcessFb.EnableRaisingEvents = True
-        Ping_runProcessFb.StartInfo = Ping_runStartInfoFb
-        Ping_runProcessFb.Start()
+        ObjRunStartInfoInFb.FileName = "java"
+        ObjRunStartInfoInFb.UseShellExecute = False
+        ObjRunStartInfoInFb.CreateNoWindow = True
+        ObjRunStartInfoInFb.Arguments = s
+        ObjRunStartInfoInFb.RedirectStandardOutput = True
+        ObjRunStartInfoInFb.RedirectStandardInput = True
+        ObjRunProcessInFb.EnableRaisingEvents = True
+        ObjRunProcessInFb.StartInfo = ObjRunStartInfoInFb
+        ObjRunProcessInFb.Start()
         ' The process id is kept in slot 0 of GetFbIdsOut.
-        GetFbIdsOut(0) = Ping_runProcessFb.Id
+        GetFbIdsOut(0) = ObjRunProcessInFb.Id
         Thread.Sleep(100)
     End Sub
 
@@ -35,7 +35,7 @@ Public Class FbRead
         ' output below, or by FbWrite on exit.
         While (FbConnectIn)
             Try
-                readerStdOut = Ping_runProcessFb.StandardOutput
+                readerStdOut = ObjRunProcessInFb.StandardOutput
                 Application.DoEvents()
                 ' Blocks until the child prints a line. At end of stream (the child has ended)
                 ' this returns Nothing, which ends the loop as a logout line does.
@@ -74,8 +74,8 @@ Public Class FbRead
                             ' A logout line drops both process references and ends the loop after
                             ' this pass.
                             If output.Contains("logout") Then
-                                Ping_runProcessFb = Nothing
-                                Ping_runStartInfoFb = Nothing
+                                ObjRunProcessInFb = Nothing
+                                ObjRunStartInfoInFb = Nothing
                                 FbConnectIn = False
                             Else
                                 If output.Contains("failed") Or output.Contains("not-authorized") Then

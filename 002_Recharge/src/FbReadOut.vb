@@ -21,14 +21,14 @@ Public Class FbReadOut
         i = Index
         Dim param As String = FbJarPath & " " & UserName & " " & Password
 
-        ObjRunStarInFoFb(i).FileName = "java"
-        ObjRunStarInFoFb(i).UseShellExecute = False
-        ObjRunStarInFoFb(i).CreateNoWindow = True
-        ObjRunStarInFoFb(i).Arguments = param
-        ObjRunStarInFoFb(i).RedirectStandardOutput = True
-        ObjRunStarInFoFb(i).RedirectStandardInput = True
+        ObjRunStartInfoFb(i).FileName = "java"
+        ObjRunStartInfoFb(i).UseShellExecute = False
+        ObjRunStartInfoFb(i).CreateNoWindow = True
+        ObjRunStartInfoFb(i).Arguments = param
+        ObjRunStartInfoFb(i).RedirectStandardOutput = True
+        ObjRunStartInfoFb(i).RedirectStandardInput = True
         ObjRunProcessOutFb(i).EnableRaisingEvents = True
-        ObjRunProcessOutFb(i).StartInfo = ObjRunStarInFoFb(i)
+        ObjRunProcessOutFb(i).StartInfo = ObjRunStartInfoFb(i)
         ObjRunProcessOutFb(i).Start()
         GetFbIdsOut(i) = ObjRunProcessOutFb(i).Id
         Thread.Sleep(100)
@@ -78,7 +78,7 @@ Public Class FbReadOut
                             ' FbReadOut is built for it.
                             If output.Contains("logout") Then
                                 ObjRunProcessOutFb(i) = Nothing
-                                ObjRunStarInFoFb(i) = Nothing
+                                ObjRunStartInfoFb(i) = Nothing
                                 FbConnect(i) = False
                             Else
                                 If output.Contains("failed") Or output.Contains("not-authorized") Then

@@ -14,7 +14,7 @@ Public Class FbWrite
         While (FbConnectIn)
             Try
                 If SentFb = True Then
-                    WriterStdIn = Ping_runProcessFb.StandardInput
+                    WriterStdIn = ObjRunProcessInFb.StandardInput
                     If (WMessageFb = "Loggout") Then
                         WriterStdIn.WriteLine("logout " & WIdFb & " " & WMessageFb)
                     Else
@@ -28,8 +28,8 @@ Public Class FbWrite
                             thr_FbRead = Nothing
                             ObjFbWrite = Nothing
                             thr_FbWrite = Nothing
-                            Ping_runProcessFb = Nothing
-                            Ping_runStartInfoFb = Nothing
+                            ObjRunProcessInFb = Nothing
+                            ObjRunStartInfoInFb = Nothing
                         Else
                             WriterStdIn.WriteLine("send " & WIdFb & " " & WMessageFb)
                         End If

@@ -38,7 +38,7 @@ Public Class FbWriteOut
                             WIdOutFb(i) = ""
                             WMessageOutFb(i) = ""
                             ObjRunProcessOutFb(i) = Nothing
-                            ObjRunStarInFoFb(i) = Nothing
+                            ObjRunStartInfoFb(i) = Nothing
                             FbConnect(i) = False
                         Else
                             WriterStdIn.WriteLine("send " & WIdOutFb(i) & " " & WMessageOutFb(i))

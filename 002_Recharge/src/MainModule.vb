@@ -78,7 +78,7 @@ Module MainModule
     Public recharge_info_service As String
     Public sqlWelmevia As String
     Public JarPath As String
-    Public InternetUrl4rmSettting As String
+    Public InternetUrlFromSetting As String
     Public ObjPortSetting As frmPortSetting
     Public Dia As Dialog
     Public Dia1 As Dialog1
@@ -88,8 +88,8 @@ Module MainModule
     Public ReadCmd, DeleteCmd, SendCmd As String
     Public ReadCmdEC156, SendCmdEC156 As String
     Public Timeout
-    Public Ping_runProcess
-    Public Ping_runStartInfo
+    Public ObjRunProcessIn
+    Public ObjRunStartInfoIn
     Public ObjYahooRead As YahooRead
     Public ObjYahooWrite As YahooWrite
     Public thr_YahooRead, thr_YahooWrite As Thread
@@ -116,8 +116,8 @@ Module MainModule
     Public FbLog As String
     Public WIdFb As String
     Public WMessageFb As String
-    Public Ping_runProcessFb
-    Public Ping_runStartInfoFb
+    Public ObjRunProcessInFb
+    Public ObjRunStartInfoInFb
     Public messagesLock As New Object
     'Custom User Dialog Form Globals
     Public ObjHTTPSetting As frmHttpListenerSetting
@@ -207,7 +207,7 @@ Module MainModule
     Public YahooOutQueueThreadManage(Limit) As String
     Public GetYahooIdsOut(Limit) As String
     Public ObjRunProcessOut(Limit) As Object
-    Public ObjRunStarInFo(Limit) As Object
+    Public ObjRunStartInfo(Limit) As Object
     Public FbOut(Limit) As Boolean
     Public FbButtonsOut(Limit) As Boolean
     Public SentOutFb(Limit) As Boolean
@@ -224,7 +224,7 @@ Module MainModule
     Public thr_FbReadOut(Limit) As Threading.Thread
     Public thr_FbWriteOut(Limit) As Threading.Thread
     Public ObjRunProcessOutFb(Limit) As Object
-    Public ObjRunStarInFoFb(Limit) As Object
+    Public ObjRunStartInfoFb(Limit) As Object
 
     Public CheckGlobalSetting As New Dictionary(Of String, Object)
     Public CheckQuantumDictionary As New Dictionary(Of String, Object)

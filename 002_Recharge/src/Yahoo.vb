@@ -12,7 +12,7 @@ Public Class YahooWrite
         Do Until Recharge.YahooConnectIn = False
             Try
                 If Recharge.Sent = True Then
-                    WriterStdIn = Recharge.Ping_runProcess.StandardInput
+                    WriterStdIn = Recharge.ObjRunProcessIn.StandardInput
                     ' "Loggout" sends a logout for WId, "exit" ends the client, and any other text is
                     ' sent to WId.
                     If Recharge.WMessage = "Loggout" Then
@@ -26,8 +26,8 @@ Public Class YahooWrite
                         Recharge.thr_YahooRead = Nothing
                         Recharge.ObjYahooWrite = Nothing
                         Recharge.thr_YahooWrite = Nothing
-                        Recharge.Ping_runProcess = Nothing
-                        Recharge.Ping_runStartInfo = Nothing
+                        Recharge.ObjRunProcessIn = Nothing
+                        Recharge.ObjRunStartInfoIn = Nothing
                         ' Clearing this ends the loop after the current pass.
                         Recharge.YahooConnectIn = False
                     Else
@@ -74,7 +74,7 @@ Public Class YahooWriteOut
                         Recharge.WIdOut(i) = ""
                         Recharge.WMessageOut(i) = ""
                         Recharge.ObjRunProcessOut(i) = Nothing
-                        Recharge.ObjRunStarInFo(i) = Nothing
+                        Recharge.ObjRunStartInfo(i) = Nothing
                         ' This also stops ReadMessage for the same index, because both loops test
                         ' YahooConnect(i).
                         Recharge.YahooConnect(i) = False

@@ -13,18 +13,18 @@ Public Class YahooRead
     ''' </summary>
     Public Sub New(ByVal s As String)
 
-        Ping_runStartInfo.FileName = "java"
-        Ping_runStartInfo.UseShellExecute = False
-        Ping_runStartInfo.CreateNoWindow = True
-        Ping_runStartInfo.Arguments = s
-        Ping_runStartInfo.RedirectStandardOutput = True
-        Ping_runStartInfo.RedirectStandardInput = True
+        ObjRunStartInfoIn.FileName = "java"
+        ObjRunStartInfoIn.UseShellExecute = False
+        ObjRunStartInfoIn.CreateNoWindow = True
+        ObjRunStartInfoIn.Arguments = s
+        ObjRunStartInfoIn.RedirectStandardOutput = True
+        ObjRunStartInfoIn.RedirectStandardInput = True
 
-        Ping_runProcess.EnableRaisingEvents = True
-        Ping_runProcess.StartInfo = Ping_runStartInfo
-        Ping_runProcess.Start()
+        ObjRunProcessIn.EnableRaisingEvents = True
+        ObjRunProcessIn.StartInfo = ObjRunStartInfoIn
+        ObjRunProcessIn.Start()
 
-        GetYahooIdsOut(0) = Ping_runProcess.Id
+        GetYahooIdsOut(0) = ObjRunProcessIn.Id
 
         Thread.Sleep(100)
 
@@ -36,7 +36,7 @@ Public Class YahooRead
     Public Sub ReadMessage()
         Do While YahooConnectIn
             Try
-                readerStdOut = Ping_runProcess.StandardOutput
+                readerStdOut = ObjRunProcessIn.StandardOutput
                 Application.DoEvents()
                 output = readerStdOut.ReadLine
                 ' At end of stream (the client has ended) ReadLine returns Nothing, which ends the
@@ -55,8 +55,8 @@ Public Class YahooRead
                         ArrayListRequestQueueIn.Add(a(2) & "||" & messtr)
                     ElseIf output.Contains("Logout") = True Then
                         ' Clearing the flag ends the loop once the pause below finishes.
-                        Ping_runProcess = Nothing
-                        Ping_runStartInfo = Nothing
+                        ObjRunProcessIn = Nothing
+                        ObjRunStartInfoIn = Nothing
                         YahooConnectIn = False
                     ElseIf output.Contains("Login Failed") Or output.Contains("not-authorized") Or output.Contains("Invalid username") Then
                         MainForm.lblStatusYahooIn.Text = "Loggin Failed"

@@ -11,20 +11,20 @@ Public Class YahooReadOut
     Dim i As Integer
 
     ''' <summary>
-    ''' ObjRunStarInFo(i) and ObjRunProcessOut(i) must already exist. Redirection requires
+    ''' ObjRunStartInfo(i) and ObjRunProcessOut(i) must already exist. Redirection requires
     ''' UseShellExecute to be False.
     ''' </summary>
     Public Sub New(ByVal UserName As String, ByVal Password As String, ByVal Index As Integer)
         i = Index
         Dim cmdstr As String = jarpath & " " & QuoteArg(UserName) & " " & QuoteArg(Password)
-        ObjRunStarInFo(i).FileName = "java"
-        ObjRunStarInFo(i).UseShellExecute = False
-        ObjRunStarInFo(i).CreateNoWindow = True
-        ObjRunStarInFo(i).Arguments = cmdstr
-        ObjRunStarInFo(i).RedirectStandardOutput = True
-        ObjRunStarInFo(i).RedirectStandardInput = True
+        ObjRunStartInfo(i).FileName = "java"
+        ObjRunStartInfo(i).UseShellExecute = False
+        ObjRunStartInfo(i).CreateNoWindow = True
+        ObjRunStartInfo(i).Arguments = cmdstr
+        ObjRunStartInfo(i).RedirectStandardOutput = True
+        ObjRunStartInfo(i).RedirectStandardInput = True
         ObjRunProcessOut(i).EnableRaisingEvents = True
-        ObjRunProcessOut(i).StartInfo = ObjRunStarInFo(i)
+        ObjRunProcessOut(i).StartInfo = ObjRunStartInfo(i)
         ObjRunProcessOut(i).Start()
         Recharge.GetYahooIdsOut(i) = ObjRunProcessOut(i).Id
         Threading.Thread.Sleep(100)
@@ -67,7 +67,7 @@ Public Class YahooReadOut
                         Recharge.ArrayListRequestQueueOut(i).Add(a(2) & "||" & messtr)
                     ElseIf output.Contains("Logout") Then
                         Recharge.ObjRunProcessOut(i) = Nothing
-                        Recharge.ObjRunStarInFo(i) = Nothing
+                        Recharge.ObjRunStartInfo(i) = Nothing
                         Recharge.YahooConnect(i) = False
                     ElseIf output.Contains("Login Failed") Or output.Contains("not-authorized") Or output.Contains("Invalid username") Then
                         Recharge.YahooSignIn(i) = "Loggin Failed"

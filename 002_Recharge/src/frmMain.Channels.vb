@@ -87,7 +87,7 @@ Partial Public Class frmMain
             JarPaths()
             Select Case sim_sms(i)
                 Case "Yahoo"
-                    ObjRunStarInFo(i) = New ProcessStartInfo
+                    ObjRunStartInfo(i) = New ProcessStartInfo
                     ObjRunProcessOut(i) = New Process
                     ArrayListRequestQueueOut(i) = New ArrayList
                     YahooConnect(i) = True
@@ -100,7 +100,7 @@ Partial Public Class frmMain
                     thrProcessQOut(i) = New Thread(AddressOf ObjProcessQueYahoo(i).ProcessQueueOut)
                     StartAll(thr_YahooReadOut(i), thr_YahooWriteOut(i), thrProcessQOut(i))
                 Case "Fb"
-                    ObjRunStarInFoFb(i) = New ProcessStartInfo
+                    ObjRunStartInfoFb(i) = New ProcessStartInfo
                     ObjRunProcessOutFb(i) = New Process
                     ArrayListRequestQueueOutFb(i) = New ArrayList
                     FbConnect(i) = True
@@ -282,8 +282,8 @@ Partial Public Class frmMain
             JarPaths()
             If sender Is btnYahooInStart And Not YahooConnectIn Then
                 lblStatusYahooIn.Text = ""
-                Ping_runStartInfo = New ProcessStartInfo
-                Ping_runProcess = New Process
+                ObjRunStartInfoIn = New ProcessStartInfo
+                ObjRunProcessIn = New Process
                 ArrayListRequestQueueIn = New ArrayList
                 YahooConnectIn = True
                 YahooButtons = True
@@ -294,8 +294,8 @@ Partial Public Class frmMain
                 StartAll(thr_YahooRead, thr_YahooWrite)
             ElseIf sender Is btnFbInStart And Not FbConnectIn Then
                 lblStatusFbIn.Text = ""
-                Ping_runStartInfoFb = New ProcessStartInfo
-                Ping_runProcessFb = New Process
+                ObjRunStartInfoInFb = New ProcessStartInfo
+                ObjRunProcessInFb = New Process
                 ArrayListRequestQueueInFb = New ArrayList
                 FbConnectIn = True
                 FbButtons = True

@@ -139,7 +139,7 @@ Public Class frmNotification
             dr = com.ExecuteReader
             If dr.Read() Then
                 ' Refreshes the shared URL copy so later sends use the saved address.
-                InternetUrl4rmSettting = dr("InternetURL").ToString()
+                InternetUrlFromSetting = dr("InternetURL").ToString()
             End If
             dr.Close()
         Catch ex As Exception

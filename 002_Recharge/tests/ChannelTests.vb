@@ -138,7 +138,7 @@ Public Class ChannelTests
         For Each pw In {"wrong", "pw"}
             pwd.Text = pw
             start.PerformClick()
-            Dim java = If(yahoo, Ping_runProcess, Ping_runProcessFb)
+            Dim java = If(yahoo, ObjRunProcessIn, ObjRunProcessInFb)
             Dim threads = If(yahoo, {thr_YahooRead, thr_YahooWrite}, {thr_FbRead, thr_FbWrite})
             If pw = "wrong" Then
                 Assert.True(Until(Function() status.Text = "Loggin Failed"))
@@ -171,7 +171,7 @@ Public Class ChannelTests
         pwd.Text = "pw"
         Dim start = If(yahoo, f.btnYahooInStart, f.btnFbInStart)
         start.PerformClick()
-        Dim java = If(yahoo, Ping_runProcess, Ping_runProcessFb)
+        Dim java = If(yahoo, ObjRunProcessIn, ObjRunProcessInFb)
         Dim threads = If(yahoo, {thr_YahooRead, thr_YahooWrite}, {thr_FbRead, thr_FbWrite})
         java.Kill()
         Assert.True(Until(Function() Not If(yahoo, YahooConnectIn, FbConnectIn)))

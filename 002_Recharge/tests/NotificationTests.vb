@@ -43,7 +43,7 @@ Public Class NotificationTests
         Ctl(f, "txtresponse").Text = "Sent"
         Click(f, "btnSave_Click")
         Assert.Equal({"http://gw2/send", "International", "10", "3", "Sent"}, Rows("select * from settings").Single().Select(Function(v) CStr(v)))
-        Assert.Equal("http://gw2/send", InternetUrl4rmSettting)
+        Assert.Equal("http://gw2/send", InternetUrlFromSetting)
         f.Close()
         Assert.Equal("Record(s) updated. | Record Saved.", Answered())
     End Sub
