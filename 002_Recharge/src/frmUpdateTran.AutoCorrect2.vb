@@ -8,38 +8,29 @@ Partial Public Class frmUpdateTran
         Dim total As Integer
         Dim t, i, j As Integer
         Dim doubt As Integer = 3
-        Dim str As String
-        Dim tn As String
         Dim samet As String
         Dim e As String
-        Dim x As Integer = 0
         Dim k, m As Integer
-        Dim l As Integer
-        Dim z As Integer
-        Dim v As Integer
-        Dim txns As String()
-        Dim RecoveryToken As String()
+        Dim Service As String()
+        Dim UserName As String()
         Dim AutoNo As String()
-        Dim Tid As String()
+        Dim MobileNo As String()
         Dim Rq As String()
-        Dim Remark As String()
+        Dim Status As String()
         Dim Balance As String()
-        Dim Tamount As Integer = 0
+        Dim Slots As Integer = 0
         m = 0
         k = 0
-        v = 0
-        z = 0
-        l = 0
         j = 0
         ' Each array holds doubt + 1 = 4 entries, since VB array bounds are upper indexes, one per
         ' row of the window.
         AutoNo = New String(doubt) {}
-        Tid = New String(doubt) {}
+        MobileNo = New String(doubt) {}
         Rq = New String(doubt) {}
-        Remark = New String(doubt) {}
+        Status = New String(doubt) {}
         Balance = New String(doubt) {}
-        RecoveryToken = New String(doubt) {}
-        txns = New String(doubt) {}
+        UserName = New String(doubt) {}
+        Service = New String(doubt) {}
         chnl = "Channel" & chnll
         ' Only today's rows for this channel inside the FTime to MinTime range are counted; total
         ' sets both the pass count and where the first window ends.
@@ -74,24 +65,24 @@ Partial Public Class frmUpdateTran
                 While dr1.Read()
                     ' These ordinals follow the table's column order under select *; reordering
                     ' the table's columns changes what each read returns.
-                    RecoveryToken(t) = dr1.GetValue(20)
-                    txns(t) = dr1.GetValue(4)
+                    UserName(t) = dr1.GetValue(20)
+                    Service(t) = dr1.GetValue(4)
                     AutoNo(t) = dr1.GetValue(0)
-                    Tid(t) = dr1.GetValue(21)
+                    MobileNo(t) = dr1.GetValue(21)
                     Rq(t) = dr1.GetValue(6)
-                    Remark(t) = dr1.GetValue(8)
+                    Status(t) = dr1.GetValue(8)
                     Balance(t) = dr1.GetValue(10)
                     t = t + 1
                 End While
                 dr1.Close()
-                samet = CheckStatus(Remark)
+                samet = CheckStatus(Status)
                 If samet = True Then
                     Dim res As Integer
                     Dim mut As Integer
                     ' Rows 0 and 3 anchor the window; only the two rows between them are decided.
                     res = Balance(doubt) - Balance(0)
                     mut = CInt(GetAmnt(Rq))
-                    Tamount = Tamount + 1
+                    Slots = Slots + 1
                     If res = mut Then
                         ' A holds each middle row's balance if both succeeded, worked back from
                         ' Balance(3): Balance(3)=1000, Rq(2)=50, Rq(1)=20 gives A(1)=950,
@@ -106,7 +97,7 @@ Partial Public Class frmUpdateTran
                         Next
                         e = "Really want to Change this Records TimeOut to Success?" & vbCrLf & vbCrLf
                         For j = 0 To A.Length - 1
-                            e = e & AutoNo(j + 1) & " * " & Tid(j + 1) & " * " & Rq(j + 1) & " * " & Remark(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
+                            e = e & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Rq(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
                         Next
                         k = k + 1
                         For j = A.Length - 1 To 0 Step -1
@@ -125,12 +116,12 @@ Partial Public Class frmUpdateTran
                         Next
                         e = "Really want to Change this Records TimeOut to Failed?" & vbCrLf & vbCrLf
                         For j = 0 To B.Length - 1
-                            e = e & AutoNo(j + 1) & " * " & Tid(j + 1) & " * " & Rq(j + 1) & " * " & Remark(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
+                            e = e & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Rq(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
                         Next
                         k = k + 1
                         For j = B.Length - 1 To 0 Step -1
                             ' The refund is posted before the row is marked failed.
-                            ObjFunction.CreditDebitWithBalance("Dr", RecoveryToken(j + 1), "Refund", "", Rq(j + 1), Tid(j + 1) & "*" & txns(j + 1) & "*" & Rq(j + 1), AutoNo(j + 1))
+                            ObjFunction.CreditDebitWithBalance("Dr", UserName(j + 1), "Refund", "", Rq(j + 1), MobileNo(j + 1) & "*" & Service(j + 1) & "*" & Rq(j + 1), AutoNo(j + 1))
                             UpdToFailed(B(j), AutoNo(j + 1), Rq(j + 1), chnl)
                         Next
 
@@ -173,7 +164,7 @@ Partial Public Class frmUpdateTran
                                 For j = 0 To GetAns.Length - 1
                                     If GetAns(j).Equals("F") Then
 
-                                        e = e & AutoNo(j + 1) & " * " & Tid(j + 1) & " * " & Rq(j + 1) & " * " & Remark(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
+                                        e = e & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Rq(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
 
 
                                     End If
@@ -188,7 +179,7 @@ Partial Public Class frmUpdateTran
                                 For j = 0 To GetAns.Length - 1
                                     If GetAns(j).Equals("S") Then
 
-                                        e = e & AutoNo(j + 1) & " * " & Tid(j + 1) & " * " & Rq(j + 1) & " * " & Remark(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
+                                        e = e & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Rq(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
 
 
                                     End If
@@ -197,7 +188,7 @@ Partial Public Class frmUpdateTran
 
                             For j = GetAns.Length - 1 To 0 Step -1
                                 If GetAns(j).Equals("F") Then
-                                    ObjFunction.CreditDebitWithBalance("Dr", RecoveryToken(j + 1), "Refund", "", Rq(j + 1), Tid(j + 1) & "*" & txns(j + 1) & "*" & Rq(j + 1), AutoNo(j + 1))
+                                    ObjFunction.CreditDebitWithBalance("Dr", UserName(j + 1), "Refund", "", Rq(j + 1), MobileNo(j + 1) & "*" & Service(j + 1) & "*" & Rq(j + 1), AutoNo(j + 1))
                                     UpdToFailed(GetAns1(j), AutoNo(j + 1), Rq(j + 1), chnl)
                                 Else
                                     UpdToSuccess(GetAns1(j), AutoNo(j + 1))
@@ -218,10 +209,10 @@ Partial Public Class frmUpdateTran
                 total = total - 1
             End If
         Next
-        ' Every slot counted in Tamount increments exactly one of k or m.
-        e = "Auto Correction done for " & Tamount & " Slots" & vbCrLf & vbCrLf
-        e = e & "Decision Taken on " & k & " out of " & Tamount & vbCrLf & vbCrLf
-        e = e & "Decision Not Taken on " & m & " out of " & Tamount & ""
+        ' Every slot counted in Slots increments exactly one of k or m.
+        e = "Auto Correction done for " & Slots & " Slots" & vbCrLf & vbCrLf
+        e = e & "Decision Taken on " & k & " out of " & Slots & vbCrLf & vbCrLf
+        e = e & "Decision Not Taken on " & m & " out of " & Slots & ""
         ' Inserting at 0 keeps the latest summary at the top of the channel's log; the key is the
         ' raw chnll, not the prefixed chnl.
         txtlog(chnll) = txtlog(chnll).Insert(0, e & vbCrLf)

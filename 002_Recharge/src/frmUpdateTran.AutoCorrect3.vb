@@ -11,7 +11,6 @@ Partial Public Class frmUpdateTran
     ''' </summary>
     Function AutoCorrect3(ByVal chnll As String) As Object
         Dim TotalCnt, i As Integer
-        Dim ua As String
         Dim UpbRleft As String
         chnl = "Channel" & chnll
         Dim j As Integer = 0
@@ -26,11 +25,11 @@ Partial Public Class frmUpdateTran
         dr.Close()
         Dim N As Integer = 4
         ' VB upper bounds, so each array holds five slots, 0 to 4.
-        Dim Autono(N), Code(N), BankCode(N), SubsNo(N), CTime(N), Timeout(N), amt(N) As String
+        Dim UserName(N), AutoNo(N), MobileNo(N), Service(N), Balance(N), Status(N), amt(N) As String
         Dim f, q As Integer
         f = 0
         q = 0
-        Dim RingAmt As Integer = 0
+        Dim Slots As Integer = 0
         For j = 0 To TotalCnt - 1
             If TotalCnt > 2 Then
 
@@ -47,34 +46,34 @@ Partial Public Class frmUpdateTran
                 While dr1.Read
                     ' Columns are read by position, so the table's column order must stay as it
                     ' is.
-                    Autono(b) = CStr(dr1.GetValue(20))
-                    SubsNo(b) = CStr(dr1.GetValue(4))
-                    Code(b) = CStr(dr1.GetValue(0))
-                    BankCode(b) = CStr(dr1.GetValue(21))
+                    UserName(b) = CStr(dr1.GetValue(20))
+                    Service(b) = CStr(dr1.GetValue(4))
+                    AutoNo(b) = CStr(dr1.GetValue(0))
+                    MobileNo(b) = CStr(dr1.GetValue(21))
                     amt(b) = CStr(dr1.GetValue(6))
-                    Timeout(b) = CStr(dr1.GetValue(8))
-                    CTime(b) = CStr(dr1.GetValue(10))
+                    Status(b) = CStr(dr1.GetValue(8))
+                    Balance(b) = CStr(dr1.GetValue(10))
                     b = b + 1
                 End While
                 dr1.Close()
                 ' Only a success, three time-outs and a success, from newest to oldest, is
                 ' settled.
-                If Timeout(0) = "Success" And Timeout(4) = "Success" And (Timeout(1) = "Timeout" And Timeout(2) = "Timeout" And Timeout(3) = "Timeout") Then
-                    Dim t1Val, ImsiVal As Integer
+                If Status(0) = "Success" And Status(N) = "Success" And (Status(1) = "Timeout" And Status(2) = "Timeout" And Status(3) = "Timeout") Then
+                    Dim balDrop, amtSum As Integer
                     ' Drop in column 10 from the oldest row to the newest. With 1000 and 850 and
                     ' amounts 50, 30, 40, 30, both sides are 150, so all three time-outs
                     ' succeeded.
-                    t1Val = CDbl(CTime(4) - CTime(0))
-                    ImsiVal = CInt((Val(amt(0)) + Val(amt(1)) + Val(amt(2)) + Val(amt(3))))
+                    balDrop = Balance(N) - Balance(0)
+                    amtSum = Val(amt(0)) + Val(amt(1)) + Val(amt(2)) + Val(amt(3))
                     ' Counts every window that matched the pattern, whether or not it is settled.
-                    RingAmt = RingAmt + 1
-                    If t1Val = ImsiVal Then
+                    Slots = Slots + 1
+                    If balDrop = amtSum Then
                         Dim SuccessVals(N - 2) As String
                         ' Rebuilds each time-out's value from the oldest one down. 1000 - 30 = 970
                         ' for row 3, then 930 for row 2 and 900 for row 1.
                         For k = SuccessVals.Length - 1 To 0 Step -1
                             If k = SuccessVals.Length - 1 Then
-                                SuccessVals(k) = CDbl(CTime(CTime.Length - 1) - amt(k + 1))
+                                SuccessVals(k) = Balance(Balance.Length - 1) - amt(k + 1)
                             Else
                                 SuccessVals(k) = CDbl(SuccessVals(k + 1) - amt(k + 1))
                             End If
@@ -82,40 +81,40 @@ Partial Public Class frmUpdateTran
 
                         UpbRleft = "Really want to Change this Records TimeOut to Success?" & vbNewLine & vbNewLine
                         For i = 0 To SuccessVals.Length - 1
-                            UpbRleft = UpbRleft & Code(i + 1) & " * " & BankCode(i + 1) & " * " & amt(i + 1) & " * " & Timeout(i + 1) & " * " & CTime(i + 1) & vbNewLine & vbNewLine
+                            UpbRleft = UpbRleft & AutoNo(i + 1) & " * " & MobileNo(i + 1) & " * " & amt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbNewLine & vbNewLine
                         Next
                         q = q + 1
                         For k = SuccessVals.Length - 1 To 0 Step -1
-                            UpdToSuccess(SuccessVals(k), Code(k + 1))
+                            UpdToSuccess(SuccessVals(k), AutoNo(k + 1))
                         Next
 
-                    ElseIf CTime(4) = Val(CTime(0)) + Val(amt(0)) Then
+                    ElseIf Balance(N) = Val(Balance(0)) + Val(amt(0)) Then
                         ' Reached when the drop equals the newest amount alone, e.g. 1000 = 950 +
                         ' 50, so every time-out keeps the oldest value.
                         Dim FailedVals(N - 2) As String
                         For k = FailedVals.Length - 1 To 0 Step -1
                             If k = FailedVals.Length - 1 Then
-                                FailedVals(k) = CTime(CTime.Length - 1)
+                                FailedVals(k) = Balance(Balance.Length - 1)
                             Else
                                 FailedVals(k) = FailedVals(k + 1)
                             End If
                         Next
                         UpbRleft = "Really want to Change this Records TimeOut to Failed?" & vbNewLine & vbNewLine
                         For i = 0 To FailedVals.Length - 1
-                            UpbRleft = UpbRleft & Code(i + 1) & " * " & BankCode(i + 1) & " * " & amt(i + 1) & " * " & Timeout(i + 1) & " * " & CTime(i + 1) & vbNewLine & vbNewLine
+                            UpbRleft = UpbRleft & AutoNo(i + 1) & " * " & MobileNo(i + 1) & " * " & amt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbNewLine & vbNewLine
                         Next
                         q = q + 1
                         For k = FailedVals.Length - 1 To 0 Step -1
                             ' Each failed row is refunded before it is marked failed.
-                            ObjFunction.CreditDebitWithBalance("Dr", Autono(k + 1), "Refund", "", amt(k + 1), BankCode(k + 1) & "*" & SubsNo(k + 1) & "*" & amt(k + 1), Code(k + 1))
-                            UpdToFailed(FailedVals(k), Code(k + 1), amt(k + 1), Me.chnl)
+                            ObjFunction.CreditDebitWithBalance("Dr", UserName(k + 1), "Refund", "", amt(k + 1), MobileNo(k + 1) & "*" & Service(k + 1) & "*" & amt(k + 1), AutoNo(k + 1))
+                            UpdToFailed(FailedVals(k), AutoNo(k + 1), amt(k + 1), Me.chnl)
 
                         Next
 
                     Else
                         ' The part of the drop left for the time-outs. With 1000 - (880 + 50) =
                         ' 70, some subset of the three amounts must sum to 70.
-                        sum = CInt((Val(CTime(4)) - (Val(CTime(0)) + Val(amt(0)))))
+                        sum = Val(Balance(N)) - (Val(Balance(0)) + Val(amt(0)))
                         Dim Obj As New TestClass
                         ' The code reads the result as one "S" or "F" per time-out, or "False"
                         ' first when no subset fits.
@@ -127,7 +126,7 @@ Partial Public Class frmUpdateTran
                                 If GetAns(k).Equals("S") Then
 
                                     If k = GetAns.Length - 1 Then
-                                        VasVals(k) = CDbl(CTime(CTime.Length - 1) - amt(k + 1))
+                                        VasVals(k) = Balance(Balance.Length - 1) - amt(k + 1)
                                     Else
                                         VasVals(k) = CDbl(VasVals(k + 1) - amt(k + 1))
                                     End If
@@ -135,7 +134,7 @@ Partial Public Class frmUpdateTran
                                 If GetAns(k).Equals("F") Then
                                     If k = GetAns.Length - 1 Then
                                         ' The oldest failed row keeps the value of index 4.
-                                        VasVals(k) = CTime(k + 2)
+                                        VasVals(k) = Balance(k + 2)
                                     Else
                                         VasVals(k) = VasVals(k + 1)
                                     End If
@@ -147,7 +146,7 @@ Partial Public Class frmUpdateTran
                                 UpbRleft = "Really want to Change this Records Timeout To Failed?" & vbNewLine & vbNewLine
                                 For i = 0 To GetAns.Length - 1
                                     If GetAns(i).Equals("F") Then
-                                        UpbRleft = UpbRleft & Code(i + 1) & " * " & BankCode(i + 1) & " * " & amt(i + 1) & " * " & Timeout(i + 1) & " * " & CTime(i + 1) & vbNewLine & vbNewLine
+                                        UpbRleft = UpbRleft & AutoNo(i + 1) & " * " & MobileNo(i + 1) & " * " & amt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbNewLine & vbNewLine
                                     End If
                                 Next
                             End If
@@ -156,17 +155,17 @@ Partial Public Class frmUpdateTran
                                 UpbRleft = UpbRleft & "Really want to Change this Records Timeout To Success?" & vbNewLine & vbNewLine
                                 For i = 0 To GetAns.Length - 1
                                     If GetAns(i).Equals("S") Then
-                                        UpbRleft = UpbRleft & Code(i + 1) & " * " & BankCode(i + 1) & " * " & amt(i + 1) & " * " & Timeout(i + 1) & " * " & CTime(i + 1) & vbNewLine & vbNewLine
+                                        UpbRleft = UpbRleft & AutoNo(i + 1) & " * " & MobileNo(i + 1) & " * " & amt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbNewLine & vbNewLine
                                     End If
                                 Next
                             End If
                             For k = GetAns.Length - 1 To 0 Step -1
                                 If GetAns(k).Equals("F") Then
-                                    ObjFunction.CreditDebitWithBalance("Dr", Autono(k + 1), "Refund", "", amt(k + 1), BankCode(k + 1) & "*" & SubsNo(k + 1) & "*" & amt(k + 1), Code(k + 1))
-                                    UpdToFailed(VasVals(k), Code(k + 1), amt(k + 1), chnl)
+                                    ObjFunction.CreditDebitWithBalance("Dr", UserName(k + 1), "Refund", "", amt(k + 1), MobileNo(k + 1) & "*" & Service(k + 1) & "*" & amt(k + 1), AutoNo(k + 1))
+                                    UpdToFailed(VasVals(k), AutoNo(k + 1), amt(k + 1), chnl)
 
                                 Else
-                                    UpdToSuccess(VasVals(k), Code(k + 1))
+                                    UpdToSuccess(VasVals(k), AutoNo(k + 1))
                                 End If
                             Next
                         Else
@@ -179,9 +178,9 @@ Partial Public Class frmUpdateTran
                 TotalCnt = TotalCnt - 1
             End If
         Next j
-        UpbRleft = "Auto Correction done for " & RingAmt & " Slots" & vbNewLine & vbNewLine
-        UpbRleft = UpbRleft & "Decision Taken on " & q & " out of " & RingAmt & vbNewLine & vbNewLine
-        UpbRleft = UpbRleft & "Decision Not Taken on " & f & " out of " & RingAmt & ""
+        UpbRleft = "Auto Correction done for " & Slots & " Slots" & vbNewLine & vbNewLine
+        UpbRleft = UpbRleft & "Decision Taken on " & q & " out of " & Slots & vbNewLine & vbNewLine
+        UpbRleft = UpbRleft & "Decision Not Taken on " & f & " out of " & Slots & ""
         ' Inserted at the start so the newest summary shows first.
         txtlog(chnll) = txtlog(chnll).Insert(0, UpbRleft & vbNewLine)
         UpbRleft = ""

@@ -6,49 +6,49 @@ Partial Public Class frmUpdateTran
 
     Public Function AutoCorrect4(ByVal chnll As String) As Object
         Dim i As Integer
-        Dim RefNo() As String
+        Dim UserName() As String
         Dim SuccessCount As Integer = 0
         Dim valAmnt As String
         Dim Autono() As String
         Dim TotalRecord As Integer = 5 ' Number Of Records For Matching..!!
-        Dim Autono2() As String
-        Dim RefNo2() As String
+        Dim Service() As String
+        Dim MobileNo() As String
         Dim Status() As String
         Dim Amnt() As String
-        Dim IsRefund() As String
+        Dim Balance() As String
         Dim ChnlTot As Integer = 0
         Dim NoCount As Integer = 0
         ' New String(5) holds six elements, indices 0 to 5, one per row of the window.
         Autono = New String(TotalRecord) {}
-        RefNo2 = New String(TotalRecord) {}
+        MobileNo = New String(TotalRecord) {}
         Amnt = New String(TotalRecord) {}
         Status = New String(TotalRecord) {}
-        IsRefund = New String(TotalRecord) {}
-        RefNo = New String(TotalRecord) {}
-        Autono2 = New String(TotalRecord) {}
+        Balance = New String(TotalRecord) {}
+        UserName = New String(TotalRecord) {}
+        Service = New String(TotalRecord) {}
         chnl = "Channel" & chnll
         ' OLE DB binds ? parameters by position, not by name. The date test needs Format(...,
         ' 'Short Date') and the text of Now().Date to use the same short-date layout.
         com = New OleDbCommand("select count(*) as cnt from rechargetable where channel=? and Format (curtime, 'Short Date') ='" & Now().Date & "' and CurTime between #" + JetTime(FTime) + "# and #" + JetTime(MinTime) + "#", con)
         com.Parameters.AddWithValue("@channel", chnl)
         dr = com.ExecuteReader()
-        Dim abcd As Integer
+        Dim total As Integer
         If (dr.Read) Then
-            abcd = dr("cnt")
+            total = dr("cnt")
         End If
         dr.Close()
-        ' Each pass lowers abcd, moving the six-row window toward older rows. Windows stop being
-        ' read once abcd is 2 or fewer.
-        For k As Integer = 0 To abcd - 1
-            If (abcd > 2) Then
+        ' Each pass lowers total, moving the six-row window toward older rows. Windows stop being
+        ' read once total is 2 or fewer.
+        For k As Integer = 0 To total - 1
+            If (total > 2) Then
 
                 If (k = 0) Then
-                    ' The inner query takes the first abcd rows by autono, and the outer keeps the
+                    ' The inner query takes the first total rows by autono, and the outer keeps the
                     ' last six of them, newest first. Index 0 is the newest row and index 5 the
                     ' oldest.
-                    com1 = New OleDbCommand("select top 6 * from [Select top " & abcd & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now().Date & "' and  Channel=? and CurTime between #" + JetTime(FTime) + "# and #" + JetTime(MinTime) + "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
+                    com1 = New OleDbCommand("select top 6 * from [Select top " & total & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now().Date & "' and  Channel=? and CurTime between #" + JetTime(FTime) + "# and #" + JetTime(MinTime) + "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
                 Else
-                    com1 = New OleDbCommand("select top 6 * from [Select top " & abcd & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now().Date & "'  and  Channel=? and CurTime between #" + JetTime(FTime) + "# and #" + JetTime(MinTime) + "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
+                    com1 = New OleDbCommand("select top 6 * from [Select top " & total & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now().Date & "'  and  Channel=? and CurTime between #" + JetTime(FTime) + "# and #" + JetTime(MinTime) + "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
                 End If
                 ' The inner and outer query each have one ? placeholder, and both are bound to the
                 ' channel in this order.
@@ -59,13 +59,13 @@ Partial Public Class frmUpdateTran
                 While dr1.Read()
                     ' Columns are read by position from select *, so they depend on the table's
                     ' column order.
-                    RefNo(j) = dr1.GetValue(20)
-                    Autono2(j) = dr1.GetValue(4)
+                    UserName(j) = dr1.GetValue(20)
+                    Service(j) = dr1.GetValue(4)
                     Autono(j) = dr1.GetValue(0)
-                    RefNo2(j) = dr1.GetValue(21)
+                    MobileNo(j) = dr1.GetValue(21)
                     Amnt(j) = dr1.GetValue(6)
                     Status(j) = dr1.GetValue(8)
-                    IsRefund(j) = dr1.GetValue(10)
+                    Balance(j) = dr1.GetValue(10)
                     j += 1
                 End While
                 dr1.Close()
@@ -76,7 +76,7 @@ Partial Public Class frmUpdateTran
                     ' Column 10 is read as the balance after each row, so oldest minus newest is
                     ' the drop across the window. If every timeout went through, that drop equals
                     ' the five amounts summed in balvalue.
-                    Dim tempvalue As Integer = IsRefund(5) - IsRefund(0)
+                    Dim tempvalue As Integer = Balance(TotalRecord) - Balance(0)
                     Dim balvalue As Integer = Val(Amnt(0)) + Val(Amnt(1)) + Val(Amnt(2)) + Val(Amnt(3)) + Val(Amnt(4))
 
 
@@ -89,14 +89,14 @@ Partial Public Class frmUpdateTran
                         Dim EndBal(TotalRecord - 2) As String
                         For i = EndBal.Length - 1 To 0 Step -1
                             If (i = EndBal.Length - 1) Then
-                                EndBal(i) = IsRefund(IsRefund.Length - 1) - Amnt(i + 1)
+                                EndBal(i) = Balance(Balance.Length - 1) - Amnt(i + 1)
                             Else
                                 EndBal(i) = EndBal(i + 1) - Amnt(i + 1)
                             End If
                         Next
                         valAmnt = "Really want to Change this Records TimeOut to Success?" + vbCrLf + vbCrLf
                         For i = 0 To EndBal.Length - 1
-                            valAmnt = valAmnt & Autono(i + 1) & " * " & RefNo2(i + 1) & " * " & Amnt(i + 1) & " * " & Status(i + 1) & " * " & IsRefund(i + 1) & vbCrLf + vbCrLf
+                            valAmnt = valAmnt & Autono(i + 1) & " * " & MobileNo(i + 1) & " * " & Amnt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbCrLf + vbCrLf
                         Next
                         SuccessCount = SuccessCount + 1
                         For i = EndBal.Length - 1 To 0 Step -1
@@ -104,25 +104,25 @@ Partial Public Class frmUpdateTran
                             UpdToSuccess(EndBal(i), Autono(i + 1))
 
                         Next
-                    ElseIf (IsRefund(5) = Val(IsRefund(0)) + Val(Amnt(0))) Then
+                    ElseIf (Balance(TotalRecord) = Val(Balance(0)) + Val(Amnt(0))) Then
                         ' All four timeouts keep the oldest row's balance, because nothing was
                         ' deducted.
                         Dim EndBal(TotalRecord - 2) As String
                         For i = EndBal.Length - 1 To 0 Step -1
                             If (i = EndBal.Length - 1) Then
-                                EndBal(i) = IsRefund(IsRefund.Length - 1)
+                                EndBal(i) = Balance(Balance.Length - 1)
                             Else
                                 EndBal(i) = EndBal(i + 1)
                             End If
                         Next
                         valAmnt = "Really want to Change this Records TimeOut to Failed?" + vbCrLf + vbCrLf
                         For i = 0 To EndBal.Length - 1
-                            valAmnt = valAmnt & Autono(i + 1) & " * " & RefNo2(i + 1) & " * " & Amnt(i + 1) & " * " & Status(i + 1) & " * " & IsRefund(i + 1) & vbCrLf + vbCrLf
+                            valAmnt = valAmnt & Autono(i + 1) & " * " & MobileNo(i + 1) & " * " & Amnt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbCrLf + vbCrLf
                         Next
                         SuccessCount = SuccessCount + 1
                         For i = EndBal.Length - 1 To 0 Step -1
 
-                            ObjFunction.CreditDebitWithBalance("Dr", RefNo(i + 1), "Refund", "", CInt(Amnt(i + 1)), RefNo2(i + 1) & "*" & Autono2(i + 1) & "*" & Amnt(i + 1), CInt(Autono(i + 1)))
+                            ObjFunction.CreditDebitWithBalance("Dr", UserName(i + 1), "Refund", "", CInt(Amnt(i + 1)), MobileNo(i + 1) & "*" & Service(i + 1) & "*" & Amnt(i + 1), CInt(Autono(i + 1)))
                             ' Besides the status, UpdToFailed adds the amount back to
                             ' ChannelBalance for this channel.
                             UpdToFailed(EndBal(i), Autono(i + 1), Amnt(i + 1), chnl)
@@ -132,11 +132,11 @@ Partial Public Class frmUpdateTran
                     Else
                         ' This is the part of the drop owed to the four timeouts, with the newest
                         ' success taken out.
-                        sum = Val(IsRefund(5)) - (Val(IsRefund(0)) + Val(Amnt(0)))
-                        Dim getanswhole As New TestClass
+                        sum = Val(Balance(TotalRecord)) - (Val(Balance(0)) + Val(Amnt(0)))
+                        Dim matcher As New TestClass
                         ' GetAns(i) is read as "S" or "F" for row i+1. "False" in GetAns(0) means
                         ' no decision, and the window counts in NoCount.
-                        GetAns = getanswhole.MatchValue(Amnt, Amnt.Length - 2, sum)
+                        GetAns = matcher.MatchValue(Amnt, Amnt.Length - 2, sum)
                         Dim EndBal(GetAns.Length - 1) As String
                         If (GetAns(0) <> "False") Then
                             SuccessCount = SuccessCount + 1
@@ -146,7 +146,7 @@ Partial Public Class frmUpdateTran
                                 If GetAns(i).Equals("S") Then
                                     If (i = GetAns.Length - 1) Then
 
-                                        EndBal(i) = IsRefund(IsRefund.Length - 1) - Amnt(i + 1)
+                                        EndBal(i) = Balance(Balance.Length - 1) - Amnt(i + 1)
 
                                     Else
                                         EndBal(i) = EndBal(i + 1) - Amnt(i + 1)
@@ -157,7 +157,7 @@ Partial Public Class frmUpdateTran
 
                                         ' A failed oldest entry keeps the balance of the row just
                                         ' before it.
-                                        EndBal(i) = IsRefund(i + 2)
+                                        EndBal(i) = Balance(i + 2)
                                     Else
                                         EndBal(i) = EndBal(i + 1)
 
@@ -170,7 +170,7 @@ Partial Public Class frmUpdateTran
                                 For i = 0 To GetAns.Length - 1
 
                                     If (GetAns(i).Equals("F")) Then
-                                        valAmnt = valAmnt & Autono(i + 1) & " * " & RefNo2(i + 1) & " * " & Amnt(i + 1) & " * " & Status(i + 1) & " * " & IsRefund(i + 1) & vbCrLf + vbCrLf
+                                        valAmnt = valAmnt & Autono(i + 1) & " * " & MobileNo(i + 1) & " * " & Amnt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbCrLf + vbCrLf
 
                                     End If
                                 Next
@@ -181,7 +181,7 @@ Partial Public Class frmUpdateTran
 
                                     If (GetAns(i).Equals("S")) Then
 
-                                        valAmnt = valAmnt & Autono(i + 1) & " * " & RefNo2(i + 1) & " * " & Amnt(i + 1) & " * " & Status(i + 1) & " * " & IsRefund(i + 1) & vbCrLf + vbCrLf
+                                        valAmnt = valAmnt & Autono(i + 1) & " * " & MobileNo(i + 1) & " * " & Amnt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbCrLf + vbCrLf
 
                                     End If
                                 Next
@@ -189,7 +189,7 @@ Partial Public Class frmUpdateTran
 
                             For i = GetAns.Length - 1 To 0 Step -1
                                 If (GetAns(i).Equals("F")) Then
-                                    ObjFunction.CreditDebitWithBalance("Dr", RefNo(i + 1), "Refund", "", CInt(Amnt(i + 1)), RefNo2(i + 1) & "*" & Autono2(i + 1) & "*" & Amnt(i + 1), CInt(Autono(i + 1)))
+                                    ObjFunction.CreditDebitWithBalance("Dr", UserName(i + 1), "Refund", "", CInt(Amnt(i + 1)), MobileNo(i + 1) & "*" & Service(i + 1) & "*" & Amnt(i + 1), CInt(Autono(i + 1)))
                                     UpdToFailed(EndBal(i), Autono(i + 1), Amnt(i + 1), chnl)
                                 Else
                                     UpdToSuccess(EndBal(i), Autono(i + 1))
@@ -203,7 +203,7 @@ Partial Public Class frmUpdateTran
                     End If
                 End If
 
-                abcd = abcd - 1
+                total = total - 1
             End If
 
         Next

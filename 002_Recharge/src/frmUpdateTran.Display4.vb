@@ -7,30 +7,26 @@ Partial Public Class frmUpdateTran
         Dim msg As String
         Dim cnt As Integer
         Dim ss As String
-        Dim tot, i, d, D1, Total, success, refund, fail As Integer
-        Dim str As Integer = 0
+        Dim i, d, D1, Total As Integer
+        Dim pass As Integer = 0
         Dim Limit As Integer = 3
         Dim s() As String
-        Dim time() As String
+        Dim MobileNo() As String
         Dim Custom1() As String
-        Dim status() As String
-        Dim message() As String
-        Dim opr() As String
-        Dim id() As String
+        Dim Service() As String
+        Dim Status() As String
+        Dim Amnt() As String
+        Dim UserName() As String
         Dim dd As Integer = 0
         D1 = 0
         d = 0
-        tot = 0
-        success = 0
-        refund = 0
-        fail = 0
         ReDim s(limit)
-        ReDim time(limit)
-        ReDim opr(limit)
-        ReDim message(limit)
+        ReDim MobileNo(limit)
+        ReDim Amnt(limit)
+        ReDim Status(limit)
         ReDim custom1(limit)
-        ReDim id(limit)
-        ReDim status(limit)
+        ReDim UserName(limit)
+        ReDim Service(limit)
         ' Doubled quotes keep the channel a single SQL literal in every query below.
         Dim sqlChnl As String = Replace(chnl, "'", "''")
         ' The date match depends on Access's Short Date text and the string .NET produces for
@@ -42,9 +38,9 @@ Partial Public Class frmUpdateTran
         End If
         ' The For bound is read once, so lowering cnt at the end of each pass does not shorten the
         ' loop. It only moves the window back, and passes do nothing once cnt drops to 2 or below.
-        For str = 0 To cnt - 1
+        For pass = 0 To cnt - 1
             If cnt > 2 Then
-                If str = 0 Then
+                If pass = 0 Then
                     ' The inner query keeps the first cnt rows of today by autono, and the outer
                     ' one takes the last four of those, newest first. So index 0 is the newest row
                     ' and index 3 the oldest.
@@ -57,22 +53,21 @@ Partial Public Class frmUpdateTran
                 While dr1.Read
                     ' Ordinals follow the table's column order under select *, so reordering
                     ' columns shifts every field read here.
-                    id(p) = dr1.GetValue(20)
-                    status(p) = dr1.GetValue(4)
+                    UserName(p) = dr1.GetValue(20)
+                    Service(p) = dr1.GetValue(4)
                     s(p) = dr1.GetValue(0)
-                    time(p) = dr1.GetValue(21)
-                    opr(p) = dr1.GetValue(6)
-                    message(p) = dr1.GetValue(8)
+                    MobileNo(p) = dr1.GetValue(21)
+                    Amnt(p) = dr1.GetValue(6)
+                    Status(p) = dr1.GetValue(8)
                     Custom1(p) = dr1.GetValue(10)
                     p = p + 1
                 End While
 
-                ss = CheckStatus(message)
+                ss = CheckStatus(Status)
                 If ss = True Then
                     ' Oldest balance minus newest balance is the total drop across the window.
                     Total = CDbl(custom1(limit)) - CDbl(custom1(0))
-                    Total = CInt(Total)
-                    Dim amount As Integer = GetAmnt(opr)
+                    Dim amount As Integer = GetAmnt(Amnt)
                     dd = dd + 1
                     If Total = amount Then
                         ' limit - 2 gives two slots, one for each middle row (indices 1 and 2);
@@ -81,16 +76,16 @@ Partial Public Class frmUpdateTran
                         For i = b.Length - 1 To 0 Step -1
                             If i = b.Length - 1 Then
                                 ' Balances are rebuilt from the oldest row forward: with
-                                ' custom1(3) = 1000, opr(2) = 100 and opr(1) = 50, b(1) = 900 and
+                                ' custom1(3) = 1000, Amnt(2) = 100 and Amnt(1) = 50, b(1) = 900 and
                                 ' b(0) = 850.
-                                b(i) = custom1(custom1.Length - 1) - opr(i + 1)
+                                b(i) = custom1(custom1.Length - 1) - Amnt(i + 1)
                             Else
-                                b(i) = b(i + 1) - opr(i + 1)
+                                b(i) = b(i + 1) - Amnt(i + 1)
                             End If
                         Next
                         msg = "Really want to Change this Records TimeOut to Success?" + vbCrLf + vbCrLf
                         For i = 0 To b.Length - 1
-                            msg += s(i + 1) + " * " + time(i + 1) + " * " + opr(i + 1) + " * " + message(i + 1) + " * " + custom1(i + 1) + vbCrLf + vbCrLf
+                            msg += s(i + 1) + " * " + MobileNo(i + 1) + " * " + Amnt(i + 1) + " * " + Status(i + 1) + " * " + custom1(i + 1) + vbCrLf + vbCrLf
                         Next
 
                         ans = MessageBox.Show(msg, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -103,7 +98,7 @@ Partial Public Class frmUpdateTran
                             Next
 
                         End If
-                    ElseIf CDbl(custom1(3)) = Val(custom1(0)) + Val(opr(0)) Then
+                    ElseIf CDbl(custom1(limit)) = Val(custom1(0)) + Val(Amnt(0)) Then
                         ' Reached when the oldest balance equals the newest balance plus the
                         ' newest amount, so the middle rows left the balance unchanged; each of
                         ' them gets the oldest row's balance.
@@ -117,24 +112,24 @@ Partial Public Class frmUpdateTran
                         Next
                         msg = "Really want to Change this Records TimeOut to Failed?" + vbCrLf + vbCrLf
                         For i = 0 To ar.Length - 1
-                            msg += s(i + 1) + " * " + time(i + 1) + " * " + opr(i + 1) + " * " + message(i + 1) + " * " + custom1(i + 1) + vbCrLf + vbCrLf
+                            msg += s(i + 1) + " * " + MobileNo(i + 1) + " * " + Amnt(i + 1) + " * " + Status(i + 1) + " * " + custom1(i + 1) + vbCrLf + vbCrLf
                         Next
                         ans = MessageBox.Show(msg, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                         If ans = vbYes Then
                             d = d + 1
                             For i = ar.Length - 1 To 0 Step -1
                                 ' Each failed row is refunded before it is marked failed.
-                                ObjFunction.CreditDebitWithBalance("Dr", id(i + 1), "Refund", "", opr(i + 1), time(i + 1) + "*" + status(i + 1) + "*" + opr(i + 1), s(i + 1))
-                                UpdToFailed(ar(i), s(i + 1), opr(i + 1), chnl)
+                                ObjFunction.CreditDebitWithBalance("Dr", UserName(i + 1), "Refund", "", Amnt(i + 1), MobileNo(i + 1) + "*" + Service(i + 1) + "*" + Amnt(i + 1), s(i + 1))
+                                UpdToFailed(ar(i), s(i + 1), Amnt(i + 1), chnl)
                             Next
                         End If
                     Else
                         ' sum is the drop the middle rows must account for: with custom1(3) =
-                        ' 1000, custom1(0) = 700 and opr(0) = 200, sum = 100.
-                        sum = Val(custom1(3)) - (Val(custom1(0)) + Val(opr(0)))
+                        ' 1000, custom1(0) = 700 and Amnt(0) = 200, sum = 100.
+                        sum = Val(custom1(limit)) - (Val(custom1(0)) + Val(Amnt(0)))
 
                         Dim obj As New TestClass
-                        GetAns = obj.MatchValue(opr, opr.Length - 2, sum)
+                        GetAns = obj.MatchValue(Amnt, Amnt.Length - 2, sum)
                         Dim Autofill(GetAns.Length - 1) As String
                         ' A first element of "False" means no S/F split was found, and such
                         ' windows are counted in D1.
@@ -144,9 +139,9 @@ Partial Public Class frmUpdateTran
                             For i = GetAns.Length - 1 To 0 Step -1
                                 If GetAns(i).Equals("S") Then
                                     If i = GetAns.Length - 1 Then
-                                        Autofill(i) = CDbl(custom1(custom1.Length - 1)) - CDbl(opr(i + 1))
+                                        Autofill(i) = CDbl(custom1(custom1.Length - 1)) - CDbl(Amnt(i + 1))
                                     Else
-                                        Autofill(i) = CDbl(Autofill(i + 1)) - CDbl(opr(i + 1))
+                                        Autofill(i) = CDbl(Autofill(i + 1)) - CDbl(Amnt(i + 1))
                                     End If
                                 End If
                                 If GetAns(i).Equals("F") Then
@@ -162,7 +157,7 @@ Partial Public Class frmUpdateTran
                                 msg = "Really want to Change this Records Timeout To Failed?" + vbCrLf + vbCrLf
                                 For i = 0 To GetAns.Length - 1
                                     If GetAns(i).Equals("F") = True Then
-                                        msg += s(i + 1) + " * " + time(i + 1) + " * " + opr(i + 1) + " * " + message(i + 1) + " * " + custom1(i + 1) + vbCrLf + vbCrLf
+                                        msg += s(i + 1) + " * " + MobileNo(i + 1) + " * " + Amnt(i + 1) + " * " + Status(i + 1) + " * " + custom1(i + 1) + vbCrLf + vbCrLf
 
                                     End If
                                 Next
@@ -171,7 +166,7 @@ Partial Public Class frmUpdateTran
                                 msg = msg + "Really want to Change this Records Timeout To Success?" + vbCrLf + vbCrLf
                                 For i = 0 To GetAns.Length - 1
                                     If GetAns(i).Equals("S") = True Then
-                                        msg += s(i + 1) + " * " + time(i + 1) + " * " + opr(i + 1) + " * " + message(i + 1) + " * " + custom1(i + 1) + vbCrLf + vbCrLf
+                                        msg += s(i + 1) + " * " + MobileNo(i + 1) + " * " + Amnt(i + 1) + " * " + Status(i + 1) + " * " + custom1(i + 1) + vbCrLf + vbCrLf
 
                                     End If
                                 Next
@@ -181,8 +176,8 @@ Partial Public Class frmUpdateTran
                             If ans = vbYes Then
                                 For i = GetAns.Length - 1 To 0 Step -1
                                     If GetAns(i).Equals("F") = True Then
-                                        ObjFunction.CreditDebitWithBalance("Dr", id(i + 1), "Refund", "", opr(i + 1), time(i + 1) + "*" + status(i + 1) + "*" + opr(i + 1), s(i + 1))
-                                        UpdToFailed((Autofill(i)), s(i + 1), opr(i + 1), chnl)
+                                        ObjFunction.CreditDebitWithBalance("Dr", UserName(i + 1), "Refund", "", Amnt(i + 1), MobileNo(i + 1) + "*" + Service(i + 1) + "*" + Amnt(i + 1), s(i + 1))
+                                        UpdToFailed(Autofill(i), s(i + 1), Amnt(i + 1), chnl)
                                     Else
                                         UpdToSuccess(Autofill(i), s(i + 1))
                                     End If

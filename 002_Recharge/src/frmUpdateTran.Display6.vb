@@ -11,17 +11,17 @@ Partial Public Class frmUpdateTran
         Dim ansStr As String
         Dim i As Integer
         Dim cnt As Integer
-        Dim LastItemAdd(u) As String
+        Dim AutoNo(u) As String
         Dim pp(u) As String
         Dim NoTimeoutInAns As Integer
         Dim tempAns As String
-        Dim TimeOutTime(u) As String
-        Dim AutoSubmit(u) As String
+        Dim MobileNo(u) As String
+        Dim Service(u) As String
         Dim Amount(u) As String
         Dim status(u) As String
-        Dim BB(u) As String
-        Dim NewRowCount As Integer
-        Dim SubmitFlag As Integer
+        Dim UserName(u) As String
+        Dim amtSum As Integer
+        Dim balDrop As Integer
         Dim ASInAns As Integer = 0
         Dim SFInAns As Integer
         NoTimeoutInAns = 0
@@ -48,10 +48,10 @@ Partial Public Class frmUpdateTran
                 dr1 = com1.ExecuteReader
                 i = 0
                 While dr1.Read
-                    BB(i) = dr1.GetValue(20)
-                    AutoSubmit(i) = dr1.GetValue(4)
-                    LastItemAdd(i) = dr1.GetValue(0)
-                    TimeOutTime(i) = dr1.GetValue(21)
+                    UserName(i) = dr1.GetValue(20)
+                    Service(i) = dr1.GetValue(4)
+                    AutoNo(i) = dr1.GetValue(0)
+                    MobileNo(i) = dr1.GetValue(21)
                     Amount(i) = dr1.GetValue(6)
                     status(i) = dr1.GetValue(8)
                     pp(i) = dr1.GetValue(10)
@@ -63,10 +63,10 @@ Partial Public Class frmUpdateTran
                 If status(0) = "Success" And status(5) = "Success" And (status(1) = "Timeout" And status(2) = "Timeout" And status(3) = "Timeout" And status(4) = "Timeout") Then
                     ' If pp fell by the sum of all five newer amounts, every timeout consumed its
                     ' amount. Example: pp(5)=1000 and amounts 100, 50, 50, 50, 50 give pp(0)=700.
-                    SubmitFlag = pp(5) - pp(0)
-                    NewRowCount = Val(Amount(0)) + Val(Amount(1)) + Val(Amount(2)) + Val(Amount(3)) + Val(Amount(4))
+                    balDrop = pp(u) - pp(0)
+                    amtSum = Val(Amount(0)) + Val(Amount(1)) + Val(Amount(2)) + Val(Amount(3)) + Val(Amount(4))
                     ASInAns = ASInAns + 1
-                    If SubmitFlag = NewRowCount Then
+                    If balDrop = amtSum Then
                         ' CopyArr(i) belongs to row i+1, so its four slots cover the four
                         ' timeouts.
                         Dim CopyArr(u - 2) As String
@@ -83,7 +83,7 @@ Partial Public Class frmUpdateTran
                         End While
                         tempAns = "Really want to Change this Records TimeOut to Success?" & vbCrLf & vbCrLf
                         For q = 0 To CopyArr.Length - 1
-                            tempAns = tempAns & LastItemAdd(q + 1) & " * " & TimeOutTime(q + 1) & " * " & _
+                            tempAns = tempAns & AutoNo(q + 1) & " * " & MobileNo(q + 1) & " * " & _
                             Amount(q + 1) & " * " & status(q + 1) & " * " & pp(q + 1) & vbCrLf & vbCrLf
                         Next
                         ansStr = MessageBox.Show(tempAns, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -91,7 +91,7 @@ Partial Public Class frmUpdateTran
                             SFInAns = SFInAns + 1
                             ' Applied from the oldest timeout to the newest.
                             For i = CopyArr.Length - 1 To 0 Step -1
-                                Call UpdToSuccess(CopyArr(i), LastItemAdd(i + 1))
+                                Call UpdToSuccess(CopyArr(i), AutoNo(i + 1))
                             Next
                         End If
                     Else
@@ -110,7 +110,7 @@ Partial Public Class frmUpdateTran
                             End While
                             tempAns = "Really want to Change this Records TimeOut to Failed?" & vbCrLf & vbCrLf
                             For q = 0 To PrecArr.Length - 1
-                                tempAns = tempAns & LastItemAdd(q + 1) & " * " & TimeOutTime(q + 1) & " * " & _
+                                tempAns = tempAns & AutoNo(q + 1) & " * " & MobileNo(q + 1) & " * " & _
                                 Amount(q + 1) & " * " & status(q + 1) & " * " & pp(q + 1) & vbCrLf & vbCrLf
                             Next
                             ansStr = MessageBox.Show(tempAns, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -119,8 +119,8 @@ Partial Public Class frmUpdateTran
                                 For i = PrecArr.Length - 1 To 0 Step -1
                                     ' The refund entry is posted before the row is marked failed,
                                     ' and again oldest first.
-                                    ObjFunction.CreditDebitWithBalance("Dr", BB(i + 1), "Refund", "", Amount(i + 1), TimeOutTime(i + 1) + "*" + AutoSubmit(i + 1) + "*" + Amount(i + 1), LastItemAdd(i + 1))
-                                    UpdToFailed(PrecArr(i), LastItemAdd(i + 1), Amount(i + 1), chnl)
+                                    ObjFunction.CreditDebitWithBalance("Dr", UserName(i + 1), "Refund", "", Amount(i + 1), MobileNo(i + 1) + "*" + Service(i + 1) + "*" + Amount(i + 1), AutoNo(i + 1))
+                                    UpdToFailed(PrecArr(i), AutoNo(i + 1), Amount(i + 1), chnl)
                                 Next
                             End If
                         Else
@@ -161,7 +161,7 @@ Partial Public Class frmUpdateTran
                                     tempAns = "Really want to Change this Records Timeout To Failed?" & vbCrLf & vbCrLf
                                     For q = 0 To GetAns.Length - 1
                                         If GetAns(q).Equals("F") Then
-                                            tempAns = tempAns & LastItemAdd(q + 1) & " * " & TimeOutTime(q + 1) & " * " & _
+                                            tempAns = tempAns & AutoNo(q + 1) & " * " & MobileNo(q + 1) & " * " & _
                                             Amount(q + 1) & " * " & status(q + 1) & " * " & pp(q + 1) & vbCrLf & vbCrLf
                                         End If
                                     Next
@@ -172,7 +172,7 @@ Partial Public Class frmUpdateTran
                                     tempAns = tempAns & "Really want to Change this Records Timeout To Success?" & vbCrLf & vbCrLf
                                     For q = 0 To GetAns.Length - 1
                                         If GetAns(q).Equals("S") Then
-                                            tempAns = tempAns & LastItemAdd(q + 1) & " * " & TimeOutTime(q + 1) & " * " & _
+                                            tempAns = tempAns & AutoNo(q + 1) & " * " & MobileNo(q + 1) & " * " & _
                                             Amount(q + 1) & " * " & status(q + 1) & " * " & pp(q + 1) & vbCrLf & vbCrLf
                                         End If
                                     Next
@@ -181,11 +181,11 @@ Partial Public Class frmUpdateTran
                                 If ansStr = vbYes Then
                                     For i = GetAns.Length - 1 To 0 Step -1
                                         If GetAns(i).Equals("F") Then
-                                            ObjFunction.CreditDebitWithBalance("Dr", BB(i + 1), "Refund", "", Amount(i + 1), TimeOutTime(i + 1) + "*" + AutoSubmit(i + 1) + "*" + Amount(i + 1), LastItemAdd(i + 1))
-                                            UpdToFailed(CopyArr(i), LastItemAdd(i + 1), Amount(i + 1), chnl)
+                                            ObjFunction.CreditDebitWithBalance("Dr", UserName(i + 1), "Refund", "", Amount(i + 1), MobileNo(i + 1) + "*" + Service(i + 1) + "*" + Amount(i + 1), AutoNo(i + 1))
+                                            UpdToFailed(CopyArr(i), AutoNo(i + 1), Amount(i + 1), chnl)
 
                                         Else
-                                            UpdToSuccess(CopyArr(i), LastItemAdd(i + 1))
+                                            UpdToSuccess(CopyArr(i), AutoNo(i + 1))
 
                                         End If
                                     Next

@@ -13,18 +13,16 @@ Partial Public Class frmUpdateTran
         ' does not touch the no used by the in-process buttons.
         Dim i, j, no, count As Integer
         count = 0
-        Dim Bal, ChnlName, RespDur, Cnt As Integer
-        Bal = 0
+        Dim Taken, Cnt As Integer
+        Taken = 0
         Cnt = 0
-        ChnlName = 0
-        RespDur = 0
-        Dim my1, tbl, tbl1, slots(), successBals(), dbcchannel() As String
+        Dim tbl, tbl1, slots(), successBals() As String
         ' Dim x(my) gives my+1 slots (0 to my), matching the top my+1 rows read into each window.
         Dim my As Integer = CInt(DisplayRows)
-        Dim bals(my) As String
+        Dim Amnt(my) As String
         Dim status(my), dbCBalance(my) As String
-        Dim ChnlSetToInactveReas(my), dbCChnlName(my) As String
-        Dim focusOn(my), Autoid(my) As String
+        Dim UserName(my), Service(my) As String
+        Dim MobileNo(my), Autoid(my) As String
         Dim sqlChnl As String = Replace(channelId, "'", "''")
         ' The date match needs Access's Short Date text and the string form of Now.Date to agree.
         ' If they differ, no stays 0 and no window is scanned.
@@ -50,15 +48,15 @@ Partial Public Class frmUpdateTran
 
                 dr1 = com1.ExecuteReader
                 Dim m As Integer = 0
-                ' Reads by column position (0 autono, 4 name, 6 amount, 8 status, 10 channel
-                ' balance, 20 and 21). Changing the table's column order changes what lands in
-                ' each array.
+                ' Reads by column position (0 autono, 4 service, 6 amount, 8 status, 10 SIM
+                ' balance, 20 user name, 21 mobile). Changing the table's column order changes
+                ' what lands in each array.
                 While dr1.Read
-                    ChnlSetToInactveReas(m) = dr1.GetValue(20)
-                    dbCChnlName(m) = dr1.GetValue(4)
+                    UserName(m) = dr1.GetValue(20)
+                    Service(m) = dr1.GetValue(4)
                     Autoid(m) = dr1.GetValue(0)
-                    focusOn(m) = dr1.GetValue(21)
-                    bals(m) = dr1.GetValue(6)
+                    MobileNo(m) = dr1.GetValue(21)
+                    Amnt(m) = dr1.GetValue(6)
                     status(m) = dr1.GetValue(8)
                     dbCBalance(m) = dr1.GetValue(10)
                     m += 1
@@ -70,7 +68,7 @@ Partial Public Class frmUpdateTran
                     ' window.
                     Dim b As Integer = dbCBalance(my) - dbCBalance(0)
 
-                    Dim c As Integer = GetAmnt(bals)
+                    Dim c As Integer = GetAmnt(Amnt)
                     count += 1
                     'compare last balance - first balance with first amnt + all Responseduration
                     If (b = c) Then
@@ -78,16 +76,16 @@ Partial Public Class frmUpdateTran
                         ReDim successBals(my - 2)
 
                         ' Walks from the oldest row toward the newest, taking each amount off the
-                        ' balance before it. Example with my=3: balance(3)=1000, bals(2)=100,
-                        ' bals(1)=50 gives successBals(1)=900 and successBals(0)=850.
+                        ' balance before it. Example with my=3: balance(3)=1000, Amnt(2)=100,
+                        ' Amnt(1)=50 gives successBals(1)=900 and successBals(0)=850.
                         For j = successBals.Length - 1 To 0 Step -1
                             If j = successBals.Length - 1 Then
                                 ' Only rows 1 to my-1 get a new balance. The newest (0) and oldest
                                 ' (my) rows are the fixed ends of the comparison and are not
                                 ' updated.
-                                successBals(j) = dbCBalance(dbCBalance.Length - 1) - bals(j + 1)
+                                successBals(j) = dbCBalance(dbCBalance.Length - 1) - Amnt(j + 1)
                             Else
-                                successBals(j) = successBals(j + 1) - bals(j + 1)
+                                successBals(j) = successBals(j + 1) - Amnt(j + 1)
                             End If
                         Next
 
@@ -95,7 +93,7 @@ Partial Public Class frmUpdateTran
                             & vbCrLf
 
                         For j = 0 To successBals.Length - 1
-                            tbl += Autoid(j + 1) & " * " & focusOn(j + 1) & " * " & bals(j + 1) & " * " & status(j + 1) & " * " & dbCBalance(j + 1) & vbCrLf _
+                            tbl += Autoid(j + 1) & " * " & MobileNo(j + 1) & " * " & Amnt(j + 1) & " * " & status(j + 1) & " * " & dbCBalance(j + 1) & vbCrLf _
                             & vbCrLf
                         Next
 
@@ -106,10 +104,10 @@ Partial Public Class frmUpdateTran
                             For j = successBals.Length - 1 To 0 Step -1
                                 UpdToSuccess(successBals(j), Autoid(j + 1))
                             Next
-                            Bal += 1
+                            Taken += 1
                         End If
 
-                    ElseIf (dbCBalance(my) = Val(dbCBalance(0)) + Val(bals(0))) Then
+                    ElseIf (dbCBalance(my) = Val(dbCBalance(0)) + Val(Amnt(0))) Then
                         ReDim slots(my - 2)
                         For j = slots.Length - 1 To 0 Step -1
                             If j = slots.Length - 1 Then
@@ -124,7 +122,7 @@ Partial Public Class frmUpdateTran
                         tbl1 = "Really want to Change this Records TimeOut to Failed?" & vbCrLf _
                         & vbCrLf
                         For j = 0 To slots.Length - 1
-                            tbl1 += Autoid(j + 1) & " * " & focusOn(j + 1) & " * " & bals(j + 1) & " * " & status(j + 1) & " * " & dbCBalance(j + 1) & vbCrLf _
+                            tbl1 += Autoid(j + 1) & " * " & MobileNo(j + 1) & " * " & Amnt(j + 1) & " * " & status(j + 1) & " * " & dbCBalance(j + 1) & vbCrLf _
                             & vbCrLf
                         Next
 
@@ -132,12 +130,12 @@ Partial Public Class frmUpdateTran
                         ans = MessageBox.Show(tbl1, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                         If ans = vbYes Then
                             ' sets the value as a failled 
-                            Bal += 1
+                            Taken += 1
                             For j = slots.Length - 1 To 0 Step -1
                                 ' Refund goes to the id stored in column 20 before the row is
                                 ' marked Failed.
-                                ObjFunction.CreditDebitWithBalance("Dr", ChnlSetToInactveReas(j + 1), "Refund", "", bals(j + 1), focusOn(j + 1) & "*" & dbCChnlName(j + 1) & "*" & bals(j + 1), Autoid(j + 1))
-                                UpdToFailed(slots(j), Autoid(j + 1), bals(j + 1), channelId)
+                                ObjFunction.CreditDebitWithBalance("Dr", UserName(j + 1), "Refund", "", Amnt(j + 1), MobileNo(j + 1) & "*" & Service(j + 1) & "*" & Amnt(j + 1), Autoid(j + 1))
+                                UpdToFailed(slots(j), Autoid(j + 1), Amnt(j + 1), channelId)
 
                             Next
 
@@ -145,27 +143,27 @@ Partial Public Class frmUpdateTran
 
                     Else
                         '---- Calculated Difference between last Balance - First Balance +First Amount
-                        sum = Val(dbCBalance(my)) - (Val(dbCBalance(0)) + Val(bals(0)))
+                        sum = Val(dbCBalance(my)) - (Val(dbCBalance(0)) + Val(Amnt(0)))
 
                         '---- Used To find sequence of failed and success transactions
-                        Dim pbj As New TestClass
+                        Dim matcher As New TestClass
 
                         '---- Function that prepare the sequence of failed and success transactions and 
                         '     also copy them in Original balance Array
-                        GetAns = pbj.MatchValue(bals, bals.Length - 2, sum)
+                        GetAns = matcher.MatchValue(Amnt, Amnt.Length - 2, sum)
 
                         Dim ans1(GetAns.Length - 1) As String
 
                         ' A first element of "False" means no S/F sequence was found, so nothing
                         ' is changed and the window is counted in Cnt.
                         If GetAns(0) <> "False" Then
-                            Bal += 1
+                            Taken += 1
                             For j = GetAns.Length - 1 To 0 Step -1
                                 If GetAns(j).Equals("S") Then
                                     If j = GetAns.Length - 1 Then
-                                        ans1(j) = dbCBalance(dbCBalance.Length - 1) - bals(j + 1)
+                                        ans1(j) = dbCBalance(dbCBalance.Length - 1) - Amnt(j + 1)
                                     Else
-                                        ans1(j) = ans1(j + 1) - bals(j + 1)
+                                        ans1(j) = ans1(j + 1) - Amnt(j + 1)
                                     End If
                                 End If
 
@@ -185,7 +183,7 @@ Partial Public Class frmUpdateTran
                                              & vbCrLf
                                 For j = 0 To GetAns.Length - 1
                                     If GetAns(j).Equals("F") Then
-                                        tbl += Autoid(j + 1) & " * " & focusOn(j + 1) & " * " & bals(j + 1) & " * " & status(j + 1) & " * " & dbCBalance(j + 1) & vbCrLf _
+                                        tbl += Autoid(j + 1) & " * " & MobileNo(j + 1) & " * " & Amnt(j + 1) & " * " & status(j + 1) & " * " & dbCBalance(j + 1) & vbCrLf _
                                           & vbCrLf
                                     End If
                                 Next
@@ -196,7 +194,7 @@ Partial Public Class frmUpdateTran
                                              & vbCrLf
                                 For j = 0 To GetAns.Length - 1
                                     If GetAns(j).Equals("S") Then
-                                        tbl += Autoid(j + 1) & " * " & focusOn(j + 1) & " * " & bals(j + 1) & " * " & status(j + 1) & " * " & dbCBalance(j + 1) & vbCrLf _
+                                        tbl += Autoid(j + 1) & " * " & MobileNo(j + 1) & " * " & Amnt(j + 1) & " * " & status(j + 1) & " * " & dbCBalance(j + 1) & vbCrLf _
                                           & vbCrLf
                                     End If
                                 Next
@@ -208,8 +206,8 @@ Partial Public Class frmUpdateTran
                                 ' and every other row is marked Success.
                                 For j = GetAns.Length - 1 To 0 Step -1
                                     If GetAns(j).Equals("F") Then
-                                        ObjFunction.CreditDebitWithBalance("Dr", ChnlSetToInactveReas(j + 1), "Refund", "", bals(j + 1), focusOn(j + 1) & "*" & dbCChnlName(j + 1) & "*" & bals(j + 1), Autoid(j + 1))
-                                        UpdToFailed(ans1(j), Autoid(j + 1), bals(j + 1), channelId)
+                                        ObjFunction.CreditDebitWithBalance("Dr", UserName(j + 1), "Refund", "", Amnt(j + 1), MobileNo(j + 1) & "*" & Service(j + 1) & "*" & Amnt(j + 1), Autoid(j + 1))
+                                        UpdToFailed(ans1(j), Autoid(j + 1), Amnt(j + 1), channelId)
                                     Else
                                         UpdToSuccess(ans1(j), Autoid(j + 1))
                                     End If
@@ -224,9 +222,9 @@ Partial Public Class frmUpdateTran
                 no -= 1
             End If
         Next
-        ' count is the number of windows whose statuses all matched. Bal and Cnt split those into
-        ' decided and undecided, and declining a prompt adds to neither.
-        resulttable = "Auto Correction done for " & count & " Slots" & vbCrLf & vbCrLf & "Decision Taken on " & Bal & " out of " & count & vbCrLf & vbCrLf & "Decision Not Taken on " & Cnt & " out of " & count & ""
+        ' count is the number of windows whose statuses all matched. Taken and Cnt split those
+        ' into decided and undecided, and declining a prompt adds to neither.
+        resulttable = "Auto Correction done for " & count & " Slots" & vbCrLf & vbCrLf & "Decision Taken on " & Taken & " out of " & count & vbCrLf & vbCrLf & "Decision Not Taken on " & Cnt & " out of " & count & ""
         MessageBox.Show(resulttable, "Auto Scan Done", MessageBoxButtons.OK)
         ' Reloads the list so the updated statuses show.
         ReadFolder()
