@@ -329,7 +329,7 @@ Partial Public Class frmUpdateTran
                 Dim OperatorId As String = CStr(li.SubItems(19).Text)
                 Dim status As String = li.SubItems(7).Text
                 Dim mno As String = li.SubItems(2).Text
-                Dim mamnt As String = li.SubItems(3).Text
+                Dim service As String = li.SubItems(3).Text
                 Dim SimOrSMS As String = li.SubItems(20).Text
                 Dim SendSMS As String = li.SubItems(21).Text
                 Dim SMSNo As String = li.SubItems(22).Text
@@ -359,7 +359,7 @@ Partial Public Class frmUpdateTran
 
                     ' Credit the operator in column 19 for the amount before the channel balance
                     ' is reduced.
-                    ObjFunction.CreditDebitWithBalance("Cr", OperatorId, "Recharge", "", amnt, mno & "*" & mamnt & "*" & amnt, no)
+                    ObjFunction.CreditDebitWithBalance("Cr", OperatorId, "Recharge", "", amnt, mno & "*" & service & "*" & amnt, no)
 
                     ' The deduction must run before the read below so that the row records the
                     ' post-deduction balance.

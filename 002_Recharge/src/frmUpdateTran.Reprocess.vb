@@ -39,20 +39,19 @@ Partial Public Class frmUpdateTran
     Private Sub operationReprocess()
         Dim msg As String = ""
         Dim cc As Integer
-        Dim mob As Object
+        Dim autono As Object
         Dim chnl As String
         Dim CheckTest As ListView.CheckedListViewItemCollection = lsvinbox.CheckedItems
         For Each li In CheckTest
             Dim service As String = li.SubItems(3).Text
             Dim sv As String = li.SubItems(4).Text
             Dim amount As Integer = CInt(li.SubItems(5).Text)
-            Dim user As String = li.SubItems(2).Text
+            Dim mob As String = li.SubItems(2).Text
             Dim uname As String = li.SubItems(19).Text
             Dim sta As String = li.SubItems(7).Text
             ClientID = li.SubItems(15).Text
-            mob = li.SubItems(1).Text
+            autono = li.SubItems(1).Text
             chnl = li.SubItems(6).Text
-            Dim autono As Integer = CInt(li.SubItems(5).Text)
 
             ' Compared case-insensitively, so both "Timeout" (written by the timeout step) and
             ' "TimeOut" match; rows with any other status are skipped.
@@ -72,12 +71,12 @@ Partial Public Class frmUpdateTran
                 End If
                 ' The wallet refund, channel balance and status change happen inside this call
                 ' before the text is sent, so a failed send does not undo them.
-                TimeOutToFailWidOutNotification(CInt(mob), chnl, autono, uname, user, service)
+                TimeOutToFailWidOutNotification(CInt(autono), chnl, amount, uname, mob, service)
                 ''----SMS
                 Dim smsstr As String
-                ' Text is "sv service user amount pin"; for example sv "A", service "B", user "C",
+                ' Text is "sv service mob amount pin"; for example sv "A", service "B", mob "C",
                 ' amount 50 and pin 1234 give "A B C 50 1234".
-                smsstr = sv & " " & service & " " & user & " " & amount & " " & cc
+                smsstr = sv & " " & service & " " & mob & " " & amount & " " & cc
                 ' MobNo is a Long, so the stored mobile number is converted implicitly; a value
                 ' that is not numeric throws here.
                 SendSMS(msg, smsstr)
@@ -262,8 +261,6 @@ Partial Public Class frmUpdateTran
     Private Sub operationReprocessFail()
         Dim msg As String = ""
         Dim cc As Integer
-        Dim mob As Object
-        Dim chnl As String
         Dim CheckTest As ListView.CheckedListViewItemCollection = lsvinbox.CheckedItems
         For Each li In CheckTest
             Dim service As String = li.SubItems(3).Text
@@ -273,9 +270,6 @@ Partial Public Class frmUpdateTran
             Dim uname As String = li.SubItems(19).Text
             Dim sta As String = li.SubItems(7).Text
             ClientID = li.SubItems(15).Text
-            mob = li.SubItems(1).Text
-            chnl = li.SubItems(6).Text
-            Dim autono As Integer = CInt(li.SubItems(5).Text)
 
             If LCase(sta) = LCase("Failed") Then
                 '' changes
@@ -329,18 +323,13 @@ Partial Public Class frmUpdateTran
                 Dim uname As String = li.SubItems(19).Text
                 Dim status As String = li.SubItems(7).Text
                 Dim mobNo As String = li.SubItems(2).Text
-                Dim simNo As String = li.SubItems(3).Text
-                Dim viaSimoravia As String = li.SubItems(20).Text
-                Dim sendSMS As String = li.SubItems(21).Text
-                Dim smsto As String = li.SubItems(22).Text
-                Dim RequestTime As Object = li.SubItems(12).Text
-                Dim tempdate As Object = li.SubItems(18).Text
+                Dim service As String = li.SubItems(3).Text
                 ' The status is updated before the refund, so an exception in the refund leaves
                 ' the row Failed without the wallet and channel changes.
                 If LCase(status) = "success" Then
                     com = CreateParamCommand("update  rechargetable  set status='Failed' where channel=? and autono=" & no, chnl)
                     com.ExecuteNonQuery()
-                    ObjFunction.CreditDebitWithBalance("Dr", uname, "Recharge", "", amt, mobNo & "*" & simNo & "*" & amt, no)
+                    ObjFunction.CreditDebitWithBalance("Dr", uname, "Recharge", "", amt, mobNo & "*" & service & "*" & amt, no)
 
 
                     cmd = CreateParamCommand("update ChannelBalance set Balance = Balance  + " & amt & " where ChannelId = ?", chnl)

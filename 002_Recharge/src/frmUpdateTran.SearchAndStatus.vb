@@ -277,7 +277,7 @@ Partial Public Class frmUpdateTran
     End Sub
 
     Private Sub operationSuccess()
-        Dim status, groupname As String
+        Dim status As String
         Dim intamt As Integer
         Dim checkItems As ListView.CheckedListViewItemCollection
         Try
@@ -289,7 +289,6 @@ Partial Public Class frmUpdateTran
                 no = CInt(li.SubItems(1).Text)
                 chnl = li.SubItems(6).Text
                 intamt = CInt(li.SubItems(5).Text)
-                groupname = li.SubItems(19).Text
                 status = li.SubItems(7).Text
                 ' Only Timeout rows become Success; the status match ignores case.
                 If LCase(status) = "timeout" Then
@@ -322,7 +321,7 @@ Partial Public Class frmUpdateTran
     End Sub
 
     Private Sub operationFailed()
-        Dim status, ServiceName, SerType, groupname As String
+        Dim status, mob, service, groupname As String
         Dim intamt As Integer
         Dim checkItems As ListView.CheckedListViewItemCollection
         Try
@@ -333,16 +332,16 @@ Partial Public Class frmUpdateTran
                 intamt = CInt(li.SubItems(5).Text)
                 groupname = li.SubItems(19).Text
                 status = li.SubItems(7).Text
-                ServiceName = li.SubItems(2).Text
-                SerType = li.SubItems(3).Text
+                mob = li.SubItems(2).Text
+                service = li.SubItems(3).Text
                 ' Only Timeout rows are failed. Every checked Timeout row is refunded, so running
                 ' this twice on the same row is prevented only by its status no longer being
                 ' Timeout after reload.
                 If LCase(status) = LCase("Timeout") Then
-                    ' The description passed has the form service*sertype*amount; for example
-                    ' service X, type Y and amount 50 give "X*Y*50". The row's autono goes with
+                    ' The description passed has the form mobile*service*amount; for example
+                    ' mobile X, service Y and amount 50 give "X*Y*50". The row's autono goes with
                     ' it.
-                    ObjFunction.CreditDebitWithBalance("Dr", groupname, "Refund", "", intamt, ServiceName & "*" & SerType & "*" & intamt, no)
+                    ObjFunction.CreditDebitWithBalance("Dr", groupname, "Refund", "", intamt, mob & "*" & service & "*" & intamt, no)
                     ' The amount is added back to this channel's balance before the status
                     ' changes. A failure between these steps leaves the refund applied while the
                     ' status is still Timeout.

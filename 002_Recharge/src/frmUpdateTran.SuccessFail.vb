@@ -19,11 +19,6 @@ Partial Public Class frmUpdateTran
                 Dim status As String = li.SubItems(7).Text
                 Dim mob As String = li.SubItems(2).Text
                 Dim sb As String = li.SubItems(3).Text
-                Dim ms As String = li.SubItems(20).Text
-                Dim ms1 As String = li.SubItems(21).Text
-                Dim ms2 As String = li.SubItems(22).Text
-                Dim prvtransid As String = li.SubItems(12).Text
-                Dim ackno As String = li.SubItems(18).Text
                 ' Only rows still marked failed are changed, compared without regard to case, so
                 ' an already successful row is skipped and is never credited twice.
                 If LCase(status) = "failed" Then
@@ -92,11 +87,6 @@ Partial Public Class frmUpdateTran
                 Dim status As String = li.SubItems(7).Text
                 Dim mob As String = li.SubItems(2).Text
                 Dim sb As String = li.SubItems(3).Text
-                Dim ms As String = li.SubItems(20).Text
-                Dim ms1 As String = li.SubItems(21).Text
-                Dim ms2 As String = li.SubItems(22).Text
-                Dim prvtransid As String = li.SubItems(12).Text
-                Dim ackno As String = li.SubItems(18).Text
 
                 ' Only successful rows are reversed, so running this twice on the same row does
                 ' not debit twice.
@@ -153,11 +143,6 @@ Partial Public Class frmUpdateTran
                 Dim status As String = li.SubItems(7).Text
                 Dim mob As String = li.SubItems(2).Text
                 Dim sb As String = li.SubItems(3).Text
-                Dim ms As String = li.SubItems(20).Text
-                Dim ms1 As String = li.SubItems(21).Text
-                Dim ms2 As String = li.SubItems(22).Text
-                Dim prvtransid As String = li.SubItems(12).Text
-                Dim ackno As String = li.SubItems(18).Text
                 ' Same steps as the notify variant, except the notify row is left untouched.
                 If LCase(status) = "failed" Then
                     com = New OleDbCommand("update  rechargetable  set status='Success' where channel=? and autono=" & no, con)
