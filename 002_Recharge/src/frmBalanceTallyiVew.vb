@@ -4,16 +4,9 @@ Imports System.Data.OleDb
 Public Class frmBalanceTallyiVew
 
 
-    Dim str As String
-    Dim filename As String
-    Dim pname As String
     Dim query As String
-    Dim expquery As String
-    Dim ext As String
     Dim li As ListViewItem
-    Dim first As Boolean
-    Dim flag As Boolean
-    Dim i, j, k, l, count, no As Integer
+    Dim i, no As Integer
     Dim col As ColumnHeader
     Dim com As OleDbCommand
     Dim dr As OleDbDataReader
@@ -30,7 +23,6 @@ Public Class frmBalanceTallyiVew
 
         Try
             Dim count As Object
-            first = True
             count = 0
             lsvinbox.View = View.Details
             ' Clear drops the columns as well as the items, so they are rebuilt below on every
@@ -84,11 +76,9 @@ Public Class frmBalanceTallyiVew
     Private Sub deletetool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles deletetool.Click
         Try
             Dim yn As String = MessageBox.Show("Really  want to Delete Checked Records?", "Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-            ' 6 is the value of DialogResult.Yes.
-            If yn = 6 Then
+            If yn = vbYes Then
 
-                Dim lv As ListView.CheckedListViewItemCollection = lsvinbox.CheckedItems
-                For Each li In lv
+                For Each li In lsvinbox.CheckedItems
                     ' SubItems(0) is the empty text of the check box column, so SubItems(1) holds
                     ' the first field of the row. This delete relies on that field being autono.
                     no = li.SubItems(1).Text

@@ -1,31 +1,16 @@
 Public Class frmDailyStatement
     Dim str As String
     Dim filename As String
-    Dim pname As String
     Dim query As String
-    Dim expquery As String
     Dim AmntQuery As String
-    Dim files() As String
     Dim a(10) As String
-    Dim fls(50) As String
-    Dim mobile As String
-    Dim mes As String
-    Dim strdttime As String
-    Dim strdttime1 As String
     Dim ext As String
-    Dim f As System.IO.FileInfo
-    Dim sr As System.IO.StreamReader
     Dim i As Integer
     Dim j As Integer
     Dim k As Integer
-    Dim l As Integer
-    Dim count As Integer
-    Dim no As Integer
     Dim col As ColumnHeader
     Dim li As ListViewItem
     Dim li1 As ListViewItem
-    Dim first As Boolean
-    Dim flag As Boolean
     Dim proc As Process
     Private com As OleDb.OleDbCommand
     Private com1 As OleDb.OleDbCommand
@@ -63,7 +48,6 @@ Public Class frmDailyStatement
     End Sub
     Private Sub ReadFolder()
         Try
-            first = True
             Dim rowCount = 0
             lsvinbox.View = View.Details
             lsvinbox.Clear()
@@ -103,8 +87,6 @@ Public Class frmDailyStatement
     End Sub
     Private Sub ReadFolder1()
         Try
-            first = True
-            Dim rowCount = 0
             lsvtally.View = View.Details
             lsvtally.Clear()
             CreateColumn1("", 5)
@@ -128,7 +110,6 @@ Public Class frmDailyStatement
                     End If
                 Next
                 lsvtally.Items.Add(li1)
-                rowCount += 1
             Loop
             dr.Close()
         Catch ex As Exception
@@ -157,7 +138,6 @@ Public Class frmDailyStatement
         ElseIf Not IsDate(txtdtfrom.Text) Or Not IsDate(txtdtto.Text) Then
             MsgBox("Enter a valid Date.", MsgBoxStyle.OkOnly, "Enter Details")
         Else
-            flag = False
             query = "SELECT  Format (Date, 'Short Date') as [Date Wise], first(OpeningBalance) as OpenBalance,Sum ( Iif ([TransType]='Dr' and [Type]='Recharge' ,[Amnt],0)) as [Recharge (-)] ,sum (Iif ( [TransType]='Cr' and [Type]='Balance',[Amnt],0)) as [PayMent (+)] ,sum (Iif ([TransType]='Dr' and [Type]='Balance',[Amnt],0)) as [Payment(-)],sum (Iif ([TransType]='Cr' and [Type]='Revert',[Amnt],0)) as [Revert(+)],sum (Iif ([TransType]='Dr' and [Type]='Revert',[Amnt],0 )) as [Revert(-)], sum ( Iif ( [TransType]='Cr' and [Type]='Refund',[Amnt],0 )) as [Refund(+)],sum (Iif ([TransType]='Dr' and [Type]='Refund',[Amnt],0)) as [Refund(-)] ,last(ClosingBalance)as CloseBalance,first(OpeningBalance) - Sum ( Iif ([TransType]='Dr' and [Type]='Recharge' ,[Amnt],0)) + sum (Iif ( [TransType]='Cr' and [Type]='Balance',[Amnt],0)) - sum (Iif ([TransType]='Dr' and [Type]='Balance',[Amnt],0)) + sum (Iif ([TransType]='Cr' and [Type]='Revert',[Amnt],0)) - sum (Iif ([TransType]='Dr' and [Type]='Revert',[Amnt],0 ))  + sum ( Iif ( [TransType]='Cr' and [Type]='Refund',[Amnt],0 )) - sum (Iif ([TransType]='Dr' and [Type]='Refund',[Amnt],0)) as [Actual Closing] from dailystatement where Name='" & Replace(txtuname.Text, "'", "''") & "' and Date between #" & JetDate(CDate(Replace(txtdtfrom.Text, "#", ""))) & "# and  #" & JetDate(DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))) & "# group by Format (Date, 'Short Date')"
             query = query + " order by format(Date,'Short Date') desc"
             AmntQuery = "select sum([Recharge (-)]) as [Recharge M], sum([Payment (+)])  as [Payment P] , sum([Payment(-)]) as [Payment M],sum ([Revert(+)]) as [Revert P] ,sum([Revert(-)]) as [Revert M] , sum([Refund(+)]) as [Refund P],sum([Refund(-)]) as [Refund M] from (SELECT  Sum ( Iif ([TransType]='Dr' and [Type]='Recharge' ,[Amnt],0)) as [Recharge (-)] ,sum (Iif ( [TransType]='Cr' and [Type]='Balance',[Amnt],0)) as [PayMent (+)] ,sum (Iif ([TransType]='Dr' and [Type]='Balance',[Amnt],0)) as [Payment(-)],sum (Iif ([TransType]='Cr' and [Type]='Revert',[Amnt],0)) as [Revert(+)],sum (Iif ([TransType]='Dr' and [Type]='Revert',[Amnt],0 )) as [Revert(-)], sum ( Iif ( [TransType]='Cr' and [Type]='Refund',[Amnt],0 )) as [Refund(+)],sum (Iif ([TransType]='Dr' and [Type]='Refund',[Amnt],0)) as [Refund(-)] from dailystatement where Name='" & Replace(txtuname.Text, "'", "''") & "' and Date between #" & JetDate(CDate(Replace(txtdtfrom.Text, "#", ""))) & "# and  #" & JetDate(DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))) & "# group by Format (Date, 'Short Date'))"
@@ -262,7 +242,7 @@ Public Class frmDailyStatement
         Dim excelBefore As Integer() = ExcelIds()
         Dim objApp As New Microsoft.Office.Interop.Excel.Application
         Try
-            Dim workpath As String = Replace(Application.StartupPath, "\bin\debug", "", 1, -1, CompareMethod.Text)
+            Dim workpath As String
             If ext = "xlsx" Then
                 workpath = AppPath + "\Excel\DummyDailyStatement.xlsx"
             Else

@@ -1,30 +1,17 @@
 Public Class frmDailyUsageByUser
-    Dim str, filename, pname As String
+    Dim str, filename As String
     Dim query As String
-    Dim expquery As String
     Dim LiQueryTally As String
-    Dim files() As String
     ''' <summary>
     ''' This holds one row for text export. Indices 0 to 9 give ten slots, one per query column.
     ''' </summary>
     Dim a(9) As String
-    Dim fls(50) As String
-    Dim mobile As String
-    Dim mes As String
-    Dim strdttime As String
-    Dim strdttime1 As String
     Dim ext As String
-    Dim f As IO.FileInfo
-    Dim sr As IO.StreamReader
-    Dim i, j, k, l As Integer
-    Dim count As Integer
-    Dim no As Integer
+    Dim i, j, k As Integer
     Dim col As ColumnHeader
     Dim li As ListViewItem
     Dim LiTally As ListViewItem
 
-    Dim first As Boolean
-    Dim flag As Boolean
     Dim proc As System.Diagnostics.Process
     Dim com As OleDb.OleDbCommand
     Dim dr As OleDb.OleDbDataReader
@@ -60,8 +47,6 @@ Public Class frmDailyUsageByUser
 
     Private Sub ReadFolderLsvTally()
         Try
-            first = True
-            Dim total = 0
             lsvtally.View = View.Details
             lsvtally.Clear()
             ' The first column holds the item's own Text, which is never set. The data goes into
@@ -87,7 +72,6 @@ Public Class frmDailyUsageByUser
                     End If
                 Next
                 lsvtally.Items.Add(LiTally)
-                total += 1
             Loop
             dr.Close()
         Catch ex As Exception
@@ -98,7 +82,6 @@ Public Class frmDailyUsageByUser
 
     Private Sub ReadFolder()
         Try
-            first = True
             Dim total = 0
             lsvinbox.View = View.Details
             lsvinbox.Clear()
@@ -158,7 +141,6 @@ Public Class frmDailyUsageByUser
             MsgBox("Enter a valid Date.", , "Enter Details")
             Exit Sub
         Else
-            flag = False
             ' The '#' is stripped because the date is placed between # delimiters. JetDate rewrites
             ' it month first, as a # literal is read whatever the machine's date format.
             Dim dtfrom As String = JetDate(CDate(txtdtfrom.Text.Replace("#", "")))
@@ -286,13 +268,13 @@ Public Class frmDailyUsageByUser
         Dim excelBefore As Integer() = ExcelIds()
         Dim xlApp As New Microsoft.Office.Interop.Excel.Application
         Try
-            Dim dir As String = Replace(Application.StartupPath, "\bin\debug", "", 1, -1, CompareMethod.Text)
+            Dim path As String
             If ext = "xlsx" Then
-                dir = AppPath & "\Excel\DummyDailyUsageByUser.xlsx"
-            Else : dir = AppPath & "\Excel\DummyDailyUsageByUser.xls"
+                path = AppPath & "\Excel\DummyDailyUsageByUser.xlsx"
+            Else : path = AppPath & "\Excel\DummyDailyUsageByUser.xls"
             End If
 
-            Dim fi As New System.IO.FileInfo(dir)
+            Dim fi As New System.IO.FileInfo(path)
             ' The template overwrites any existing file at the chosen path before it is opened and
             ' filled.
             fi.CopyTo(filename, True)

@@ -9,21 +9,15 @@ Imports Microsoft.Office.Interop
 ''' with its own parameter list, since the export methods rerun query with queryParams.
 ''' </summary>
 Public Class frmDailyUsageDateWise
-    Dim str, filename, pname As String
-    Dim query, expquery As String
+    Dim str, filename As String
+    Dim query As String
     Dim LiQueryTally As String
-    Dim files(), a(9), fls(50) As String
-    Dim mobile, mes As String
-    Dim strdttime, strdttime1 As String
+    Dim a(9) As String
     Dim ext As String
-    Dim f As FileInfo
-    Dim sr As StreamReader
-    Dim i, j, k, l, count, no As Integer
+    Dim i, j, k As Integer
     Dim col As ColumnHeader
     Dim li As ListViewItem
     Dim LiTally As ListViewItem
-    Dim first, flag As Boolean
-    Dim proc As Process
     Dim com As OleDbCommand
     Dim dr As OleDbDataReader
     Dim queryParams As New List(Of Object)
@@ -71,8 +65,6 @@ Public Class frmDailyUsageDateWise
 
     Private Sub ReadFolderLsvTally()
         Try
-            first = True
-            Dim count = 0
             lsvtally.View = View.Details
             lsvtally.Clear()
 
@@ -103,7 +95,6 @@ Public Class frmDailyUsageDateWise
                     End If
                 Next
                 lsvtally.Items.Add(LiTally)
-                count += 1
             End While
 
             dr.Close()
@@ -116,9 +107,6 @@ Public Class frmDailyUsageDateWise
 
     Private Sub ReadFolder()
         Try
-            first = True
-            ' This local count hides the class field, so the record label only reflects rows read
-            ' in this call.
             Dim count = 0
             lsvinbox.View = View.Details
             lsvinbox.Clear()
@@ -178,7 +166,6 @@ Public Class frmDailyUsageDateWise
             MsgBox("Enter Date to Search.", , "Enter Details")
             Exit Sub
         End If
-        flag = False
         query = "SELECT channel, Format(CurTime,'Short Date') as [Date],Sum ( Iif ([Status]='Pending',Amount ,0)) as [Pending],Sum ( Iif ([Status]='InProcess',Amount ,0)) as [InProcess],Sum ( Iif ([Status]='Timeout',Amount ,0)) as [Timeout],Sum ( Iif ([Status]='Success',Amount ,0)) as [Success],Sum ( Iif ([Status]='Failed',Amount ,0)) as [Failed] from rechargetable where CurTime between ? and  ? "
         LiQueryTally = "select sum([Pending]),sum([InProcess]),sum([Timeout]),sum([Success]),sum([Failed]) from (SELECT channel,Sum ( Iif ([Status]='Pending',Amount ,0)) as [Pending],Sum ( Iif ([Status]='InProcess',Amount ,0)) as [InProcess],Sum ( Iif ([Status]='Timeout',Amount ,0)) as [Timeout],Sum ( Iif ([Status]='Success',Amount ,0)) as [Success],Sum ( Iif ([Status]='Failed',Amount ,0)) as [Failed] from rechargetable where CurTime between ? and  ? "
         ' Between includes both ends, so the upper bound is midnight after the "to" day. For
@@ -288,13 +275,13 @@ Public Class frmDailyUsageDateWise
         Dim excelBefore As Integer() = ExcelIds()
         Dim oExcel As New Excel.Application
         Try
-            Dim str As String = Replace(Application.StartupPath, "\bin\debug", "")
+            Dim path As String
             If ext = "xlsx" Then
-                str = AppPath & "\Excel\DummyDailyUsageDateWise.xlsx"
+                path = AppPath & "\Excel\DummyDailyUsageDateWise.xlsx"
             Else
-                str = AppPath & "\Excel\DummyDailyUsageDateWise.xls"
+                path = AppPath & "\Excel\DummyDailyUsageDateWise.xls"
             End If
-            Dim f = New FileInfo(str)
+            Dim f = New FileInfo(path)
             ' The template is copied over the chosen file, replacing any existing one, before it
             ' is opened and filled.
             f.CopyTo(filename, True)
@@ -323,14 +310,14 @@ Public Class frmDailyUsageDateWise
                 obook = Nothing
                 oExcel = Nothing
                 MsgBox("Export Completed")
-                Dim processName As Process() = ExcelStartedSince(excelBefore)
-                For Each proc As Process In processName
+                Dim procs As Process() = ExcelStartedSince(excelBefore)
+                For Each proc As Process In procs
                     proc.Kill()
                 Next
             Else
                 MsgBox("No Data To Export")
-                Dim processName As Process() = ExcelStartedSince(excelBefore)
-                For Each proc As Process In processName
+                Dim procs As Process() = ExcelStartedSince(excelBefore)
+                For Each proc As Process In procs
                     proc.Kill()
                 Next
             End If

@@ -2,15 +2,13 @@ Imports System.Data.OleDb
 Imports System.IO
 Imports dao
 Public Class frmSimTally
-    Dim str As String, filename As String, pname As String
-    Dim query As String, expquery As String
-    Dim files() As String, a(9) As String, fls(50) As String
-    Dim mobile As String, mes As String, strdttime As String, strdttime1 As String, ext As String
-    Dim f As FileInfo, sr As StreamReader
-    Dim i As Integer, j As Integer, k As Integer, l As Integer, count As Integer, no As Integer
+    Dim str As String, filename As String
+    Dim query As String
+    Dim a(9) As String
+    Dim ext As String
+    Dim i As Integer, j As Integer, k As Integer
     Dim col As ColumnHeader
     Dim li As ListViewItem
-    Dim first As Boolean, flag As Boolean
     Dim proc As Process
 
     Private Sub frmSimTally_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -35,8 +33,6 @@ Public Class frmSimTally
     Private Sub ReadFolder()
         Try
             Dim cmd As OleDbCommand
-            first = True
-            ' This local count is the one shown in lblRecords, not the class field.
             Dim count = 0
             lsvinbox.View = View.Details
             ' Clear removes the columns as well as the rows, so the columns are rebuilt on every
@@ -69,7 +65,6 @@ Public Class frmSimTally
                     ' The item's own text fills the blank first column, so field i lands in
                     ' SubItems(i + 1). Field 6 (Net Amount) is therefore SubItems(7).
                     If i = 6 And Not IsDBNull(reader(i)) Then
-                        Dim netamnt As String = CStr(reader.Item(i))
                         ' Positive net is blue, negative is red and zero is black; a null net stays blank.
                         If reader(i) > 0 Then
                             ' Subitem colours are ignored unless this is False.
@@ -118,7 +113,6 @@ Public Class frmSimTally
             MsgBox("Enter a valid Date.", , "Enter Details")
             Exit Sub
         Else
-            flag = False
             ' Between compares full timestamps, so the end date is pushed one day forward to take
             ' in the whole last day. For example, To 18/06 becomes 19/06, so a row at 18/06 15:30
             ' is included.
@@ -212,7 +206,6 @@ Public Class frmSimTally
         Dim xlapp As New Microsoft.Office.Interop.Excel.Application
         Try
             Dim DirPath As String 'This Variable is For Storing the Path
-            DirPath = Replace(Application.StartupPath, "\bin\debug", "", , , CompareMethod.Text)
             If ext = "xlsx" Then
                 DirPath = AppPath & "\Excel\DummySimTally.xlsx"
             Else
@@ -220,10 +213,10 @@ Public Class frmSimTally
             End If
 
 
-            Dim FSO As New System.IO.FileInfo(DirPath)
+            Dim fi As New System.IO.FileInfo(DirPath)
             ' The template overwrites any file already at the chosen name before the workbook is
             ' opened.
-            FSO.CopyTo(filename, True)
+            fi.CopyTo(filename, True)
 
             Dim xlbook As Microsoft.Office.Interop.Excel.Workbook
             Dim xlsheet As Microsoft.Office.Interop.Excel.Worksheet

@@ -10,30 +10,14 @@ Imports Microsoft.Office.Interop
 Public Class frmStatement
     Dim str As String
     Dim filename As String
-    Dim pname As String
     Dim query As String
-    Dim expquery As String
-    Dim AmntQuery As String
-    Dim files() As String
     Dim a(9) As String
-    Dim fls(50) As String
-    Dim mobile As String
-    Dim mes As String
-    Dim strdttime As String
-    Dim strdttime1 As String
     Dim ext As String
-    Dim f As FileInfo
-    Dim sr As StreamReader
     Dim i As Integer
     Dim j As Integer
     Dim k As Integer
-    Dim l As Integer
-    Dim count As Integer
-    Dim no As Integer
     Dim col As ColumnHeader
     Dim li As ListViewItem
-    Dim first As Boolean
-    Dim flag As Boolean
     Dim proc As Process
     Dim com As OleDbCommand
     Dim com1 As OleDbCommand
@@ -47,7 +31,7 @@ Public Class frmStatement
             query = "SELECT   CreatedDate as [Date] ,Remark,PaymentType as PaymentBY,'-' as Debit,Amount as Credit ,CurrentBalance as Balance ,CreditType as Type ,DebitFromUser as Against,RechargeId from CreditDetail where UserName='" & Replace(sqlWelmevia, "'", "''") & "' and CreatedDate between #" & JetDate(DateAdd(DateInterval.Day, 1, Date.Now)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, -30, Date.Now)) & "# UNION SELECT   CreatedDate as [Date] ,Remark,PaymentType as PaymentBY,Amount as Debit ,'-' as Credit,CurrentBalance as Balance ,DebitType as Type ,CreditToUser as Against,RechargeId from DebitDetail where UserName='" & Replace(sqlWelmevia, "'", "''") & "' and CreatedDate between #" & JetDate(DateAdd(DateInterval.Day, 1, Date.Now)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, -30, Date.Now)) & "# "
 
             ' The ordering applies to the whole union, not just the DebitDetail part.
-            query = query & "" & " order by [Date] desc"
+            query = query & " order by [Date] desc"
             ReadFolder()
             ' Cleared so this request is only used for the load that asked for it.
             sqlWelmevia = ""
@@ -69,7 +53,6 @@ Public Class frmStatement
     ''' </summary>
     Private Sub ReadFolder()
         Try
-            first = True
             Dim c = 0
             lsvinbox.View = View.Details
             lsvinbox.Clear()
@@ -118,14 +101,12 @@ Public Class frmStatement
         ElseIf Not IsDate(txtdtfrom.Text) Or Not IsDate(txtdtto.Text) Then
             MsgBox("Enter a valid Date.", MsgBoxStyle.OkOnly, "Enter Details")
         Else
-            flag = False
-
             ' The upper bound is the To date plus one day, so rows later on the To date are
             ' included, e.g. To 05/06 becomes #06/06#. BETWEEN is inclusive, so a row at exactly
             ' midnight of the next day also matches.
             query = "SELECT   CreatedDate as [Date] ,Remark,PaymentType as PaymentBY,'-' as Debit,Amount as Credit ,CurrentBalance as Balance ,CreditType as Type ,DebitFromUser as Against,RechargeId from CreditDetail where UserName='" & Replace(txtuname.Text, "'", "''") & "' and  CreatedDate between #" & JetDate(CDate(txtdtfrom.Text)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))) & "#    UNION SELECT   CreatedDate as [Date] ,Remark,PaymentType as PaymentBY,Amount as Debit ,'-' as Credit,CurrentBalance as Balance ,DebitType as Type ,CreditToUser as Against,RechargeId from DebitDetail where UserName='" & Replace(txtuname.Text, "'", "''") & "' and CreatedDate between #" & JetDate(CDate(txtdtfrom.Text)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, 1, CDate(txtdtto.Text))) & "# "
 
-            query = query & "" & " order by [Date] desc"
+            query = query & " order by [Date] desc"
 
             ' UNION ALL keeps two identical amounts, so both are counted in the totals. Each side
             ' fills the other column with '0'. With no matching rows the sums come back null and
@@ -269,7 +250,7 @@ Public Class frmStatement
         Dim sheet As Excel.Worksheet
 
         Try
-            Dim path As String = Replace(Application.StartupPath, "\bin\debug", "", , , CompareMethod.Text)
+            Dim path As String
             If ext = "xlsx" Then
                 path = AppPath & "\Excel\DummyStatement.xlsx"
             Else
