@@ -3,23 +3,13 @@ Imports agsXMPP
 Imports System.Runtime.InteropServices
 
 Public Class frmCrossCreditCheck
-    Dim str, filename, pname, query, Amntquery, ext, files(), fls(50), chnl, mes, strdttime, strdttime1, ans As String
-    Dim f As System.IO.FileInfo
-    Dim sr As System.IO.StreamReader
+    Dim query As String
     Dim i As Integer
-    Dim j As Integer
-    Dim k As Integer
-    Dim l As Integer
-    Dim count, no, sum As Integer
+    Dim no As Integer
     Dim col As ColumnHeader
     Dim li As ListViewItem
-    Dim first As Boolean
-    Dim flag As Boolean
-    Dim operation As Object
-    Dim GetAns() As String
     Dim com, com1 As System.Data.OleDb.OleDbCommand
     Dim dr, dr1 As System.Data.OleDb.OleDbDataReader
-    Dim dtFromText As String
     Dim dtFromDate, dtToDate As Date
 
 
@@ -41,10 +31,8 @@ Public Class frmCrossCreditCheck
 
     Private Sub ReadFolder()
 
-        Dim z, y, tmp As Object
-        z = 0 : y = 0 : tmp = 0
+        Dim cnt = 0
         Try
-            first = True
             Me.lsvinbox.View = View.Details
             Me.lsvinbox.Clear()
 
@@ -87,7 +75,7 @@ Public Class frmCrossCreditCheck
                 li = New ListViewItem
                 li.Checked = False
                 ' This counts the rows for the record label.
-                tmp += 1
+                cnt += 1
                 i = 0
                 ' DBNull.ToString gives an empty string, and VB compares Nothing as equal to "",
                 ' so empty and null fields both show a single space.
@@ -234,7 +222,7 @@ Public Class frmCrossCreditCheck
                 Me.lsvinbox.Items.Add(li)
 
             End While
-            lblRecords.Text = tmp & " Record(s)"
+            lblRecords.Text = cnt & " Record(s)"
             dr.Close()
         Catch ex As Exception
             MsgBox(ex.Message & vbNewLine & ex.StackTrace, , "Error")
@@ -275,19 +263,18 @@ Public Class frmCrossCreditCheck
                 ' An exception on any item ends the loop. Items credited before it stay credited.
                 For Each li In Me.lsvinbox.CheckedItems
                     Dim amount As Integer
-                    Dim acntype, trnstype, sno As String
+                    Dim service, username, mobile As String
                     no = li.SubItems.Item(1).Text
-                    chnl = li.SubItems.Item(6).Text
                     ' The text is converted implicitly to Integer. A fractional amount is rounded,
                     ' and non-numeric text throws.
                     amount = li.SubItems.Item(5).Text
-                    trnstype = li.SubItems.Item(19).Text
-                    sno = li.SubItems.Item(2).Text
-                    acntype = li.SubItems.Item(3).Text
+                    username = li.SubItems.Item(19).Text
+                    mobile = li.SubItems.Item(2).Text
+                    service = li.SubItems.Item(3).Text
                     ObjFunction = New frmFunction
                     ' The description is mobile, service and amount joined by "*", e.g. a service
                     ' "X" and amount 50 give "<mobile>*X*50".
-                    ObjFunction.CreditDebitWithBalance("Cr", trnstype, "Recharge", "", amount, sno & "*" & acntype & "*" & amount, no)
+                    ObjFunction.CreditDebitWithBalance("Cr", username, "Recharge", "", amount, mobile & "*" & service & "*" & amount, no)
                 Next
                 MsgBox("Completed")
                 ' The list and the total are rebuilt with the same date range after crediting.
@@ -336,7 +323,6 @@ Public Class frmCrossCreditCheck
         DateTimePicker2.Value = Now
     End Sub
     Sub checkrecords()
-        dtFromText = txtdtfrom.Text
         ' The "to" date is bound as it is: the queries compare it, inclusively, with a date that has
         ' no time part.
         dtToDate = CDate(txtdtto.Text)

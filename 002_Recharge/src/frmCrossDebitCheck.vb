@@ -1,19 +1,9 @@
 Public Class frmCrossDebitCheck
-    Dim str As String
-    Dim filename, pname, query, expquery, ext As String
-    Dim files() As String
-    Dim fls(50), chnl, mes As String
-    Dim strdttime As String
-    Dim strdttime1 As String
+    Dim query As String
     Dim ans As String
-    Dim f As System.IO.FileInfo
-    Dim sr As System.IO.StreamReader
-    Dim i, j, k, l, count, no, sum As Integer
+    Dim i, no As Integer
     Dim col As ColumnHeader
     Dim li As ListViewItem
-    Dim first, flag As Boolean
-    Dim operation As Object
-    Dim GetAns() As String
     Dim com, com1 As OleDb.OleDbCommand
     Dim dr, dr1 As OleDb.OleDbDataReader
 
@@ -35,9 +25,8 @@ Public Class frmCrossDebitCheck
     End Sub
 
     Private Sub ReadFolder()
-        Dim cnt = 0, no = 0, sum = 0
+        Dim cnt = 0
         Try
-            first = True
             With lsvinbox
                 .View = View.Details
                 ' Clear removes the columns as well as the items, so the columns are rebuilt on
@@ -269,16 +258,15 @@ Public Class frmCrossDebitCheck
                     ' Mobile, 3 Service, 5 Amount, 6 Channel and 19 Username. Reordering either
                     ' side shifts these fields.
                     no = li.SubItems.Item(1).Text
-                    chnl = li.SubItems.Item(6).Text
                     Dim amnt As Integer
                     ' The Amount text is converted to Integer. Text that is not numeric throws,
                     ' which ends the loop with the earlier checked items already posted.
                     amnt = li.SubItems.Item(5).Text
-                    Dim servicename As String = li.SubItems.Item(19).Text
-                    Dim user As String = li.SubItems.Item(2).Text
-                    Dim agent As String = li.SubItems.Item(3).Text
+                    Dim username As String = li.SubItems.Item(19).Text
+                    Dim mobile As String = li.SubItems.Item(2).Text
+                    Dim service As String = li.SubItems.Item(3).Text
                     ObjFunction = New frmFunction
-                    ObjFunction.CreditDebitWithBalance("Dr", servicename, "Refund", "", amnt, user & "*" & amnt & "*" & agent, no)
+                    ObjFunction.CreditDebitWithBalance("Dr", username, "Refund", "", amnt, mobile & "*" & amnt & "*" & service, no)
                 Next
                 MsgBox("Complete")
                 ' Reloading after posting refreshes both the total and the list.
