@@ -10,13 +10,9 @@ Public Class frmCouponEntry
     Dim pos As Integer
     Dim GetCAutono As Integer
     Dim context As String
-    Dim s As String
     Dim str As String
 
     Dim stype As String
-    Dim dtype As String
-    Dim strsub As String
-    Dim ext As String
     Dim com As OleDbCommand
     Dim dr As OleDbDataReader
     Dim excelBefore As Integer()
@@ -267,10 +263,10 @@ Public Class frmCouponEntry
         Try
             ' This ends the Excel processes started since the import began, its own instance, not
             ' workbooks the user opened. Any error is ignored.
-            Dim AllProcesses As System.Diagnostics.Process() = ExcelStartedSince(excelBefore)
-            Dim scrap As System.Diagnostics.Process
-            For Each scrap In AllProcesses
-                scrap.Kill()
+            Dim started As System.Diagnostics.Process() = ExcelStartedSince(excelBefore)
+            Dim proc As System.Diagnostics.Process
+            For Each proc In started
+                proc.Kill()
             Next
         Catch ex As Exception
         End Try

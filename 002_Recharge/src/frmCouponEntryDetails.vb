@@ -1,38 +1,12 @@
 Imports System.Data.OleDb
 Public Class frmCouponEntryDetails
-    Dim str As String
-    Dim filename As String
-    Dim pname As String
     Dim query As String
     Dim expquery As String
-    Dim ext As String
-    Dim ClientID As String
-    Dim files As String()
-    Dim fls(50) As String
-    Dim chnl As String
-    Dim mes As String
-    Dim strdttime As String
-    Dim strdttime1 As String
-    Dim f As System.IO.FileInfo
-    Dim sr As System.IO.StreamReader
     Dim i As Integer
-    Dim j As Integer
-    Dim k As Integer
-    Dim l As Integer
-    Dim count As Integer
     Dim no As Integer
-    Dim sum As Integer
     Dim col As ColumnHeader
     Dim li As ListViewItem
-    Dim first As Boolean
     Dim flag As Boolean
-    Dim operation As Object
-    Dim ChannelBal As String
-    Dim SimBal As String
-    Dim BalanceDiff As String
-    Dim ans As String
-    Dim GetAns() As String
-    Dim RepDelete As Boolean
     Dim com As OleDbCommand
     Dim dr As OleDbDataReader
 
@@ -53,11 +27,8 @@ Public Class frmCouponEntryDetails
     End Sub
 
     Private Sub ReadFolder()
-        Dim co As Object = 0
-        Dim sr As Object = 0
         Dim j As Object = 0
         Try
-            first = True
             lsvinbox.View = View.Details
             lsvinbox.Clear()
             Call CreateColumn("", 50)
@@ -178,7 +149,6 @@ Public Class frmCouponEntryDetails
     Private Sub lsvinbox_ItemChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles lsvinbox.ItemChecked
         Dim str As String
         Dim i As Integer
-        Dim i1 As Integer
         If lsvinbox.Items(e.Item.Index).Checked = True Then
             lsvinbox.Items(e.Item.Index).BackColor = Color.Navy
             lsvinbox.Items(e.Item.Index).ForeColor = Color.AntiqueWhite
@@ -207,9 +177,7 @@ Public Class frmCouponEntryDetails
             Dim ans As String
             ans = MessageBox.Show("Really  want to Delete Checked Records?", "Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             If ans = vbYes Then
-                Dim curClntShow As ListView.CheckedListViewItemCollection
-                curClntShow = lsvinbox.CheckedItems
-                For Each li In curClntShow
+                For Each li In lsvinbox.CheckedItems
                     no = li.SubItems(1).Text
                     com = New OleDb.OleDbCommand("delete from CouponEntry where autono=" & no, con)
                     com.ExecuteNonQuery()
@@ -348,11 +316,8 @@ Public Class frmCouponEntryDetails
     Private Sub operationUsed()
 
         Try
-            Dim curClntShow As ListView.CheckedListViewItemCollection
-            curClntShow = lsvinbox.CheckedItems
-            For Each li In curClntShow
+            For Each li In lsvinbox.CheckedItems
                 no = li.SubItems(1).Text
-                chnl = li.SubItems(6).Text
                 com = New OleDb.OleDbCommand("update  CouponEntry  set status='Used' where autono=" & no, con)
                 com.ExecuteNonQuery()
             Next
@@ -379,9 +344,7 @@ Public Class frmCouponEntryDetails
     Private Sub operationUnUsed()
 
         Try
-            Dim curClntShow As ListView.CheckedListViewItemCollection
-            curClntShow = lsvinbox.CheckedItems
-            For Each li In curClntShow
+            For Each li In lsvinbox.CheckedItems
                 no = li.SubItems(1).Text
                 com = New OleDb.OleDbCommand("update  CouponEntry  set status='UnUsed',CdateTime=NULL,RechargeID='0',CouponRemark='-',Remark='-' where autono=" & no, con)
                 com.ExecuteNonQuery()
@@ -408,9 +371,7 @@ Public Class frmCouponEntryDetails
     Private Sub operationSuspense()
 
         Try
-            Dim curClntShow As ListView.CheckedListViewItemCollection
-            curClntShow = lsvinbox.CheckedItems
-            For Each li In curClntShow
+            For Each li In lsvinbox.CheckedItems
                 no = li.SubItems(1).Text
                 com = New OleDb.OleDbCommand("update  CouponEntry  set status='Suspense' where autono=" & no, con)
                 com.ExecuteNonQuery()
