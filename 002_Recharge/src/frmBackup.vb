@@ -6,9 +6,7 @@ Imports System.Data.OleDb
 ''' backup folder lives in table backup; the other three values live in GlobalSettings.
 ''' </summary>
 Public Class frmBackup
-    Dim f As FileInfo
-    Dim backuppath, restorepath As String
-    Dim BackupCom As New OleDbCommand
+    Dim BackupCom As OleDbCommand
     Dim BackupDr As OleDbDataReader
 
     Private Sub frmBackup_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -16,18 +14,16 @@ Public Class frmBackup
         BackupDr = BackupCom.ExecuteReader
 
         If BackupDr.Read Then
-            Dim d As String = ""
-            d = BackupDr.Item("Path")
-            txtsfile1.Text = d
+            txtsfile1.Text = BackupDr.Item("Path")
         Else
             txtsfile1.Text = ""
         End If
         ' The reader is closed before any other command runs on con.
         BackupDr.Close()
 
-        Dim KeyCsvPath = New Object()
-        Dim KeyUserInfoTime = New Object()
-        Dim KeyUserInfoTimerActive = New Object()
+        Dim KeyCsvPath As Object
+        Dim KeyUserInfoTime As Object
+        Dim KeyUserInfoTimerActive As Object
 
         ' A missing key leaves its control blank.
         If CheckGlobalSetting.ContainsKey("CsvPath") Then
@@ -44,9 +40,8 @@ Public Class frmBackup
 
         If CheckGlobalSetting.ContainsKey("UserInfoTimerActive") Then
             KeyUserInfoTimerActive = CheckGlobalSetting("UserInfoTimerActive")
-            Dim tempAction As String = KeyUserInfoTimerActive.Vall.ToString()
             ' Only the exact text "True", as written by btnCsv_Click, checks the box.
-            If tempAction = "True" Then
+            If KeyUserInfoTimerActive.Vall.ToString() = "True" Then
                 checkActive.Checked = True
             Else
                 checkActive.Checked = False

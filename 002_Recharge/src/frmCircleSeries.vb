@@ -33,7 +33,6 @@ Public Class frmCircleSeries
     Private Sub ShowGrid()
         Try
             Dim dt As New DataTable
-            Dim dt1 As New DataTable
             da = New OleDb.OleDbDataAdapter("select * from Mobilecircle order by circle", con)
             da.Fill(dt)
             lblcount.Text = dt.Rows.Count & " Records"
