@@ -76,7 +76,7 @@ Module MainModule
     Public inbox_channel_no As String
     Public recharge_info_channel_no As String
     Public recharge_info_service As String
-    Public sqlWelmevia As String
+    Public StatementUserName As String
     Public JarPath As String
     Public InternetUrlFromSetting As String
     Public ObjPortSetting As frmPortSetting

@@ -2,7 +2,7 @@
 ''' A single key and value pair, both kept as plain text.
 ''' </summary>
 Public Class DictCommonSettings
-    Public KeyNamee As String
-    Public Vall As String
+    Public KeyName As String
+    Public Value As String
 
 End Class

@@ -30,18 +30,18 @@ Public Class frmBackup
             KeyCsvPath = CheckGlobalSetting("CsvPath")
             ' btnCsv_Click stores the folder with its backslashes doubled; it is shown as typed, so
             ' saving it again stores the same text.
-            txtCsv.Text = KeyCsvPath.Vall.ToString().Replace("\\", "\")
+            txtCsv.Text = KeyCsvPath.Value.ToString().Replace("\\", "\")
         End If
 
         If CheckGlobalSetting.ContainsKey("UserInfoTime") Then
             KeyUserInfoTime = CheckGlobalSetting("UserInfoTime")
-            txtCsvMinute.Text = KeyUserInfoTime.Vall.ToString()
+            txtCsvMinute.Text = KeyUserInfoTime.Value.ToString()
         End If
 
         If CheckGlobalSetting.ContainsKey("UserInfoTimerActive") Then
             KeyUserInfoTimerActive = CheckGlobalSetting("UserInfoTimerActive")
             ' Only the exact text "True", as written by btnCsv_Click, checks the box.
-            If KeyUserInfoTimerActive.Vall.ToString() = "True" Then
+            If KeyUserInfoTimerActive.Value.ToString() = "True" Then
                 checkActive.Checked = True
             Else
                 checkActive.Checked = False

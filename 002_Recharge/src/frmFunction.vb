@@ -165,7 +165,7 @@ Public Class frmFunction
         Dim cmd As New OleDbCommand("select KeyName, Val from GlobalSettings", con)
         Dim dr As OleDbDataReader = cmd.ExecuteReader()
         While dr.Read()
-            dict(dr("KeyName").ToString) = New DictCommonSettings With {.KeyNamee = dr("KeyName").ToString, .Vall = dr("Val").ToString}
+            dict(dr("KeyName").ToString) = New DictCommonSettings With {.KeyName = dr("KeyName").ToString, .Value = dr("Val").ToString}
         End While
         dr.Close()
         CheckGlobalSetting = dict
@@ -180,7 +180,7 @@ Public Class frmFunction
         cmd.Parameters.AddWithValue("?", key)
         Dim dr As OleDbDataReader = cmd.ExecuteReader()
         If dr.Read() Then
-            CheckGlobalSetting(key) = New DictCommonSettings With {.KeyNamee = key, .Vall = dr("Val").ToString}
+            CheckGlobalSetting(key) = New DictCommonSettings With {.KeyName = key, .Value = dr("Val").ToString}
         Else
             CheckGlobalSetting.Remove(key)
         End If

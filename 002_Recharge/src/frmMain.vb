@@ -33,8 +33,8 @@ Public Class frmMain
         End While
         dr.Close()
 
-        If CheckGlobalSetting.ContainsKey("UserInfoTimerActive") AndAlso CheckGlobalSetting("UserInfoTimerActive").Vall = "True" Then
-            CsvTimer.Interval = CInt(CheckGlobalSetting("UserInfoTime").Vall) * 60000
+        If CheckGlobalSetting.ContainsKey("UserInfoTimerActive") AndAlso CheckGlobalSetting("UserInfoTimerActive").Value = "True" Then
+            CsvTimer.Interval = CInt(CheckGlobalSetting("UserInfoTime").Value) * 60000
             CsvTimer.Enabled = True
         End If
 
@@ -51,7 +51,7 @@ Public Class frmMain
     ''' </summary>
     Private Sub CsvTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles CsvTimer.Tick
         Try
-            Dim sw As New StreamWriter(CStr(CheckGlobalSetting("CsvPath").Vall) & "UserInfo" & Format(Now, "ddMMyyyyHHmmss") & ".csv")
+            Dim sw As New StreamWriter(CStr(CheckGlobalSetting("CsvPath").Value) & "UserInfo" & Format(Now, "ddMMyyyyHHmmss") & ".csv")
             com = New OleDbCommand("select * from UserInfo", con)
             dr = com.ExecuteReader
             Dim fields(dr.FieldCount - 1) As String

@@ -25,16 +25,16 @@ Public Class frmStatement
     Dim dr1 As OleDbDataReader
     Private Sub frmStatement_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        If sqlWelmevia <> "" Then
+        If StatementUserName <> "" Then
             ' Quotes in the name are doubled to fit the SQL string literal, and dates go inside #
             ' delimiters. UNION drops rows that match in all nine columns.
-            query = "SELECT   CreatedDate as [Date] ,Remark,PaymentType as PaymentBY,'-' as Debit,Amount as Credit ,CurrentBalance as Balance ,CreditType as Type ,DebitFromUser as Against,RechargeId from CreditDetail where UserName='" & Replace(sqlWelmevia, "'", "''") & "' and CreatedDate between #" & JetDate(DateAdd(DateInterval.Day, 1, Date.Now)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, -30, Date.Now)) & "# UNION SELECT   CreatedDate as [Date] ,Remark,PaymentType as PaymentBY,Amount as Debit ,'-' as Credit,CurrentBalance as Balance ,DebitType as Type ,CreditToUser as Against,RechargeId from DebitDetail where UserName='" & Replace(sqlWelmevia, "'", "''") & "' and CreatedDate between #" & JetDate(DateAdd(DateInterval.Day, 1, Date.Now)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, -30, Date.Now)) & "# "
+            query = "SELECT   CreatedDate as [Date] ,Remark,PaymentType as PaymentBY,'-' as Debit,Amount as Credit ,CurrentBalance as Balance ,CreditType as Type ,DebitFromUser as Against,RechargeId from CreditDetail where UserName='" & Replace(StatementUserName, "'", "''") & "' and CreatedDate between #" & JetDate(DateAdd(DateInterval.Day, 1, Date.Now)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, -30, Date.Now)) & "# UNION SELECT   CreatedDate as [Date] ,Remark,PaymentType as PaymentBY,Amount as Debit ,'-' as Credit,CurrentBalance as Balance ,DebitType as Type ,CreditToUser as Against,RechargeId from DebitDetail where UserName='" & Replace(StatementUserName, "'", "''") & "' and CreatedDate between #" & JetDate(DateAdd(DateInterval.Day, 1, Date.Now)) & "# and  #" & JetDate(DateAdd(DateInterval.Day, -30, Date.Now)) & "# "
 
             ' The ordering applies to the whole union, not just the DebitDetail part.
             query = query & " order by [Date] desc"
             ReadFolder()
             ' Cleared so this request is only used for the load that asked for it.
-            sqlWelmevia = ""
+            StatementUserName = ""
         End If
 
         Panel1.Hide()

@@ -24,7 +24,7 @@ Public Class BackupTests
         Click(b, "btnCsv_Click")
         Assert.Equal("Record Saved | Record Saved", Answered())
         Assert.Equal({"/backups/"}, Fields("select * from backup"))
-        Assert.Equal({dir & "/", "2", "True"}, {"CsvPath", "UserInfoTime", "UserInfoTimerActive"}.Select(Function(k) CType(CheckGlobalSetting(k), DictCommonSettings).Vall))
+        Assert.Equal({dir & "/", "2", "True"}, {"CsvPath", "UserInfoTime", "UserInfoTimerActive"}.Select(Function(k) CType(CheckGlobalSetting(k), DictCommonSettings).Value))
         Assert.True(MainForm.CsvTimer.Enabled)
         Assert.Equal(120000, MainForm.CsvTimer.Interval)
         ' An interval that is not a number is refused before anything is saved.

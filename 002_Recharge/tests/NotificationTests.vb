@@ -21,7 +21,7 @@ Public Class NotificationTests
         Assert.Equal("http://a/fail", f.txApi1.Text)
         f.rdbSms.Checked = True
         Assert.Equal("Sms", Rows("select Val from GlobalSettings where KeyName='NotifyVia'")(0)(0))
-        Assert.Equal("Sms", CheckGlobalSetting("NotifyVia").Vall)
+        Assert.Equal("Sms", CheckGlobalSetting("NotifyVia").Value)
         Assert.Equal({"http://gw/send?to=<mobileno>", "National", "5", "2", "OK"}, {f.txturl.Text, Ctl(f, "cmbmobformat").Text, Ctl(f, "txtrequest").Text, Ctl(f, "txtthreadcount").Text, Ctl(f, "txtresponse").Text})
         f.Close()
         Assert.Equal("", Answered())
@@ -35,7 +35,7 @@ Public Class NotificationTests
         f.txApi2.Text = "http://api/ok?m=<mob>"
         Click(f, "btnUpdate_Click_1")
         Assert.Equal({"http://api/fail?m=<mob>", "http://api/ok?m=<mob>"}, Rows("select Val from GlobalSettings where KeyName in ('API1','API2') order by KeyName").Select(Function(r) CStr(r(0))))
-        Assert.Equal("http://api/ok?m=<mob>", CheckGlobalSetting("API2").Vall)
+        Assert.Equal("http://api/ok?m=<mob>", CheckGlobalSetting("API2").Value)
         f.txturl.Text = "http://gw2/send"
         Ctl(f, "cmbmobformat").Text = "International"
         Ctl(f, "txtrequest").Text = "10"

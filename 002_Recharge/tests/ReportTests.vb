@@ -142,10 +142,10 @@ Public Class ReportTests
         Exec("insert into UserInfo (UName, Balance) values ('st_open', 500)")
         Call New frmFunction().CreditDebitWithBalance("Cr", "st_open", "Recharge", "", 20, "x", 1)
         Exec("insert into CreditDetail values (?, 'old', '', 5, 0, 'Balance', '', 0, 'st_open')", Today.AddDays(-40))
-        sqlWelmevia = "st_open"
+        StatementUserName = "st_open"
         Main().mnuStatement.PerformClick()
         Assert.Equal("20", ListRows(ObjStatement.lsvinbox).Single()(3))
-        Assert.Equal("", sqlWelmevia)
+        Assert.Equal("", StatementUserName)
         ObjStatement.Close()
     End Sub
 
