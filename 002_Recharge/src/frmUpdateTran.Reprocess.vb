@@ -21,12 +21,12 @@ Partial Public Class frmUpdateTran
 
     Private Sub btnReProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReProcess.Click
         Try
-            Dim test As String
-            test = MessageBox.Show("Do you really want to do ReProcess(s)?", "ReProcess", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+            Dim answer As String
+            answer = MessageBox.Show("Do you really want to do ReProcess(s)?", "ReProcess", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
             ' MessageBox.Show returns a DialogResult, which is stored as its numeric text;
             ' DialogResult.Yes and vbYes are both 6, so this comparison holds for Yes.
-            If test = vbYes Then
+            If answer = vbYes Then
                 operationReprocess()
             End If
         Catch ex As Exception
@@ -149,10 +149,10 @@ Partial Public Class frmUpdateTran
 
     Private Sub btnInpToTimeout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInpToTimeout.Click
         Try
-            Dim test As String
-            test = MessageBox.Show("Do you really want to change status to TimeOut(s)?", "Timeout", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+            Dim answer As String
+            answer = MessageBox.Show("Do you really want to change status to TimeOut(s)?", "Timeout", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
-            If test = vbYes Then
+            If answer = vbYes Then
                 OperationInprocessToTimeout()
             End If
 
@@ -244,10 +244,10 @@ Partial Public Class frmUpdateTran
 
     Private Sub btnResendFail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResendFail.Click
         Try
-            Dim test As String
-            test = MessageBox.Show("Do you really want to do ReProcess(s)?", "ReProcess", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+            Dim answer As String
+            answer = MessageBox.Show("Do you really want to do ReProcess(s)?", "ReProcess", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
-            If test = vbYes Then
+            If answer = vbYes Then
                 operationReprocessFail()
             End If
         Catch ex As Exception
@@ -297,16 +297,16 @@ Partial Public Class frmUpdateTran
 
     Private Sub btnStoFwithNotify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStoFwithNotify.Click
         Try
-            Dim test As String
-            test = MessageBox.Show("Do you really want to change status to Fail(ed)?", "Success", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+            Dim answer As String
+            answer = MessageBox.Show("Do you really want to change status to Fail(ed)?", "Success", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
-            If test = vbYes Then
+            If answer = vbYes Then
                 operationS2FWithNotify()
             End If
 
 
         Catch ex As Exception
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -356,7 +356,7 @@ Partial Public Class frmUpdateTran
             ReadFolder()
             chkall.Checked = False
         Catch ex As Exception
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
             ' Reloaded so the rows already changed show their new status and are not changed again.
             ReadFolder()
         End Try
@@ -366,16 +366,16 @@ Partial Public Class frmUpdateTran
 
     Private Sub btnFtoSwithNotify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFtoSwithNotify.Click
         Try
-            Dim test As String
-            test = MessageBox.Show("Do you really want to change status Fail to Success?", "Success", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+            Dim answer As String
+            answer = MessageBox.Show("Do you really want to change status Fail to Success?", "Success", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
-            If test = vbYes Then
+            If answer = vbYes Then
                 operationF2SWithNotify()
             End If
 
 
         Catch ex As Exception
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
         End Try
     End Sub
 

@@ -15,19 +15,19 @@ Partial Public Class frmUpdateTran
                 ' ends the whole loop. Rows already handled keep their changes and later rows are
                 ' skipped.
                 Dim amnt As Integer = li.SubItems(5).Text
-                Dim by As String = li.SubItems(19).Text
+                Dim uname As String = li.SubItems(19).Text
                 Dim status As String = li.SubItems(7).Text
                 Dim mob As String = li.SubItems(2).Text
-                Dim sb As String = li.SubItems(3).Text
+                Dim service As String = li.SubItems(3).Text
                 ' Only rows still marked failed are changed, compared without regard to case, so
                 ' an already successful row is skipped and is never credited twice.
                 If LCase(status) = "failed" Then
                     com = New OleDbCommand("update  rechargetable  set status='Success' where channel=? and autono=" & no, con)
                     com.Parameters.AddWithValue("?", chnl)
                     com.ExecuteNonQuery()
-                    ' The narration joins mobile, second column and amount with "*". For example,
+                    ' The narration joins mobile, service and amount with "*". For example,
                     ' M, S and 50 give "M*S*50".
-                    ObjFunction.CreditDebitWithBalance("Cr", by, "Recharge", "", amnt, mob & "*" & sb & "*" & amnt, no)
+                    ObjFunction.CreditDebitWithBalance("Cr", uname, "Recharge", "", amnt, mob & "*" & service & "*" & amnt, no)
                     ' The channel gives up what the customer was credited. With a balance of 1000
                     ' and an amount of 50, the channel is left at 950.
                     Dim comm_ As OleDbCommand = New OleDbCommand("update ChannelBalance set Balance = Balance  - " & amnt & " where ChannelId = ?", con)
@@ -58,7 +58,7 @@ Partial Public Class frmUpdateTran
             ReadFolder()
             chkall.Checked = False
         Catch ex As Exception
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
             ' Reloaded so the rows already changed show their new status and are not changed again.
             ReadFolder()
         End Try
@@ -72,7 +72,7 @@ Partial Public Class frmUpdateTran
                 operationS2FWithOutNotify()
             End If
         Catch ex As Exception
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -83,10 +83,10 @@ Partial Public Class frmUpdateTran
                 no = li.SubItems(1).Text
                 chnl = li.SubItems(6).Text
                 Dim amnt As Integer = li.SubItems(5).Text
-                Dim by As String = li.SubItems(19).Text
+                Dim uname As String = li.SubItems(19).Text
                 Dim status As String = li.SubItems(7).Text
                 Dim mob As String = li.SubItems(2).Text
-                Dim sb As String = li.SubItems(3).Text
+                Dim service As String = li.SubItems(3).Text
 
                 ' Only successful rows are reversed, so running this twice on the same row does
                 ' not debit twice.
@@ -96,7 +96,7 @@ Partial Public Class frmUpdateTran
                     com.ExecuteNonQuery()
                     ' Reversing a success debits the customer and gives the amount back to the
                     ' channel, mirroring the Failed to Success path.
-                    ObjFunction.CreditDebitWithBalance("Dr", by, "Recharge", "", amnt, mob & "*" & sb & "*" & amnt, no)
+                    ObjFunction.CreditDebitWithBalance("Dr", uname, "Recharge", "", amnt, mob & "*" & service & "*" & amnt, no)
                     Dim comm_ As OleDbCommand = New OleDbCommand("update ChannelBalance set Balance = Balance  + " & amnt & " where ChannelId = ?", con)
                     comm_.Parameters.AddWithValue("?", chnl)
                     comm_.ExecuteNonQuery()
@@ -115,7 +115,7 @@ Partial Public Class frmUpdateTran
             ReadFolder()
             chkall.Checked = False
         Catch ex As Exception
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
             ' Reloaded so the rows already changed show their new status and are not changed again.
             ReadFolder()
         End Try
@@ -128,7 +128,7 @@ Partial Public Class frmUpdateTran
                 operationF2SWithOutNotify()
             End If
         Catch ex As Exception
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -139,16 +139,16 @@ Partial Public Class frmUpdateTran
                 no = li.SubItems(1).Text
                 chnl = li.SubItems(6).Text
                 Dim amnt As Integer = li.SubItems(5).Text
-                Dim by As String = li.SubItems(19).Text
+                Dim uname As String = li.SubItems(19).Text
                 Dim status As String = li.SubItems(7).Text
                 Dim mob As String = li.SubItems(2).Text
-                Dim sb As String = li.SubItems(3).Text
+                Dim service As String = li.SubItems(3).Text
                 ' Same steps as the notify variant, except the notify row is left untouched.
                 If LCase(status) = "failed" Then
                     com = New OleDbCommand("update  rechargetable  set status='Success' where channel=? and autono=" & no, con)
                     com.Parameters.AddWithValue("?", chnl)
                     com.ExecuteNonQuery()
-                    ObjFunction.CreditDebitWithBalance("Cr", by, "Recharge", "", amnt, mob & "*" & sb & "*" & amnt, no)
+                    ObjFunction.CreditDebitWithBalance("Cr", uname, "Recharge", "", amnt, mob & "*" & service & "*" & amnt, no)
                     Dim comm_ As OleDbCommand = New OleDbCommand("update ChannelBalance set Balance = Balance  - " & amnt & " where ChannelId = ?", con)
                     comm_.Parameters.AddWithValue("?", chnl)
                     comm_.ExecuteNonQuery()
@@ -167,7 +167,7 @@ Partial Public Class frmUpdateTran
             ReadFolder()
             chkall.Checked = False
         Catch ex As Exception
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
             ' Reloaded so the rows already changed show their new status and are not changed again.
             ReadFolder()
         End Try
@@ -194,13 +194,12 @@ Partial Public Class frmUpdateTran
                 amount = li.SubItems(5).Text
                 Mno = li.SubItems(2).Text
             Next
-            Dim tb2 As String = "Srch"
             ' The mobile number and amount fill MainForm's search boxes, and the tab is chosen by
             ' its name "Srch".
             MainForm.txtSrchMob.Text = Mno
             MainForm.txtSrchAmnt.Text = amount
             MainForm.TabControl1.Show()
-            MainForm.TabControl1.SelectTab(tb2)
+            MainForm.TabControl1.SelectTab("Srch")
         End If
         ' This runs on every path, including when too few or too many rows were checked, so the
         ' checks are always cleared.
