@@ -9,7 +9,7 @@ Partial Public Class frmUpdateTran
 
     Public Function DynamicDisplay(ByVal channelId As String, ByVal DisplayRows As String)
         Dim resulttable As String
-        ' These local no and count hide the class fields of the same names, so the counting here
+        ' This local no hides the class field of the same name, so the counting here
         ' does not touch the no used by the in-process buttons.
         Dim i, j, no, count As Integer
         count = 0

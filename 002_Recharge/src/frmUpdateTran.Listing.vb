@@ -81,8 +81,6 @@ Partial Public Class frmUpdateTran
     End Sub
 
     Private Sub ReadFolder()
-        Dim tot As Object = 0
-        Dim delcnt As Object = 0
         ' This local hides the field named no. It only counts rows for the record label, while
         ' DeleteRecords uses the field.
         Dim no As Object = 0

@@ -13,19 +13,12 @@ Partial Public Class frmUpdateTran
     Private components As System.ComponentModel.IContainer
 
     ''' <summary>
-    ''' In VB a shared As clause applies to every name in the list, so all seven are String and
+    ''' In VB a shared As clause applies to every name in the list, so all six are String and
     ''' start as Nothing.
     ''' </summary>
-    Dim str, filename, pname, query, expquery, ext, ClientID As String
-    Dim files() As String
-    ''' <summary>
-    ''' VB array bounds are inclusive, so fls(50) holds 51 slots, indexes 0 through 50.
-    ''' </summary>
-    Dim fls(50) As String
-    Dim chnl, mes, strdttime, strdttime1 As String
-    Dim f As FileInfo
-    Dim sr As StreamReader
-    Dim i, j, k, l, count As Integer
+    Dim str, filename, query, expquery, ext, ClientID As String
+    Dim chnl As String
+    Dim i, j, k As Integer
     Dim no, sum As Integer
     Dim col As ColumnHeader
     Dim li As ListViewItem
@@ -36,10 +29,8 @@ Partial Public Class frmUpdateTran
     Dim operation As Object
     Dim ChannelBal As String
     Dim SimBal As String
-    Dim BalanceDiff As String
     Dim ans As String
     Dim GetAns() As String
-    Dim RepDelete As Boolean
     ''' <summary>Set when UpdToSuccess or UpdToFailed changed a row.</summary>
     Dim Corrected As Boolean
     Dim com, com1 As OleDbCommand
