@@ -9,7 +9,7 @@ Partial Public Class frmUpdateTran
         Dim t, i, j As Integer
         Dim doubt As Integer = 3
         Dim samet As String
-        Dim e As String
+        Dim msg As String
         Dim k, m As Integer
         Dim Service As String()
         Dim UserName As String()
@@ -95,9 +95,9 @@ Partial Public Class frmUpdateTran
                                 A(j) = A(j + 1) - Rq(j + 1)
                             End If
                         Next
-                        e = "Really want to Change this Records TimeOut to Success?" & vbCrLf & vbCrLf
+                        msg = "Really want to Change this Records TimeOut to Success?" & vbCrLf & vbCrLf
                         For j = 0 To A.Length - 1
-                            e = e & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Rq(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
+                            msg = msg & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Rq(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
                         Next
                         k = k + 1
                         For j = A.Length - 1 To 0 Step -1
@@ -114,9 +114,9 @@ Partial Public Class frmUpdateTran
                                 B(j) = B(j + 1)
                             End If
                         Next
-                        e = "Really want to Change this Records TimeOut to Failed?" & vbCrLf & vbCrLf
+                        msg = "Really want to Change this Records TimeOut to Failed?" & vbCrLf & vbCrLf
                         For j = 0 To B.Length - 1
-                            e = e & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Rq(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
+                            msg = msg & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Rq(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
                         Next
                         k = k + 1
                         For j = B.Length - 1 To 0 Step -1
@@ -158,13 +158,13 @@ Partial Public Class frmUpdateTran
 
                             If GetAns.Length - (1).Equals("F") Then
 
-                                e = "Really want to Change this Records Timeout To Failed?" & vbCrLf & vbCrLf
+                                msg = "Really want to Change this Records Timeout To Failed?" & vbCrLf & vbCrLf
 
 
                                 For j = 0 To GetAns.Length - 1
                                     If GetAns(j).Equals("F") Then
 
-                                        e = e & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Rq(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
+                                        msg = msg & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Rq(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
 
 
                                     End If
@@ -174,12 +174,12 @@ Partial Public Class frmUpdateTran
                             If GetAns.Length - (1).Equals("S") Then
 
 
-                                e = e & "Really want to Change this Records Timeout To Success?" & vbCrLf & vbCrLf
+                                msg = msg & "Really want to Change this Records Timeout To Success?" & vbCrLf & vbCrLf
 
                                 For j = 0 To GetAns.Length - 1
                                     If GetAns(j).Equals("S") Then
 
-                                        e = e & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Rq(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
+                                        msg = msg & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Rq(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
 
 
                                     End If
@@ -210,13 +210,13 @@ Partial Public Class frmUpdateTran
             End If
         Next
         ' Every slot counted in Slots increments exactly one of k or m.
-        e = "Auto Correction done for " & Slots & " Slots" & vbCrLf & vbCrLf
-        e = e & "Decision Taken on " & k & " out of " & Slots & vbCrLf & vbCrLf
-        e = e & "Decision Not Taken on " & m & " out of " & Slots & ""
+        msg = "Auto Correction done for " & Slots & " Slots" & vbCrLf & vbCrLf
+        msg = msg & "Decision Taken on " & k & " out of " & Slots & vbCrLf & vbCrLf
+        msg = msg & "Decision Not Taken on " & m & " out of " & Slots & ""
         ' Inserting at 0 keeps the latest summary at the top of the channel's log; the key is the
         ' raw chnll, not the prefixed chnl.
-        txtlog(chnll) = txtlog(chnll).Insert(0, e & vbCrLf)
-        e = ""
+        txtlog(chnll) = txtlog(chnll).Insert(0, msg & vbCrLf)
+        msg = ""
         ' Always returns True, whatever was decided.
         Return True
 

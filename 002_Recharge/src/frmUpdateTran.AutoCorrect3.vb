@@ -11,7 +11,7 @@ Partial Public Class frmUpdateTran
     ''' </summary>
     Function AutoCorrect3(ByVal chnll As String) As Object
         Dim TotalCnt, i As Integer
-        Dim UpbRleft As String
+        Dim msg As String
         chnl = "Channel" & chnll
         Dim j As Integer = 0
         Dim k As Integer
@@ -79,9 +79,9 @@ Partial Public Class frmUpdateTran
                             End If
                         Next
 
-                        UpbRleft = "Really want to Change this Records TimeOut to Success?" & vbNewLine & vbNewLine
+                        msg = "Really want to Change this Records TimeOut to Success?" & vbNewLine & vbNewLine
                         For i = 0 To SuccessVals.Length - 1
-                            UpbRleft = UpbRleft & AutoNo(i + 1) & " * " & MobileNo(i + 1) & " * " & amt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbNewLine & vbNewLine
+                            msg = msg & AutoNo(i + 1) & " * " & MobileNo(i + 1) & " * " & amt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbNewLine & vbNewLine
                         Next
                         q = q + 1
                         For k = SuccessVals.Length - 1 To 0 Step -1
@@ -99,9 +99,9 @@ Partial Public Class frmUpdateTran
                                 FailedVals(k) = FailedVals(k + 1)
                             End If
                         Next
-                        UpbRleft = "Really want to Change this Records TimeOut to Failed?" & vbNewLine & vbNewLine
+                        msg = "Really want to Change this Records TimeOut to Failed?" & vbNewLine & vbNewLine
                         For i = 0 To FailedVals.Length - 1
-                            UpbRleft = UpbRleft & AutoNo(i + 1) & " * " & MobileNo(i + 1) & " * " & amt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbNewLine & vbNewLine
+                            msg = msg & AutoNo(i + 1) & " * " & MobileNo(i + 1) & " * " & amt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbNewLine & vbNewLine
                         Next
                         q = q + 1
                         For k = FailedVals.Length - 1 To 0 Step -1
@@ -143,19 +143,19 @@ Partial Public Class frmUpdateTran
                             Next
 
                             If GetAns.Length - (1).Equals("F") <> 0 Then
-                                UpbRleft = "Really want to Change this Records Timeout To Failed?" & vbNewLine & vbNewLine
+                                msg = "Really want to Change this Records Timeout To Failed?" & vbNewLine & vbNewLine
                                 For i = 0 To GetAns.Length - 1
                                     If GetAns(i).Equals("F") Then
-                                        UpbRleft = UpbRleft & AutoNo(i + 1) & " * " & MobileNo(i + 1) & " * " & amt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbNewLine & vbNewLine
+                                        msg = msg & AutoNo(i + 1) & " * " & MobileNo(i + 1) & " * " & amt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbNewLine & vbNewLine
                                     End If
                                 Next
                             End If
 
                             If GetAns.Length - (1).Equals("S") <> 0 Then
-                                UpbRleft = UpbRleft & "Really want to Change this Records Timeout To Success?" & vbNewLine & vbNewLine
+                                msg = msg & "Really want to Change this Records Timeout To Success?" & vbNewLine & vbNewLine
                                 For i = 0 To GetAns.Length - 1
                                     If GetAns(i).Equals("S") Then
-                                        UpbRleft = UpbRleft & AutoNo(i + 1) & " * " & MobileNo(i + 1) & " * " & amt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbNewLine & vbNewLine
+                                        msg = msg & AutoNo(i + 1) & " * " & MobileNo(i + 1) & " * " & amt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbNewLine & vbNewLine
                                     End If
                                 Next
                             End If
@@ -178,12 +178,12 @@ Partial Public Class frmUpdateTran
                 TotalCnt = TotalCnt - 1
             End If
         Next j
-        UpbRleft = "Auto Correction done for " & Slots & " Slots" & vbNewLine & vbNewLine
-        UpbRleft = UpbRleft & "Decision Taken on " & q & " out of " & Slots & vbNewLine & vbNewLine
-        UpbRleft = UpbRleft & "Decision Not Taken on " & f & " out of " & Slots & ""
+        msg = "Auto Correction done for " & Slots & " Slots" & vbNewLine & vbNewLine
+        msg = msg & "Decision Taken on " & q & " out of " & Slots & vbNewLine & vbNewLine
+        msg = msg & "Decision Not Taken on " & f & " out of " & Slots & ""
         ' Inserted at the start so the newest summary shows first.
-        txtlog(chnll) = txtlog(chnll).Insert(0, UpbRleft & vbNewLine)
-        UpbRleft = ""
+        txtlog(chnll) = txtlog(chnll).Insert(0, msg & vbNewLine)
+        msg = ""
         Return True
 
     End Function

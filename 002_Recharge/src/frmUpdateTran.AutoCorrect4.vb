@@ -8,7 +8,7 @@ Partial Public Class frmUpdateTran
         Dim i As Integer
         Dim UserName() As String
         Dim SuccessCount As Integer = 0
-        Dim valAmnt As String
+        Dim msg As String
         Dim Autono() As String
         Dim TotalRecord As Integer = 5 ' Number Of Records For Matching..!!
         Dim Service() As String
@@ -94,9 +94,9 @@ Partial Public Class frmUpdateTran
                                 EndBal(i) = EndBal(i + 1) - Amnt(i + 1)
                             End If
                         Next
-                        valAmnt = "Really want to Change this Records TimeOut to Success?" + vbCrLf + vbCrLf
+                        msg = "Really want to Change this Records TimeOut to Success?" + vbCrLf + vbCrLf
                         For i = 0 To EndBal.Length - 1
-                            valAmnt = valAmnt & Autono(i + 1) & " * " & MobileNo(i + 1) & " * " & Amnt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbCrLf + vbCrLf
+                            msg = msg & Autono(i + 1) & " * " & MobileNo(i + 1) & " * " & Amnt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbCrLf + vbCrLf
                         Next
                         SuccessCount = SuccessCount + 1
                         For i = EndBal.Length - 1 To 0 Step -1
@@ -115,9 +115,9 @@ Partial Public Class frmUpdateTran
                                 EndBal(i) = EndBal(i + 1)
                             End If
                         Next
-                        valAmnt = "Really want to Change this Records TimeOut to Failed?" + vbCrLf + vbCrLf
+                        msg = "Really want to Change this Records TimeOut to Failed?" + vbCrLf + vbCrLf
                         For i = 0 To EndBal.Length - 1
-                            valAmnt = valAmnt & Autono(i + 1) & " * " & MobileNo(i + 1) & " * " & Amnt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbCrLf + vbCrLf
+                            msg = msg & Autono(i + 1) & " * " & MobileNo(i + 1) & " * " & Amnt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbCrLf + vbCrLf
                         Next
                         SuccessCount = SuccessCount + 1
                         For i = EndBal.Length - 1 To 0 Step -1
@@ -166,22 +166,22 @@ Partial Public Class frmUpdateTran
                             Next
 
                             If GetAns.Length - (1).Equals("F") Then
-                                valAmnt = "Really want to Change this Records Timeout To Failed?" + vbCrLf + vbCrLf
+                                msg = "Really want to Change this Records Timeout To Failed?" + vbCrLf + vbCrLf
                                 For i = 0 To GetAns.Length - 1
 
                                     If (GetAns(i).Equals("F")) Then
-                                        valAmnt = valAmnt & Autono(i + 1) & " * " & MobileNo(i + 1) & " * " & Amnt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbCrLf + vbCrLf
+                                        msg = msg & Autono(i + 1) & " * " & MobileNo(i + 1) & " * " & Amnt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbCrLf + vbCrLf
 
                                     End If
                                 Next
                             End If
                             If GetAns.Length - (1).Equals("S") Then
-                                valAmnt = valAmnt + "Really want to Change this Records Timeout To Success?" + vbCrLf + vbCrLf
+                                msg = msg + "Really want to Change this Records Timeout To Success?" + vbCrLf + vbCrLf
                                 For i = 0 To GetAns.Length - 1
 
                                     If (GetAns(i).Equals("S")) Then
 
-                                        valAmnt = valAmnt & Autono(i + 1) & " * " & MobileNo(i + 1) & " * " & Amnt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbCrLf + vbCrLf
+                                        msg = msg & Autono(i + 1) & " * " & MobileNo(i + 1) & " * " & Amnt(i + 1) & " * " & Status(i + 1) & " * " & Balance(i + 1) & vbCrLf + vbCrLf
 
                                     End If
                                 Next
@@ -208,12 +208,12 @@ Partial Public Class frmUpdateTran
 
         Next
 
-        valAmnt = "Auto Correction done for " & ChnlTot & " Slots" + vbCrLf + vbCrLf
-        valAmnt = valAmnt + "Decision Taken on " & SuccessCount & " out of " & ChnlTot & vbCrLf & vbCrLf
-        valAmnt = valAmnt + "Decision Not Taken on " & NoCount & " out of " & ChnlTot
+        msg = "Auto Correction done for " & ChnlTot & " Slots" + vbCrLf + vbCrLf
+        msg = msg + "Decision Taken on " & SuccessCount & " out of " & ChnlTot & vbCrLf & vbCrLf
+        msg = msg + "Decision Not Taken on " & NoCount & " out of " & ChnlTot
         ' The summary is prepended, so the latest one sits at the top of this channel's log.
-        txtlog(chnll) = txtlog(chnll).Insert(0, valAmnt + vbCrLf)
-        valAmnt = ""
+        txtlog(chnll) = txtlog(chnll).Insert(0, msg + vbCrLf)
+        msg = ""
         Return True
 
     End Function

@@ -14,7 +14,7 @@ Partial Public Class frmUpdateTran
         Dim AutoNo(u) As String
         Dim pp(u) As String
         Dim NoTimeoutInAns As Integer
-        Dim tempAns As String
+        Dim msg As String
         Dim MobileNo(u) As String
         Dim Service(u) As String
         Dim Amount(u) As String
@@ -81,12 +81,12 @@ Partial Public Class frmUpdateTran
                             End If
                             i = i - 1
                         End While
-                        tempAns = "Really want to Change this Records TimeOut to Success?" & vbCrLf & vbCrLf
+                        msg = "Really want to Change this Records TimeOut to Success?" & vbCrLf & vbCrLf
                         For q = 0 To CopyArr.Length - 1
-                            tempAns = tempAns & AutoNo(q + 1) & " * " & MobileNo(q + 1) & " * " & _
+                            msg = msg & AutoNo(q + 1) & " * " & MobileNo(q + 1) & " * " & _
                             Amount(q + 1) & " * " & status(q + 1) & " * " & pp(q + 1) & vbCrLf & vbCrLf
                         Next
-                        ansStr = MessageBox.Show(tempAns, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                        ansStr = MessageBox.Show(msg, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                         If ansStr = vbYes Then
                             SFInAns = SFInAns + 1
                             ' Applied from the oldest timeout to the newest.
@@ -108,12 +108,12 @@ Partial Public Class frmUpdateTran
                                 End If
                                 i = i - 1
                             End While
-                            tempAns = "Really want to Change this Records TimeOut to Failed?" & vbCrLf & vbCrLf
+                            msg = "Really want to Change this Records TimeOut to Failed?" & vbCrLf & vbCrLf
                             For q = 0 To PrecArr.Length - 1
-                                tempAns = tempAns & AutoNo(q + 1) & " * " & MobileNo(q + 1) & " * " & _
+                                msg = msg & AutoNo(q + 1) & " * " & MobileNo(q + 1) & " * " & _
                                 Amount(q + 1) & " * " & status(q + 1) & " * " & pp(q + 1) & vbCrLf & vbCrLf
                             Next
-                            ansStr = MessageBox.Show(tempAns, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                            ansStr = MessageBox.Show(msg, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                             If ansStr = vbYes Then
                                 SFInAns = SFInAns + 1
                                 For i = PrecArr.Length - 1 To 0 Step -1
@@ -158,10 +158,10 @@ Partial Public Class frmUpdateTran
                                     End If
                                 Next
                                 If GetAns.Length - GetAns.Equals("F") Then
-                                    tempAns = "Really want to Change this Records Timeout To Failed?" & vbCrLf & vbCrLf
+                                    msg = "Really want to Change this Records Timeout To Failed?" & vbCrLf & vbCrLf
                                     For q = 0 To GetAns.Length - 1
                                         If GetAns(q).Equals("F") Then
-                                            tempAns = tempAns & AutoNo(q + 1) & " * " & MobileNo(q + 1) & " * " & _
+                                            msg = msg & AutoNo(q + 1) & " * " & MobileNo(q + 1) & " * " & _
                                             Amount(q + 1) & " * " & status(q + 1) & " * " & pp(q + 1) & vbCrLf & vbCrLf
                                         End If
                                     Next
@@ -169,15 +169,15 @@ Partial Public Class frmUpdateTran
 
                                 If GetAns.Length - GetAns.Equals("S") Then
 
-                                    tempAns = tempAns & "Really want to Change this Records Timeout To Success?" & vbCrLf & vbCrLf
+                                    msg = msg & "Really want to Change this Records Timeout To Success?" & vbCrLf & vbCrLf
                                     For q = 0 To GetAns.Length - 1
                                         If GetAns(q).Equals("S") Then
-                                            tempAns = tempAns & AutoNo(q + 1) & " * " & MobileNo(q + 1) & " * " & _
+                                            msg = msg & AutoNo(q + 1) & " * " & MobileNo(q + 1) & " * " & _
                                             Amount(q + 1) & " * " & status(q + 1) & " * " & pp(q + 1) & vbCrLf & vbCrLf
                                         End If
                                     Next
                                 End If
-                                ansStr = MessageBox.Show(tempAns, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                                ansStr = MessageBox.Show(msg, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                                 If ansStr = vbYes Then
                                     For i = GetAns.Length - 1 To 0 Step -1
                                         If GetAns(i).Equals("F") Then
@@ -201,11 +201,11 @@ Partial Public Class frmUpdateTran
             End If
         Next
         ' ASInAns counts every matching window, including those answered No.
-        tempAns = "Auto Correction done for " & ASInAns & " Slots" & vbCrLf & vbCrLf
-        tempAns = tempAns & "Decision Taken on " & SFInAns & " out of " & ASInAns & vbCrLf & vbCrLf
-        tempAns = tempAns & "Decision Not Taken on " & NoTimeoutInAns & " out of " & ASInAns & ""
-        MessageBox.Show(tempAns, "Auto Scan Done", MessageBoxButtons.OK)
-        tempAns = ""
+        msg = "Auto Correction done for " & ASInAns & " Slots" & vbCrLf & vbCrLf
+        msg = msg & "Decision Taken on " & SFInAns & " out of " & ASInAns & vbCrLf & vbCrLf
+        msg = msg & "Decision Not Taken on " & NoTimeoutInAns & " out of " & ASInAns & ""
+        MessageBox.Show(msg, "Auto Scan Done", MessageBoxButtons.OK)
+        msg = ""
         Call ReadFolder()
         Return True
 

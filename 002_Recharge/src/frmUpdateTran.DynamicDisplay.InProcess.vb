@@ -16,7 +16,7 @@ Partial Public Class frmUpdateTran
         Dim Taken, Cnt As Integer
         Taken = 0
         Cnt = 0
-        Dim tbl, tbl1, slots(), successBals() As String
+        Dim msg, failedMsg, slots(), successBals() As String
         ' Dim x(my) gives my+1 slots (0 to my), matching the top my+1 rows read into each window.
         Dim my As Integer = CInt(DisplayRows)
         Dim Amnt(my) As String
@@ -89,16 +89,16 @@ Partial Public Class frmUpdateTran
                             End If
                         Next
 
-                        tbl = "Really want to Change this Records TimeOut to Success?" & vbCrLf _
+                        msg = "Really want to Change this Records TimeOut to Success?" & vbCrLf _
                             & vbCrLf
 
                         For j = 0 To successBals.Length - 1
-                            tbl += Autoid(j + 1) & " * " & MobileNo(j + 1) & " * " & Amnt(j + 1) & " * " & status(j + 1) & " * " & dbCBalance(j + 1) & vbCrLf _
+                            msg += Autoid(j + 1) & " * " & MobileNo(j + 1) & " * " & Amnt(j + 1) & " * " & status(j + 1) & " * " & dbCBalance(j + 1) & vbCrLf _
                             & vbCrLf
                         Next
 
 
-                        ans = MessageBox.Show(tbl, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                        ans = MessageBox.Show(msg, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                         If ans = vbYes Then
                             'This set the value as a success in Slots
                             For j = successBals.Length - 1 To 0 Step -1
@@ -119,15 +119,15 @@ Partial Public Class frmUpdateTran
                             End If
                         Next
 
-                        tbl1 = "Really want to Change this Records TimeOut to Failed?" & vbCrLf _
+                        failedMsg = "Really want to Change this Records TimeOut to Failed?" & vbCrLf _
                         & vbCrLf
                         For j = 0 To slots.Length - 1
-                            tbl1 += Autoid(j + 1) & " * " & MobileNo(j + 1) & " * " & Amnt(j + 1) & " * " & status(j + 1) & " * " & dbCBalance(j + 1) & vbCrLf _
+                            failedMsg += Autoid(j + 1) & " * " & MobileNo(j + 1) & " * " & Amnt(j + 1) & " * " & status(j + 1) & " * " & dbCBalance(j + 1) & vbCrLf _
                             & vbCrLf
                         Next
 
 
-                        ans = MessageBox.Show(tbl1, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                        ans = MessageBox.Show(failedMsg, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                         If ans = vbYes Then
                             ' sets the value as a failled 
                             Taken += 1
@@ -179,28 +179,28 @@ Partial Public Class frmUpdateTran
                             Next
 
                             If GetAns.Length <> 1.Equals("F") Then
-                                tbl = "Really want to Change this Records Timeout To Failed?" & vbCrLf _
+                                msg = "Really want to Change this Records Timeout To Failed?" & vbCrLf _
                                              & vbCrLf
                                 For j = 0 To GetAns.Length - 1
                                     If GetAns(j).Equals("F") Then
-                                        tbl += Autoid(j + 1) & " * " & MobileNo(j + 1) & " * " & Amnt(j + 1) & " * " & status(j + 1) & " * " & dbCBalance(j + 1) & vbCrLf _
+                                        msg += Autoid(j + 1) & " * " & MobileNo(j + 1) & " * " & Amnt(j + 1) & " * " & status(j + 1) & " * " & dbCBalance(j + 1) & vbCrLf _
                                           & vbCrLf
                                     End If
                                 Next
                             End If
 
                             If GetAns.Length <> 1.Equals("S") Then
-                                tbl = tbl & "Really want to Change this Records Timeout To Success?" & vbCrLf _
+                                msg = msg & "Really want to Change this Records Timeout To Success?" & vbCrLf _
                                              & vbCrLf
                                 For j = 0 To GetAns.Length - 1
                                     If GetAns(j).Equals("S") Then
-                                        tbl += Autoid(j + 1) & " * " & MobileNo(j + 1) & " * " & Amnt(j + 1) & " * " & status(j + 1) & " * " & dbCBalance(j + 1) & vbCrLf _
+                                        msg += Autoid(j + 1) & " * " & MobileNo(j + 1) & " * " & Amnt(j + 1) & " * " & status(j + 1) & " * " & dbCBalance(j + 1) & vbCrLf _
                                           & vbCrLf
                                     End If
                                 Next
                             End If
 
-                            ans = MessageBox.Show(tbl, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                            ans = MessageBox.Show(msg, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                             If ans = vbYes Then
                                 ' Oldest first again. F rows are refunded and then marked Failed,
                                 ' and every other row is marked Success.
