@@ -7,7 +7,7 @@ Partial Public Class frmUpdateTran
 
         Dim total As Integer
         Dim t, i, j As Integer
-        Dim doubt As Integer = 3
+        Dim Limit As Integer = 3
         Dim samet As String
         Dim msg As String
         Dim k, m As Integer
@@ -15,22 +15,22 @@ Partial Public Class frmUpdateTran
         Dim UserName As String()
         Dim AutoNo As String()
         Dim MobileNo As String()
-        Dim Rq As String()
+        Dim Amnt As String()
         Dim Status As String()
         Dim Balance As String()
         Dim Slots As Integer = 0
         m = 0
         k = 0
         j = 0
-        ' Each array holds doubt + 1 = 4 entries, since VB array bounds are upper indexes, one per
+        ' Each array holds Limit + 1 = 4 entries, since VB array bounds are upper indexes, one per
         ' row of the window.
-        AutoNo = New String(doubt) {}
-        MobileNo = New String(doubt) {}
-        Rq = New String(doubt) {}
-        Status = New String(doubt) {}
-        Balance = New String(doubt) {}
-        UserName = New String(doubt) {}
-        Service = New String(doubt) {}
+        AutoNo = New String(Limit) {}
+        MobileNo = New String(Limit) {}
+        Amnt = New String(Limit) {}
+        Status = New String(Limit) {}
+        Balance = New String(Limit) {}
+        UserName = New String(Limit) {}
+        Service = New String(Limit) {}
         chnl = "Channel" & chnll
         ' Only today's rows for this channel inside the FTime to MinTime range are counted; total
         ' sets both the pass count and where the first window ends.
@@ -49,9 +49,9 @@ Partial Public Class frmUpdateTran
                     ' The inner query takes the first total rows by autono; the outer one keeps
                     ' the last four of them, highest autono first, so index 0 is the newest row
                     ' and index 3 the oldest.
-                    com1 = New OleDbCommand("select top " & doubt + 1 & " * from [Select top " & total & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel=? and CurTime between #" & JetTime(FTime) & "# and #" & JetTime(MinTime) & "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
+                    com1 = New OleDbCommand("select top " & Limit + 1 & " * from [Select top " & total & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel=? and CurTime between #" & JetTime(FTime) & "# and #" & JetTime(MinTime) & "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
                 Else
-                    com1 = New OleDbCommand("select top " & doubt + 1 & " * from [Select top " & total & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel=? and CurTime between #" & JetTime(FTime) & "# and #" & JetTime(MinTime) & "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
+                    com1 = New OleDbCommand("select top " & Limit + 1 & " * from [Select top " & total & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel=? and CurTime between #" & JetTime(FTime) & "# and #" & JetTime(MinTime) & "# order by autono ; ]. as t1 where Channel=? order by autono desc", con)
                 End If
                 ' OLE DB parameters are positional: the first value fills the inner Channel=? and
                 ' the second the outer one, so this order must match the SQL.
@@ -69,7 +69,7 @@ Partial Public Class frmUpdateTran
                     Service(t) = dr1.GetValue(4)
                     AutoNo(t) = dr1.GetValue(0)
                     MobileNo(t) = dr1.GetValue(21)
-                    Rq(t) = dr1.GetValue(6)
+                    Amnt(t) = dr1.GetValue(6)
                     Status(t) = dr1.GetValue(8)
                     Balance(t) = dr1.GetValue(10)
                     t = t + 1
@@ -80,24 +80,24 @@ Partial Public Class frmUpdateTran
                     Dim res As Integer
                     Dim mut As Integer
                     ' Rows 0 and 3 anchor the window; only the two rows between them are decided.
-                    res = Balance(doubt) - Balance(0)
-                    mut = CInt(GetAmnt(Rq))
+                    res = Balance(Limit) - Balance(0)
+                    mut = CInt(GetAmnt(Amnt))
                     Slots = Slots + 1
                     If res = mut Then
                         ' A holds each middle row's balance if both succeeded, worked back from
-                        ' Balance(3): Balance(3)=1000, Rq(2)=50, Rq(1)=20 gives A(1)=950,
+                        ' Balance(3): Balance(3)=1000, Amnt(2)=50, Amnt(1)=20 gives A(1)=950,
                         ' A(0)=930.
-                        Dim A(doubt - 2) As String
+                        Dim A(Limit - 2) As String
                         For j = A.Length - 1 To 0 Step -1
                             If j = A.Length - 1 Then
-                                A(j) = Balance(Balance.Length - 1) - Rq(j + 1)
+                                A(j) = Balance(Balance.Length - 1) - Amnt(j + 1)
                             Else
-                                A(j) = A(j + 1) - Rq(j + 1)
+                                A(j) = A(j + 1) - Amnt(j + 1)
                             End If
                         Next
                         msg = "Really want to Change this Records TimeOut to Success?" & vbCrLf & vbCrLf
                         For j = 0 To A.Length - 1
-                            msg = msg & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Rq(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
+                            msg = msg & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Amnt(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
                         Next
                         k = k + 1
                         For j = A.Length - 1 To 0 Step -1
@@ -105,8 +105,8 @@ Partial Public Class frmUpdateTran
                             ' order the balances were derived in.
                             UpdToSuccess(A(j), AutoNo(j + 1))
                         Next
-                    ElseIf Balance(3) = Val(Balance(0)) + Val(Rq(0)) Then
-                        Dim B(doubt - 2) As String
+                    ElseIf Balance(Limit) = Val(Balance(0)) + Val(Amnt(0)) Then
+                        Dim B(Limit - 2) As String
                         For j = B.Length - 1 To 0 Step -1
                             If j = B.Length - 1 Then
                                 B(j) = Balance(Balance.Length - 1)
@@ -116,21 +116,21 @@ Partial Public Class frmUpdateTran
                         Next
                         msg = "Really want to Change this Records TimeOut to Failed?" & vbCrLf & vbCrLf
                         For j = 0 To B.Length - 1
-                            msg = msg & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Rq(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
+                            msg = msg & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Amnt(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
                         Next
                         k = k + 1
                         For j = B.Length - 1 To 0 Step -1
                             ' The refund is posted before the row is marked failed.
-                            ObjFunction.CreditDebitWithBalance("Dr", UserName(j + 1), "Refund", "", Rq(j + 1), MobileNo(j + 1) & "*" & Service(j + 1) & "*" & Rq(j + 1), AutoNo(j + 1))
-                            UpdToFailed(B(j), AutoNo(j + 1), Rq(j + 1), chnl)
+                            ObjFunction.CreditDebitWithBalance("Dr", UserName(j + 1), "Refund", "", Amnt(j + 1), MobileNo(j + 1) & "*" & Service(j + 1) & "*" & Amnt(j + 1), AutoNo(j + 1))
+                            UpdToFailed(B(j), AutoNo(j + 1), Amnt(j + 1), chnl)
                         Next
 
                     Else
                         ' sum is the amount the middle rows account for, e.g. 1000 - (900 + 30) =
                         ' 70.
-                        sum = Val(Balance(3)) - (Val(Balance(0)) + Val(Rq(0)))
+                        sum = Val(Balance(Limit)) - (Val(Balance(0)) + Val(Amnt(0)))
                         Dim objTest As New TestClass
-                        GetAns = objTest.MatchValue(Rq, Rq.Length - 2, sum)
+                        GetAns = objTest.MatchValue(Amnt, Amnt.Length - 2, sum)
                         Dim GetAns1(GetAns.Length - 1) As String
                         ' A first element of "False" means no S/F split came back; the slot is
                         ' counted as undecided in m.
@@ -141,9 +141,9 @@ Partial Public Class frmUpdateTran
                                 ' carry the later balance forward unchanged.
                                 If GetAns(j).Equals("S") Then
                                     If j = GetAns.Length - 1 Then
-                                        GetAns1(j) = Balance(Balance.Length - 1) - Rq(j + 1)
+                                        GetAns1(j) = Balance(Balance.Length - 1) - Amnt(j + 1)
                                     Else
-                                        GetAns1(j) = GetAns1(j + 1) - Rq(j + 1)
+                                        GetAns1(j) = GetAns1(j + 1) - Amnt(j + 1)
                                     End If
                                 End If
                                 If GetAns(j).Equals("F") Then
@@ -164,7 +164,7 @@ Partial Public Class frmUpdateTran
                                 For j = 0 To GetAns.Length - 1
                                     If GetAns(j).Equals("F") Then
 
-                                        msg = msg & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Rq(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
+                                        msg = msg & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Amnt(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
 
 
                                     End If
@@ -179,7 +179,7 @@ Partial Public Class frmUpdateTran
                                 For j = 0 To GetAns.Length - 1
                                     If GetAns(j).Equals("S") Then
 
-                                        msg = msg & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Rq(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
+                                        msg = msg & AutoNo(j + 1) & " * " & MobileNo(j + 1) & " * " & Amnt(j + 1) & " * " & Status(j + 1) & " * " & Balance(j + 1) & vbCrLf & vbCrLf
 
 
                                     End If
@@ -188,8 +188,8 @@ Partial Public Class frmUpdateTran
 
                             For j = GetAns.Length - 1 To 0 Step -1
                                 If GetAns(j).Equals("F") Then
-                                    ObjFunction.CreditDebitWithBalance("Dr", UserName(j + 1), "Refund", "", Rq(j + 1), MobileNo(j + 1) & "*" & Service(j + 1) & "*" & Rq(j + 1), AutoNo(j + 1))
-                                    UpdToFailed(GetAns1(j), AutoNo(j + 1), Rq(j + 1), chnl)
+                                    ObjFunction.CreditDebitWithBalance("Dr", UserName(j + 1), "Refund", "", Amnt(j + 1), MobileNo(j + 1) & "*" & Service(j + 1) & "*" & Amnt(j + 1), AutoNo(j + 1))
+                                    UpdToFailed(GetAns1(j), AutoNo(j + 1), Amnt(j + 1), chnl)
                                 Else
                                     UpdToSuccess(GetAns1(j), AutoNo(j + 1))
                                 End If

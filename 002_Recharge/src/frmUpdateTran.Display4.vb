@@ -12,7 +12,7 @@ Partial Public Class frmUpdateTran
         Dim Limit As Integer = 3
         Dim s() As String
         Dim MobileNo() As String
-        Dim Custom1() As String
+        Dim Balance() As String
         Dim Service() As String
         Dim Status() As String
         Dim Amnt() As String
@@ -24,7 +24,7 @@ Partial Public Class frmUpdateTran
         ReDim MobileNo(limit)
         ReDim Amnt(limit)
         ReDim Status(limit)
-        ReDim custom1(limit)
+        ReDim Balance(limit)
         ReDim UserName(limit)
         ReDim Service(limit)
         ' Doubled quotes keep the channel a single SQL literal in every query below.
@@ -59,14 +59,14 @@ Partial Public Class frmUpdateTran
                     MobileNo(p) = dr1.GetValue(21)
                     Amnt(p) = dr1.GetValue(6)
                     Status(p) = dr1.GetValue(8)
-                    Custom1(p) = dr1.GetValue(10)
+                    Balance(p) = dr1.GetValue(10)
                     p = p + 1
                 End While
 
                 ss = CheckStatus(Status)
                 If ss = True Then
                     ' Oldest balance minus newest balance is the total drop across the window.
-                    Total = CDbl(custom1(limit)) - CDbl(custom1(0))
+                    Total = CDbl(Balance(limit)) - CDbl(Balance(0))
                     Dim amount As Integer = GetAmnt(Amnt)
                     dd = dd + 1
                     If Total = amount Then
@@ -76,16 +76,16 @@ Partial Public Class frmUpdateTran
                         For i = b.Length - 1 To 0 Step -1
                             If i = b.Length - 1 Then
                                 ' Balances are rebuilt from the oldest row forward: with
-                                ' custom1(3) = 1000, Amnt(2) = 100 and Amnt(1) = 50, b(1) = 900 and
+                                ' Balance(3) = 1000, Amnt(2) = 100 and Amnt(1) = 50, b(1) = 900 and
                                 ' b(0) = 850.
-                                b(i) = custom1(custom1.Length - 1) - Amnt(i + 1)
+                                b(i) = Balance(Balance.Length - 1) - Amnt(i + 1)
                             Else
                                 b(i) = b(i + 1) - Amnt(i + 1)
                             End If
                         Next
                         msg = "Really want to Change this Records TimeOut to Success?" + vbCrLf + vbCrLf
                         For i = 0 To b.Length - 1
-                            msg += s(i + 1) + " * " + MobileNo(i + 1) + " * " + Amnt(i + 1) + " * " + Status(i + 1) + " * " + custom1(i + 1) + vbCrLf + vbCrLf
+                            msg += s(i + 1) + " * " + MobileNo(i + 1) + " * " + Amnt(i + 1) + " * " + Status(i + 1) + " * " + Balance(i + 1) + vbCrLf + vbCrLf
                         Next
 
                         ans = MessageBox.Show(msg, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -98,21 +98,21 @@ Partial Public Class frmUpdateTran
                             Next
 
                         End If
-                    ElseIf CDbl(custom1(limit)) = Val(custom1(0)) + Val(Amnt(0)) Then
+                    ElseIf CDbl(Balance(limit)) = Val(Balance(0)) + Val(Amnt(0)) Then
                         ' Reached when the oldest balance equals the newest balance plus the
                         ' newest amount, so the middle rows left the balance unchanged; each of
                         ' them gets the oldest row's balance.
                         Dim ar(limit - 2) As String
                         For i = ar.Length - 1 To 0 Step -1
                             If i = ar.Length - 1 Then
-                                ar(i) = custom1(custom1.Length - 1)
+                                ar(i) = Balance(Balance.Length - 1)
                             Else
                                 ar(i) = ar(i + 1)
                             End If
                         Next
                         msg = "Really want to Change this Records TimeOut to Failed?" + vbCrLf + vbCrLf
                         For i = 0 To ar.Length - 1
-                            msg += s(i + 1) + " * " + MobileNo(i + 1) + " * " + Amnt(i + 1) + " * " + Status(i + 1) + " * " + custom1(i + 1) + vbCrLf + vbCrLf
+                            msg += s(i + 1) + " * " + MobileNo(i + 1) + " * " + Amnt(i + 1) + " * " + Status(i + 1) + " * " + Balance(i + 1) + vbCrLf + vbCrLf
                         Next
                         ans = MessageBox.Show(msg, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                         If ans = vbYes Then
@@ -124,9 +124,9 @@ Partial Public Class frmUpdateTran
                             Next
                         End If
                     Else
-                        ' sum is the drop the middle rows must account for: with custom1(3) =
-                        ' 1000, custom1(0) = 700 and Amnt(0) = 200, sum = 100.
-                        sum = Val(custom1(limit)) - (Val(custom1(0)) + Val(Amnt(0)))
+                        ' sum is the drop the middle rows must account for: with Balance(3) =
+                        ' 1000, Balance(0) = 700 and Amnt(0) = 200, sum = 100.
+                        sum = Val(Balance(limit)) - (Val(Balance(0)) + Val(Amnt(0)))
 
                         Dim obj As New TestClass
                         GetAns = obj.MatchValue(Amnt, Amnt.Length - 2, sum)
@@ -139,14 +139,14 @@ Partial Public Class frmUpdateTran
                             For i = GetAns.Length - 1 To 0 Step -1
                                 If GetAns(i).Equals("S") Then
                                     If i = GetAns.Length - 1 Then
-                                        Autofill(i) = CDbl(custom1(custom1.Length - 1)) - CDbl(Amnt(i + 1))
+                                        Autofill(i) = CDbl(Balance(Balance.Length - 1)) - CDbl(Amnt(i + 1))
                                     Else
                                         Autofill(i) = CDbl(Autofill(i + 1)) - CDbl(Amnt(i + 1))
                                     End If
                                 End If
                                 If GetAns(i).Equals("F") Then
                                     If i = GetAns.Length - 1 Then
-                                        Autofill(i) = custom1(i + 2)
+                                        Autofill(i) = Balance(i + 2)
                                     Else
                                         Autofill(i) = Autofill(i + 1)
                                     End If
@@ -157,7 +157,7 @@ Partial Public Class frmUpdateTran
                                 msg = "Really want to Change this Records Timeout To Failed?" + vbCrLf + vbCrLf
                                 For i = 0 To GetAns.Length - 1
                                     If GetAns(i).Equals("F") = True Then
-                                        msg += s(i + 1) + " * " + MobileNo(i + 1) + " * " + Amnt(i + 1) + " * " + Status(i + 1) + " * " + custom1(i + 1) + vbCrLf + vbCrLf
+                                        msg += s(i + 1) + " * " + MobileNo(i + 1) + " * " + Amnt(i + 1) + " * " + Status(i + 1) + " * " + Balance(i + 1) + vbCrLf + vbCrLf
 
                                     End If
                                 Next
@@ -166,7 +166,7 @@ Partial Public Class frmUpdateTran
                                 msg = msg + "Really want to Change this Records Timeout To Success?" + vbCrLf + vbCrLf
                                 For i = 0 To GetAns.Length - 1
                                     If GetAns(i).Equals("S") = True Then
-                                        msg += s(i + 1) + " * " + MobileNo(i + 1) + " * " + Amnt(i + 1) + " * " + Status(i + 1) + " * " + custom1(i + 1) + vbCrLf + vbCrLf
+                                        msg += s(i + 1) + " * " + MobileNo(i + 1) + " * " + Amnt(i + 1) + " * " + Status(i + 1) + " * " + Balance(i + 1) + vbCrLf + vbCrLf
 
                                     End If
                                 Next

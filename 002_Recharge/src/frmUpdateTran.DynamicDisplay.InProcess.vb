@@ -17,12 +17,13 @@ Partial Public Class frmUpdateTran
         Taken = 0
         Cnt = 0
         Dim msg, failedMsg, slots(), successBals() As String
-        ' Dim x(my) gives my+1 slots (0 to my), matching the top my+1 rows read into each window.
-        Dim my As Integer = CInt(DisplayRows)
-        Dim Amnt(my) As String
-        Dim status(my), dbCBalance(my) As String
-        Dim UserName(my), Service(my) As String
-        Dim MobileNo(my), Autoid(my) As String
+        ' Dim x(Limit) gives Limit+1 slots (0 to Limit), matching the top Limit+1 rows read into each
+        ' window.
+        Dim Limit As Integer = CInt(DisplayRows)
+        Dim Amnt(Limit) As String
+        Dim status(Limit), dbCBalance(Limit) As String
+        Dim UserName(Limit), Service(Limit) As String
+        Dim MobileNo(Limit), Autoid(Limit) As String
         Dim sqlChnl As String = Replace(channelId, "'", "''")
         ' The date match needs Access's Short Date text and the string form of Now.Date to agree.
         ' If they differ, no stays 0 and no window is scanned.
@@ -33,17 +34,17 @@ Partial Public Class frmUpdateTran
             no = dr("cnt")
         End If
 
-        ' The For limit is fixed at entry. Since no is decremented at the end of each pass, later
+        ' The For bound is fixed at entry. Since no is decremented at the end of each pass, later
         ' passes ask for an earlier window, and once no is 2 or less the pass does nothing.
         For i = 0 To no - 1
             If no > 2 Then
                 If i = 0 Then
                     ' The inner query takes today's first no rows by autono, and the outer one
-                    ' keeps the last my+1 of them in descending order. Index 0 is therefore the
-                    ' newest row and index my the oldest.
-                    com1 = New OleDbCommand("select top " & my + 1 & " * from [Select top " & no & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & sqlChnl & "' order by autono ; ]. as t1 where Channel='" & sqlChnl & "' order by autono desc", con)
+                    ' keeps the last Limit+1 of them in descending order. Index 0 is therefore the
+                    ' newest row and index Limit the oldest.
+                    com1 = New OleDbCommand("select top " & Limit + 1 & " * from [Select top " & no & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & sqlChnl & "' order by autono ; ]. as t1 where Channel='" & sqlChnl & "' order by autono desc", con)
                 Else
-                    com1 = New OleDbCommand("select top " & my + 1 & " * from [Select top " & no & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & sqlChnl & "' order by autono ; ]. as t1 where Channel='" & sqlChnl & "' order by autono desc", con)
+                    com1 = New OleDbCommand("select top " & Limit + 1 & " * from [Select top " & no & " * from Rechargetable where Format (CurTime, 'Short Date') ='" & Now.Date & "' and  Channel='" & sqlChnl & "' order by autono ; ]. as t1 where Channel='" & sqlChnl & "' order by autono desc", con)
                 End If
 
                 dr1 = com1.ExecuteReader
@@ -66,22 +67,22 @@ Partial Public Class frmUpdateTran
                 If reply = True Then
                     ' Oldest balance minus newest balance, which is the total deducted across the
                     ' window.
-                    Dim b As Integer = dbCBalance(my) - dbCBalance(0)
+                    Dim b As Integer = dbCBalance(Limit) - dbCBalance(0)
 
                     Dim c As Integer = GetAmnt(Amnt)
                     count += 1
                     'compare last balance - first balance with first amnt + all Responseduration
                     If (b = c) Then
                         'IMPORTANT ' this for loops for updating only last two all records other remaining record
-                        ReDim successBals(my - 2)
+                        ReDim successBals(Limit - 2)
 
                         ' Walks from the oldest row toward the newest, taking each amount off the
-                        ' balance before it. Example with my=3: balance(3)=1000, Amnt(2)=100,
+                        ' balance before it. Example with Limit=3: balance(3)=1000, Amnt(2)=100,
                         ' Amnt(1)=50 gives successBals(1)=900 and successBals(0)=850.
                         For j = successBals.Length - 1 To 0 Step -1
                             If j = successBals.Length - 1 Then
-                                ' Only rows 1 to my-1 get a new balance. The newest (0) and oldest
-                                ' (my) rows are the fixed ends of the comparison and are not
+                                ' Only rows 1 to Limit-1 get a new balance. The newest (0) and oldest
+                                ' (Limit) rows are the fixed ends of the comparison and are not
                                 ' updated.
                                 successBals(j) = dbCBalance(dbCBalance.Length - 1) - Amnt(j + 1)
                             Else
@@ -107,8 +108,8 @@ Partial Public Class frmUpdateTran
                             Taken += 1
                         End If
 
-                    ElseIf (dbCBalance(my) = Val(dbCBalance(0)) + Val(Amnt(0))) Then
-                        ReDim slots(my - 2)
+                    ElseIf (dbCBalance(Limit) = Val(dbCBalance(0)) + Val(Amnt(0))) Then
+                        ReDim slots(Limit - 2)
                         For j = slots.Length - 1 To 0 Step -1
                             If j = slots.Length - 1 Then
                                 ' Every failed row keeps the same balance, because a failure takes
@@ -143,7 +144,7 @@ Partial Public Class frmUpdateTran
 
                     Else
                         '---- Calculated Difference between last Balance - First Balance +First Amount
-                        sum = Val(dbCBalance(my)) - (Val(dbCBalance(0)) + Val(Amnt(0)))
+                        sum = Val(dbCBalance(Limit)) - (Val(dbCBalance(0)) + Val(Amnt(0)))
 
                         '---- Used To find sequence of failed and success transactions
                         Dim matcher As New TestClass
