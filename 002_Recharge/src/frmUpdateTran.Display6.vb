@@ -12,7 +12,7 @@ Partial Public Class frmUpdateTran
         Dim i As Integer
         Dim cnt As Integer
         Dim AutoNo(u) As String
-        Dim pp(u) As String
+        Dim Balance(u) As String
         Dim NoTimeoutInAns As Integer
         Dim msg As String
         Dim MobileNo(u) As String
@@ -54,16 +54,17 @@ Partial Public Class frmUpdateTran
                     MobileNo(i) = dr1.GetValue(21)
                     Amount(i) = dr1.GetValue(6)
                     status(i) = dr1.GetValue(8)
-                    pp(i) = dr1.GetValue(10)
+                    Balance(i) = dr1.GetValue(10)
 
                     i += 1
                 End While
                 ' Only the exact pattern Success, four Timeouts, Success is handled; any other
                 ' window is skipped.
                 If status(0) = "Success" And status(5) = "Success" And (status(1) = "Timeout" And status(2) = "Timeout" And status(3) = "Timeout" And status(4) = "Timeout") Then
-                    ' If pp fell by the sum of all five newer amounts, every timeout consumed its
-                    ' amount. Example: pp(5)=1000 and amounts 100, 50, 50, 50, 50 give pp(0)=700.
-                    balDrop = pp(u) - pp(0)
+                    ' If the balance fell by the sum of all five newer amounts, every timeout consumed
+                    ' its amount. Example: Balance(5)=1000 and amounts 100, 50, 50, 50, 50 give
+                    ' Balance(0)=700.
+                    balDrop = Balance(u) - Balance(0)
                     amtSum = Val(Amount(0)) + Val(Amount(1)) + Val(Amount(2)) + Val(Amount(3)) + Val(Amount(4))
                     ASInAns = ASInAns + 1
                     If balDrop = amtSum Then
@@ -73,9 +74,9 @@ Partial Public Class frmUpdateTran
                         i = CopyArr.Length - 1
                         While i >= 0
                             If i = CopyArr.Length - 1 Then
-                                ' Works backward from the oldest pp. In the example: 950, 900,
+                                ' Works backward from the oldest balance. In the example: 950, 900,
                                 ' 850, 800.
-                                CopyArr(i) = pp(pp.Length - 1) - Amount(i + 1)
+                                CopyArr(i) = Balance(Balance.Length - 1) - Amount(i + 1)
                             Else
                                 CopyArr(i) = CopyArr(i + 1) - Amount(i + 1)
                             End If
@@ -84,7 +85,7 @@ Partial Public Class frmUpdateTran
                         msg = "Really want to Change this Records TimeOut to Success?" & vbCrLf & vbCrLf
                         For q = 0 To CopyArr.Length - 1
                             msg = msg & AutoNo(q + 1) & " * " & MobileNo(q + 1) & " * " & _
-                            Amount(q + 1) & " * " & status(q + 1) & " * " & pp(q + 1) & vbCrLf & vbCrLf
+                            Amount(q + 1) & " * " & status(q + 1) & " * " & Balance(q + 1) & vbCrLf & vbCrLf
                         Next
                         ansStr = MessageBox.Show(msg, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                         If ansStr = vbYes Then
@@ -95,14 +96,14 @@ Partial Public Class frmUpdateTran
                             Next
                         End If
                     Else
-                        ' Only the newest success moved pp, so none of the timeouts consumed
-                        ' anything and each keeps pp(5).
-                        If pp(5) = Val(pp(0)) + Val(Amount(0)) Then
+                        ' Only the newest success moved the balance, so none of the timeouts consumed
+                        ' anything and each keeps Balance(5).
+                        If Balance(u) = Val(Balance(0)) + Val(Amount(0)) Then
                             Dim PrecArr(u - 2) As String
                             i = PrecArr.Length - 1
                             While i >= 0
                                 If i = PrecArr.Length - 1 Then
-                                    PrecArr(i) = pp(pp.Length - 1)
+                                    PrecArr(i) = Balance(Balance.Length - 1)
                                 Else
                                     PrecArr(i) = PrecArr(i + 1)
                                 End If
@@ -111,7 +112,7 @@ Partial Public Class frmUpdateTran
                             msg = "Really want to Change this Records TimeOut to Failed?" & vbCrLf & vbCrLf
                             For q = 0 To PrecArr.Length - 1
                                 msg = msg & AutoNo(q + 1) & " * " & MobileNo(q + 1) & " * " & _
-                                Amount(q + 1) & " * " & status(q + 1) & " * " & pp(q + 1) & vbCrLf & vbCrLf
+                                Amount(q + 1) & " * " & status(q + 1) & " * " & Balance(q + 1) & vbCrLf & vbCrLf
                             Next
                             ansStr = MessageBox.Show(msg, "Update Record", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                             If ansStr = vbYes Then
@@ -124,10 +125,10 @@ Partial Public Class frmUpdateTran
                                 Next
                             End If
                         Else
-                            ' This is the part of the pp drop not explained by the newest success,
-                            ' left for some subset of the four timeouts. Example: pp(5)=1000,
-                            ' pp(0)=800 and Amount(0)=100 leave 100.
-                            sum = Val(pp(5)) - (Val(pp(0)) + Val(Amount(0)))
+                            ' This is the part of the balance drop not explained by the newest success,
+                            ' left for some subset of the four timeouts. Example: Balance(5)=1000,
+                            ' Balance(0)=800 and Amount(0)=100 leave 100.
+                            sum = Val(Balance(u)) - (Val(Balance(0)) + Val(Amount(0)))
                             Dim ObjGetAns As New TestClass
                             ' Gets one "S" or "F" mark per timeout (4 slots), or "False" in the
                             ' first slot when no match is returned.
@@ -138,12 +139,12 @@ Partial Public Class frmUpdateTran
                             ' taken.
                             If Not GetAns(0) = "False" Then
                                 SFInAns = SFInAns + 1
-                                ' Success rows step pp down by their amount and failed rows carry
+                                ' Success rows step Balance down by their amount and failed rows carry
                                 ' the previous value. Both chains start from the oldest row.
                                 For i = GetAns.Length - 1 To 0 Step -1
                                     If GetAns(i).Equals("S") Then
                                         If i = GetAns.Length - 1 Then
-                                            CopyArr(i) = pp(pp.Length - 1) - Amount(i + 1)
+                                            CopyArr(i) = Balance(Balance.Length - 1) - Amount(i + 1)
                                         Else
                                             CopyArr(i) = CopyArr(i + 1) - Amount(i + 1)
                                         End If
@@ -151,7 +152,7 @@ Partial Public Class frmUpdateTran
                                     End If
                                     If GetAns(i).Equals("F") Then
                                         If i = GetAns.Length - 1 Then
-                                            CopyArr(i) = pp(i + 2)
+                                            CopyArr(i) = Balance(i + 2)
                                         Else
                                             CopyArr(i) = CopyArr(i + 1)
                                         End If
@@ -162,7 +163,7 @@ Partial Public Class frmUpdateTran
                                     For q = 0 To GetAns.Length - 1
                                         If GetAns(q).Equals("F") Then
                                             msg = msg & AutoNo(q + 1) & " * " & MobileNo(q + 1) & " * " & _
-                                            Amount(q + 1) & " * " & status(q + 1) & " * " & pp(q + 1) & vbCrLf & vbCrLf
+                                            Amount(q + 1) & " * " & status(q + 1) & " * " & Balance(q + 1) & vbCrLf & vbCrLf
                                         End If
                                     Next
                                 End If
@@ -173,7 +174,7 @@ Partial Public Class frmUpdateTran
                                     For q = 0 To GetAns.Length - 1
                                         If GetAns(q).Equals("S") Then
                                             msg = msg & AutoNo(q + 1) & " * " & MobileNo(q + 1) & " * " & _
-                                            Amount(q + 1) & " * " & status(q + 1) & " * " & pp(q + 1) & vbCrLf & vbCrLf
+                                            Amount(q + 1) & " * " & status(q + 1) & " * " & Balance(q + 1) & vbCrLf & vbCrLf
                                         End If
                                     Next
                                 End If
