@@ -67,7 +67,7 @@ Public Class UpdateTranTests
     End Function
 
     ''' <summary>
-    ''' Clicks a button whose job asks Yes/No, answering Yes as the operator does.
+    ''' Clicks a button that asks Yes/No first, answering Yes as the operator does.
     ''' </summary>
     Private Sub Confirmed(ByVal u As frmUpdateTran, ByVal handler As String)
         Yes(Sub() Click(u, handler))
